@@ -1,0 +1,66 @@
+Partial Class UgSelectionPreserve
+    Inherits System.ComponentModel.Component
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Public Sub New(ByVal container As System.ComponentModel.IContainer)
+        MyClass.New()
+
+        'Required for Windows.Forms Class Composition Designer support
+        If (container IsNot Nothing) Then
+            container.Add(Me)
+        End If
+
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Component Designer.
+        InitializeComponent()
+
+    End Sub
+
+    'Component overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Component Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Component Designer
+    'It can be modified using the Component Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.cmsCopy = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.mnuCopy = New System.Windows.Forms.ToolStripMenuItem()
+        Me.cmsCopy.SuspendLayout()
+        '
+        'cmsCopy
+        '
+        Me.cmsCopy.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCopy})
+        Me.cmsCopy.Name = "cmsCopy"
+        Me.cmsCopy.Size = New System.Drawing.Size(153, 48)
+        '
+        'mnuCopy
+        '
+        Me.mnuCopy.Name = "mnuCopy"
+        Me.mnuCopy.Size = New System.Drawing.Size(152, 22)
+        Me.mnuCopy.Text = "&Copy"
+        Me.cmsCopy.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents mnuCopy As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents cmsCopy As System.Windows.Forms.ContextMenuStrip
+
+End Class

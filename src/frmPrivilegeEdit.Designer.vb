@@ -1,0 +1,148 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmPrivilegeEdit
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmPrivilegeEdit))
+        Me.UltraLabel1 = New Infragistics.Win.Misc.UltraLabel()
+        Me.txtPrivilegeLevel = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
+        Me.UltraLabel2 = New Infragistics.Win.Misc.UltraLabel()
+        Me.txtPrivilegeDescription = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
+        Me.btnSaveExit = New Infragistics.Win.Misc.UltraButton()
+        Me.btnExit = New Infragistics.Win.Misc.UltraButton()
+        Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox()
+        Me.epError = New System.Windows.Forms.ErrorProvider(Me.components)
+        CType(Me.txtPrivilegeLevel, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtPrivilegeDescription, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox1.SuspendLayout()
+        CType(Me.epError, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'UltraLabel1
+        '
+        Me.UltraLabel1.Location = New System.Drawing.Point(9, 19)
+        Me.UltraLabel1.Name = "UltraLabel1"
+        Me.UltraLabel1.Size = New System.Drawing.Size(83, 21)
+        Me.UltraLabel1.TabIndex = 0
+        Me.UltraLabel1.Text = "Level :"
+        '
+        'txtPrivilegeLevel
+        '
+        Me.txtPrivilegeLevel.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtPrivilegeLevel.Location = New System.Drawing.Point(98, 19)
+        Me.txtPrivilegeLevel.Name = "txtPrivilegeLevel"
+        Me.txtPrivilegeLevel.Size = New System.Drawing.Size(266, 21)
+        Me.txtPrivilegeLevel.TabIndex = 1
+        '
+        'UltraLabel2
+        '
+        Me.UltraLabel2.Location = New System.Drawing.Point(9, 46)
+        Me.UltraLabel2.Name = "UltraLabel2"
+        Me.UltraLabel2.Size = New System.Drawing.Size(86, 21)
+        Me.UltraLabel2.TabIndex = 2
+        Me.UltraLabel2.Text = "Description :"
+        '
+        'txtPrivilegeDescription
+        '
+        Me.txtPrivilegeDescription.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtPrivilegeDescription.Location = New System.Drawing.Point(98, 46)
+        Me.txtPrivilegeDescription.Name = "txtPrivilegeDescription"
+        Me.txtPrivilegeDescription.Size = New System.Drawing.Size(266, 21)
+        Me.txtPrivilegeDescription.TabIndex = 3
+        '
+        'btnSaveExit
+        '
+        Me.btnSaveExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnSaveExit.Location = New System.Drawing.Point(176, 91)
+        Me.btnSaveExit.Name = "btnSaveExit"
+        Me.btnSaveExit.Size = New System.Drawing.Size(100, 30)
+        Me.btnSaveExit.TabIndex = 1
+        Me.btnSaveExit.Text = "Save/Exit"
+        '
+        'btnExit
+        '
+        Me.btnExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnExit.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnExit.Location = New System.Drawing.Point(282, 91)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(100, 30)
+        Me.btnExit.TabIndex = 2
+        Me.btnExit.Text = "Exit"
+        '
+        'UltraGroupBox1
+        '
+        Me.UltraGroupBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UltraGroupBox1.Controls.Add(Me.UltraLabel1)
+        Me.UltraGroupBox1.Controls.Add(Me.txtPrivilegeLevel)
+        Me.UltraGroupBox1.Controls.Add(Me.txtPrivilegeDescription)
+        Me.UltraGroupBox1.Controls.Add(Me.UltraLabel2)
+        Me.UltraGroupBox1.Location = New System.Drawing.Point(12, 12)
+        Me.UltraGroupBox1.Name = "UltraGroupBox1"
+        Me.UltraGroupBox1.Size = New System.Drawing.Size(370, 73)
+        Me.UltraGroupBox1.TabIndex = 0
+        Me.UltraGroupBox1.Text = "Details"
+        '
+        'epError
+        '
+        Me.epError.ContainerControl = Me
+        '
+        'frmPrivilegeEdit
+        '
+        Me.AcceptButton = Me.btnSaveExit
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.btnExit
+        Me.ClientSize = New System.Drawing.Size(394, 133)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.UltraGroupBox1)
+        Me.Controls.Add(Me.btnExit)
+        Me.Controls.Add(Me.btnSaveExit)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmPrivilegeEdit"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Privilege Edit"
+        CType(Me.txtPrivilegeLevel, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtPrivilegeDescription, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox1.ResumeLayout(False)
+        Me.UltraGroupBox1.PerformLayout()
+        CType(Me.epError, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtPrivilegeLevel As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtPrivilegeDescription As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents btnSaveExit As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnExit As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents epError As System.Windows.Forms.ErrorProvider
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmQuoteAddEdit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tabQuote As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents dgItems As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents UltraGroupBox2 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents dgFollowup As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents txtEstimatedValue As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents btnStage As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnReferral As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnPayment As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents uebQuote As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar
+    Friend WithEvents lblSectionStatus As Label
+    Friend WithEvents btnEditSection As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnDeleteSection As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnAddSection As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents lblSubTotal As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents txtSectionDesc As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents Label3 As Label
+    Friend WithEvents txtSectionCode As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents Label4 As Label
+    Friend WithEvents btnPrevSection As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnNextSection As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cboEstConversionDate As Infragistics.Win.UltraWinSchedule.UltraCalendarCombo
+    Friend WithEvents lblExtConversionDateLabel As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cboActConversionDate As Infragistics.Win.UltraWinSchedule.UltraCalendarCombo
+    Friend WithEvents lblActConversionDateLabel As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblEstConversionRateLabel As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tbSuccessPercentage As Infragistics.Win.UltraWinEditors.UltraTrackBar
+    Friend WithEvents UltraLabel27 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel26 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel25 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel14 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel13 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents uspItems As UgSelectionPreserve
+    Friend WithEvents uspFollowup As UgSelectionPreserve
+    Friend WithEvents UltraTabPageControl3 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tecHeader As TextEditorControl
+    Friend WithEvents epError As ErrorProvider
+    Friend WithEvents sStatus As ucStatus
+    Friend WithEvents chkHideQuoteItemPrice As CheckBox
+    Friend WithEvents txtRevision As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel11 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl4 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents dgRevision As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents uspRevision As UgSelectionPreserve
+    Friend WithEvents btnPreviewRevision As Infragistics.Win.Misc.UltraButton
+End Class
