@@ -7,7 +7,7 @@ Public Class SQLHelper
     ''' </summary>
     Public Shared Function ExecuteNonQuery(ByVal connString As String, ByVal cmdType As CommandType, ByVal strSql As String, ByVal ParamArray cmdParms() As SqlClient.SqlParameter) As Integer
 
-        Using connection As New SqlClient.SqlConnection(g_strConnectionString)
+        Using connection As New SqlClient.SqlConnection(connString)
             connection.Open()
             Using cmd As New SqlClient.SqlCommand(strSql, connection)
 

@@ -98,15 +98,15 @@ Partial Public Class TextEditorControl
             If Not e.Tool Is Nothing Then
                 strToolKey = e.Tool.Key
                 Select Case strToolKey
-                    Case "FontBold" : wbEditor.Document.ExecCommand("Bold", False, Nothing)
-                    Case "FontItalic" : wbEditor.Document.ExecCommand("Italic", False, Nothing)
-                    Case "FontUnderline" : wbEditor.Document.ExecCommand("Underline", False, Nothing)
-                    Case "AlignLeft" : wbEditor.Document.ExecCommand("JustifyLeft", False, Nothing)
-                    Case "AlignRight" : wbEditor.Document.ExecCommand("JustifyRight", False, Nothing)
-                    Case "AlignCenter" : wbEditor.Document.ExecCommand("JustifyCenter", False, Nothing)
-                    Case "AlignJustify" : wbEditor.Document.ExecCommand("JustifyFull", False, Nothing)
+                    Case "FontBold" : m_hdDocument.execCommand("Bold", False, Nothing)
+                    Case "FontItalic" : m_hdDocument.execCommand("Italic", False, Nothing)
+                    Case "FontUnderline" : m_hdDocument.execCommand("Underline", False, Nothing)
+                    Case "AlignLeft" : m_hdDocument.execCommand("JustifyLeft", False, Nothing)
+                    Case "AlignRight" : m_hdDocument.execCommand("JustifyRight", False, Nothing)
+                    Case "AlignCenter" : m_hdDocument.execCommand("JustifyCenter", False, Nothing)
+                    Case "AlignJustify" : m_hdDocument.execCommand("JustifyFull", False, Nothing)
                     ' True shows the browser's own image dialog.
-                    Case "InsertImage" : wbEditor.Document.ExecCommand("InsertImage", True, Nothing)
+                    Case "InsertImage" : m_hdDocument.execCommand("InsertImage", True, Nothing)
                     Case "InsertLink" : InsertLink()
                     Case "FontColor"
 
@@ -114,13 +114,13 @@ Partial Public Class TextEditorControl
 
                         ' ToHtml gives a name for known colors, such as "Black", and #RRGGBB for
                         ' others. ForeColor accepts both.
-                        wbEditor.Document.ExecCommand("ForeColor", False, ColorTranslator.ToHtml(loTool.SelectedColor))
+                        m_hdDocument.execCommand("ForeColor", False, ColorTranslator.ToHtml(loTool.SelectedColor))
 
                     Case "FontBackground"
 
                         Dim loTool As PopupColorPickerTool = CType(e.Tool, PopupColorPickerTool)
 
-                        wbEditor.Document.ExecCommand("BackColor", False, ColorTranslator.ToHtml(loTool.SelectedColor))
+                        m_hdDocument.execCommand("BackColor", False, ColorTranslator.ToHtml(loTool.SelectedColor))
 
                     Case "InsertTable" : InsertTable()
                     Case "InsertRow" : InsertTableRow()
@@ -146,20 +146,20 @@ Partial Public Class TextEditorControl
             Select Case e.Tool.Key
                 Case "FontFamily"
                     Dim loTool As FontListTool = CType(e.Tool, FontListTool)
-                    wbEditor.Document.ExecCommand("FontName", False, loTool.Text)
+                    m_hdDocument.execCommand("FontName", False, loTool.Text)
 
 
                 Case "FontSize"
                     Dim loTool As ComboBoxTool = CType(e.Tool, ComboBoxTool)
-                    wbEditor.Document.ExecCommand("FontSize", False, loTool.Value.ToString)
+                    m_hdDocument.execCommand("FontSize", False, loTool.Value.ToString)
 
                 Case "FontColor"
                     Dim loTool As PopupColorPickerTool = CType(e.Tool, PopupColorPickerTool)
-                    wbEditor.Document.ExecCommand("ForeColor", False, ColorTranslator.ToHtml(loTool.SelectedColor))
+                    m_hdDocument.execCommand("ForeColor", False, ColorTranslator.ToHtml(loTool.SelectedColor))
 
                 Case "FontBackground"
                     Dim loTool As PopupColorPickerTool = CType(e.Tool, PopupColorPickerTool)
-                    wbEditor.Document.ExecCommand("BackColor", False, ColorTranslator.ToHtml(loTool.SelectedColor))
+                    m_hdDocument.execCommand("BackColor", False, ColorTranslator.ToHtml(loTool.SelectedColor))
 
                 Case "FormField"
                     Dim loTool As ComboBoxTool = CType(e.Tool, ComboBoxTool)
@@ -214,7 +214,7 @@ Partial Public Class TextEditorControl
             ofdOpenFileDialog.Filter = "HTML Files|*.htm; *.html|All Files (*.*)|*.*"
             ofdOpenFileDialog.DefaultExt = ".html"
             If ofdOpenFileDialog.ShowDialog() = DialogResult.OK Then
-                wbEditor.Document.OpenNew(True)
+                m_hdDocument.open()
                 Me.Html = File.ReadAllText(ofdOpenFileDialog.FileName)
             End If
         End Using
@@ -228,19 +228,19 @@ Partial Public Class TextEditorControl
         Try
             ' Default font Tahoma at HTML size 3, applied once on the first tick.
             If m_blnFirstRun Then
-                wbEditor.Document.ExecCommand("FontName", False, "Tahoma")
-                wbEditor.Document.ExecCommand("FontSize", False, "3")
+                m_hdDocument.execCommand("FontName", False, "Tahoma")
+                m_hdDocument.execCommand("FontSize", False, "3")
                 m_blnFirstRun = False
             End If
 
             ' HTML queued by the Html setter before the browser had a document is written here,
             ' then cleared so it is written only once.
             If m_strHtmlToLoad IsNot Nothing Then
-                wbEditor.Document.OpenNew(True)
+                m_hdDocument.open()
                 Try
-                    CType(wbEditor.Document.DomDocument, IHTMLDocument2).write(m_strHtmlToLoad)
+                    m_hdDocument.write(m_strHtmlToLoad)
                 Finally
-                    CType(wbEditor.Document.DomDocument, IHTMLDocument2).close()
+                    m_hdDocument.close()
                 End Try
                 m_strHtmlToLoad = Nothing
             End If
@@ -304,7 +304,8 @@ Partial Public Class TextEditorControl
     ''' </summary>
     Private Sub TextEditorControl_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         wbEditor.DocumentText = "<html><head><style>body {font-family:Tahoma,sans-serif;font-size:12pt;} table {border-collapse:collapse;}</style></head><body></body></html>"
-        m_hdDocument = CType(wbEditor.Document.DomDocument, IHTMLDocument2)
+        ' Where the browser gives no document (Mono's WebBrowser), the stand-in editing engine's document takes its place.
+        m_hdDocument = If(wbEditor.Document Is Nothing, New HTMLDocumentClass(wbEditor), CType(wbEditor.Document.DomDocument, IHTMLDocument2))
         ' designMode "On" makes the body editable.
         m_hdDocument.designMode = "On"
 
@@ -331,14 +332,14 @@ Partial Public Class TextEditorControl
     Public Overrides Property Text() As String
         Get
             ' Plain text only. Returns an empty string when there is no document or body.
-            If wbEditor.Document IsNot Nothing AndAlso wbEditor.Document.Body IsNot Nothing AndAlso wbEditor.Document.Body.InnerText IsNot Nothing Then
-                Return wbEditor.Document.Body.InnerText
+            If m_hdDocument IsNot Nothing AndAlso m_hdDocument.body IsNot Nothing AndAlso m_hdDocument.body.innerText IsNot Nothing Then
+                Return m_hdDocument.body.innerText
             End If
             Return String.Empty
         End Get
         Set(ByVal value As String)
-            If wbEditor.Document IsNot Nothing AndAlso wbEditor.Document.Body IsNot Nothing Then
-                wbEditor.Document.Body.InnerText = HttpUtility.HtmlEncode(value)
+            If m_hdDocument IsNot Nothing AndAlso m_hdDocument.body IsNot Nothing Then
+                m_hdDocument.body.innerText = HttpUtility.HtmlEncode(value)
             End If
         End Set
     End Property
@@ -353,8 +354,8 @@ Partial Public Class TextEditorControl
                 Return InlineImages(m_strHtmlToLoad)
             End If
 
-            If Not wbEditor.Document Is Nothing AndAlso Not wbEditor.Document.Body Is Nothing AndAlso Not wbEditor.Document.Body.InnerHtml Is Nothing Then
-                Return InlineImages(wbEditor.Document.Body.InnerHtml)
+            If Not m_hdDocument Is Nothing AndAlso Not m_hdDocument.body Is Nothing AndAlso Not m_hdDocument.body.innerHTML Is Nothing Then
+                Return InlineImages(m_hdDocument.body.innerHTML)
             End If
 
             Return String.Empty
@@ -362,24 +363,24 @@ Partial Public Class TextEditorControl
         Set(ByVal value As String)
             ' Before the browser has a document, the value is kept for the timer tick to write.
             ' The Html getter returns it meanwhile.
-            If wbEditor.Document Is Nothing Then
+            If m_hdDocument Is Nothing Then
                 m_strHtmlToLoad = value
             Else
                 ' OpenNew replaces the whole document. close() is in Finally so the document is
                 ' closed even when write throws.
-                wbEditor.Document.OpenNew(True)
+                m_hdDocument.open()
 
                 Try
                     If value Is Nothing Then
                         ' The head and style must match the Load markup so loaded and new messages
                         ' look the same. The getter returns only the body's HTML, so this style is
                         ' added again on every load.
-                        CType(wbEditor.Document.DomDocument, IHTMLDocument2).write("<html><head><style>body {font-family:Tahoma,sans-serif;font-size:12pt;} table {border-collapse:collapse;}</style></head><body></body></html>")
+                        m_hdDocument.write("<html><head><style>body {font-family:Tahoma,sans-serif;font-size:12pt;} table {border-collapse:collapse;}</style></head><body></body></html>")
                     Else
-                        CType(wbEditor.Document.DomDocument, IHTMLDocument2).write("<html><head><style>body {font-family:Tahoma,sans-serif;font-size:12pt;} table {border-collapse:collapse;}</style></head><body>" & value & "</body></html>")
+                        m_hdDocument.write("<html><head><style>body {font-family:Tahoma,sans-serif;font-size:12pt;} table {border-collapse:collapse;}</style></head><body>" & value & "</body></html>")
                     End If
                 Finally
-                    CType(wbEditor.Document.DomDocument, IHTMLDocument2).close()
+                    m_hdDocument.close()
                 End Try
             End If
 
@@ -504,8 +505,8 @@ Partial Public Class TextEditorControl
     ''' </summary>
     Private Sub FocusEditor()
         wbEditor.Focus()
-        If wbEditor.Document IsNot Nothing AndAlso wbEditor.Document.Body IsNot Nothing Then
-            wbEditor.Document.Body.Focus()
+        If m_hdDocument IsNot Nothing AndAlso m_hdDocument.body IsNot Nothing Then
+            CType(m_hdDocument.body, IHTMLElement2).focus()
         End If
     End Sub
 
@@ -725,7 +726,7 @@ Partial Public Class TextEditorControl
         strDefaultUrl = InputBox("Enter URL", "Insert Link", strDefaultUrl)
         If Not String.IsNullOrEmpty(strDefaultUrl) Then
             ' CreateLink wraps the current selection.
-            wbEditor.Document.ExecCommand("CreateLink", False, strDefaultUrl)
+            m_hdDocument.execCommand("CreateLink", False, strDefaultUrl)
         End If
     End Sub
 

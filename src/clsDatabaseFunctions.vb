@@ -119,7 +119,7 @@ Public Class clsDatabaseFunctions
     ''' </summary>
     Public Shared Function ConfigurationInsert(ByVal strKey As String, ByVal strValue As String, ByVal strPC As String) As Boolean
         Try
-            clsDbxConfigurations.Insert(strKey, strValue, strPC)
+            clsDbxConfigurations.Insert(strKey, strPC, strValue)
             ConfigurationInsert = True
         Catch Ex As Exception
             ConfigurationInsert = False
@@ -127,7 +127,7 @@ Public Class clsDatabaseFunctions
     End Function
     Public Shared Function ConfigurationUpdate(ByVal strKey As String, ByVal strValue As String, ByVal strPC As String) As Boolean
         Try
-            clsDbxConfigurations.Update(strKey, strValue, strPC)
+            clsDbxConfigurations.Update(strKey, strPC, strValue)
             ConfigurationUpdate = True
         Catch Ex As Exception
             ConfigurationUpdate = False

@@ -155,8 +155,8 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' Fills a DataSet with records from the table qCompanyTradingName and return the typed DataSet
     ''' </summary>
     ''' <returns>A DataSet clsDbq.clsDsqCompanyTradingName filled with records from table qCompanyTradingName</returns>
-    Friend Shared Function GetDataSet() As clsDbqCompanyTradingName.clsDsqCompanyTradingName
-        Dim dsq As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+    Friend Shared Function GetDataSet() As clsDsqCompanyTradingName
+        Dim dsq As clsDsqCompanyTradingName
         Try
             ' No filter and no sort, so every row comes back in whatever order the server returns
             ' it.
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
                     ' Set the query timeout
                     sq.CommandTimeout = 30
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         ' The name "qCompanyTradingName" decides which table inside the typed
                         ' DataSet receives the rows. If it does not match the typed table's name,
                         ' Fill adds a new untyped table and the typed table stays empty.
@@ -197,9 +197,9 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' Fills a DataSet with records from the table qCompanyTradingName and return the typed DataSet
     ''' </summary>
     Friend Shared Function GetDataSetSort(strOrderBy As String) _
-                                        As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                                        As clsDsqCompanyTradingName
 
-        Dim dsq As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+        Dim dsq As clsDsqCompanyTradingName
         Try
             ' Same as GetDataSet() with an ORDER BY added. The sort is checked before the
             ' connection opens.
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
                     ' Set the query timeout
                     sq.CommandTimeout = 30
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         da.Fill(dsq, "qCompanyTradingName")
                     End Using
 
@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <param name="aspParams">Array of Parameters that determine which records to return. In the format [ParameterName] = @ParameterName</param>
     ''' <returns>A DataSet clsDbq.clsDsqCompanyTradingName filled with records from table qCompanyTradingName</returns>
     Friend Shared Function GetDataSet(ParamArray aspParams As SqlParameter()) _
-                        As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        As clsDsqCompanyTradingName
         Dim dsq As clsDsqCompanyTradingName
         Try
             ' Build select statement and parameter list
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
                     ' settings apply to the query unchanged.
                     sq.Parameters.AddRange(aspParams)
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         da.Fill(dsq, "qCompanyTradingName")
                     End Using
 
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' </summary>
     Friend Shared Function GetDataSetSort(strOrderBy As String,
                                           ParamArray aspParams As SqlParameter()) _
-                        As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        As clsDsqCompanyTradingName
         Dim dsq As clsDsqCompanyTradingName
         Try
             ' Build select statement and parameter list
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
                     sq.CommandTimeout = 30
                     sq.Parameters.AddRange(aspParams)
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         da.Fill(dsq, "qCompanyTradingName")
                     End Using
 
@@ -365,7 +365,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' without wildcards behaves like an exact match.
     ''' </summary>
     Friend Shared Function GetDataSetLike(ParamArray aspParams As SqlParameter()) _
-                        As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        As clsDsqCompanyTradingName
         Dim dsq As clsDsqCompanyTradingName
         Try
             ' Build select statement and parameter list
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
                     sq.CommandTimeout = 30
                     sq.Parameters.AddRange(aspParams)
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         da.Fill(dsq, "qCompanyTradingName")
                     End Using
 
@@ -424,7 +424,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' </summary>
     Friend Shared Function GetDataSetLikeSort(strOrderBy As String,
                                               ParamArray aspParams As SqlParameter()) _
-                        As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        As clsDsqCompanyTradingName
         Dim dsq As clsDsqCompanyTradingName
         Try
             ' Build select statement and parameter list
@@ -463,7 +463,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
                     sq.CommandTimeout = 30
                     sq.Parameters.AddRange(aspParams)
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         da.Fill(dsq, "qCompanyTradingName")
                     End Using
 
@@ -487,11 +487,11 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' </summary>
     ''' <returns>A DataSet clsDbq.clsDsqCompanyTradingName filled with records from table qCompanyTradingName</returns>
     Friend Shared Function GetDataSet(ByVal lngCompanyTradingNameID As Int64) _
-                        As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        As clsDsqCompanyTradingName
 
         ' Filters only on the key. Callers get a DataSet, not a DataTable, with the rows in the
         ' qCompanyTradingName table.
-        Dim dsq As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+        Dim dsq As clsDsqCompanyTradingName
         Try
             Dim strSelect As String = "SELECT [CompanyTradingNameID], [CompanyID], [TradingNameID] " _
                                         & "FROM [qCompanyTradingName] " _
@@ -511,7 +511,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
 
                     ' The data adapter makes the connection to the database and returns the DataTable
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         da.Fill(dsq, "qCompanyTradingName")
                     End Using
                 End Using
@@ -535,11 +535,11 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <returns>A DataSet clsDbq.clsDsqCompanyTradingName filled with records from table qCompanyTradingName</returns>
     Friend Shared Function GetDataSetSort(strOrderBy As String,
                                           ByVal lngCompanyTradingNameID As Int64) _
-                        As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        As clsDsqCompanyTradingName
 
         ' The key filter of GetDataSet(Int64) with a checked sort. The ORDER BY is validated
         ' before the connection opens.
-        Dim dsq As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+        Dim dsq As clsDsqCompanyTradingName
         Try
             Dim strSelect As String = "SELECT [CompanyTradingNameID], [CompanyID], [TradingNameID] " _
                                         & "FROM [qCompanyTradingName] " _
@@ -560,7 +560,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
 
                     ' The data adapter makes the connection to the database and returns the DataTable
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         da.Fill(dsq, "qCompanyTradingName")
                     End Using
                 End Using
@@ -587,9 +587,9 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' </summary>
     ''' <param name="lngCompanyTradingNameID">The unique primary key of type Int64 for the record to return.</param>
     ''' <returns>clsDsqCompanyTradingName filled with 0 or 1 records from qCompanyTradingName. The DataSet is not nothing even if there was no record.</returns>
-    Friend Shared Function GetRecord(ByVal lngCompanyTradingNameID As Int64) As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+    Friend Shared Function GetRecord(ByVal lngCompanyTradingNameID As Int64) As clsDsqCompanyTradingName
 
-        Dim dsq As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+        Dim dsq As clsDsqCompanyTradingName
         Try
             ' The same query as GetDataSet(Int64). The DataSet is created inside the Using block,
             ' so on success it is never Nothing, even when no row matches.
@@ -611,7 +611,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
 
                     ' The data adapter makes the connection to the database and returns the typed DataSet
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         da.Fill(dsq, "qCompanyTradingName")
                     End Using
                 End Using
@@ -636,7 +636,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <param name="aspParams">Array of Parameters that determine which record to return. In the format [ParameterName] = @ParameterName</param>
     ''' <returns>clsDsqCompanyTradingName filled with 0 or 1 records from qCompanyTradingName. The DataSet is not nothing even if there was no record.</returns>
     Friend Shared Function GetRecord(ParamArray aspParams As SqlParameter()) _
-                        As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        As clsDsqCompanyTradingName
         Dim dsq As clsDsqCompanyTradingName
         Try
             ' Build select statement and parameter list
@@ -670,7 +670,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
                     sq.CommandTimeout = 30
                     sq.Parameters.AddRange(aspParams)
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         da.Fill(dsq, "qCompanyTradingName")
                     End Using
 
@@ -695,7 +695,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <param name="aspParams">Array of Parameters that determine which record to return. In the format [ParameterName] = @ParameterName</param>
     ''' <returns>clsDsqCompanyTradingName filled with 0 or 1 records from qCompanyTradingName. The DataSet is not nothing even if there was no record.</returns>
     Friend Shared Function GetRecordLike(ParamArray aspParams As SqlParameter()) _
-                        As clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        As clsDsqCompanyTradingName
         ' String values are matched with LIKE and other values with =, as in GetDataSetLike.
         Dim dsq As clsDsqCompanyTradingName
         Try
@@ -732,7 +732,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
                     sq.CommandTimeout = 30
                     sq.Parameters.AddRange(aspParams)
                     Using da As New SqlClient.SqlDataAdapter(sq)
-                        dsq = New clsDbqCompanyTradingName.clsDsqCompanyTradingName
+                        dsq = New clsDsqCompanyTradingName
                         da.Fill(dsq, "qCompanyTradingName")
                     End Using
 

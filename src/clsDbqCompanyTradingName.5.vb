@@ -446,7 +446,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
             ' it wrapped by the general handler, e.g. "clsDbqCompanyTradingName.GetDataTable:
             ' Error retrieving data from table "qCompanyTradingName": Invalid ORDER BY clause:
             ' Name;".
-            If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not IsSafeOrderBy5(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             Dim strSql As String = _
                 "SELECT" & _
@@ -554,7 +554,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
             If colWhereParts.Count > 0 Then strSql &= " WHERE " & String.Join(" AND ", colWhereParts.ToArray)
             ' The sort text is checked only after every parameter name has passed, so a bad
             ' parameter name is reported first.
-            If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not IsSafeOrderBy5(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strSql &= " ORDER BY " & strOrderBy
 
             Using scCmd As New SqlCommand(strSql, scConnection, stTransaction)
@@ -671,7 +671,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
 
             Next
             If colWhereParts.Count > 0 Then strSql &= " WHERE " & String.Join(" AND ", colWhereParts.ToArray)
-            If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not IsSafeOrderBy5(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strSql &= " ORDER BY " & strOrderBy
 
             Using scCmd As New SqlCommand(strSql, scConnection, stTransaction)
@@ -748,7 +748,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
 
         Try
 
-            If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not IsSafeOrderBy5(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             Dim strSql As String = _
                 "SELECT" & _
@@ -831,7 +831,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' an empty string, and the pattern accepts an empty string. Example: "[CompanyID] DESC,
     ''' TradingNameID" passes, while any text with a quote, semicolon, parenthesis or hyphen fails.
     ''' </summary>
-    Private Shared Function IsSafeOrderBy(ByVal strOrderBy As String) As Boolean
+    Private Shared Function IsSafeOrderBy5(ByVal strOrderBy As String) As Boolean
 
         ' Column names, brackets, dots, commas and spaces only (covers ASC/DESC lists)
         Return Regex.IsMatch(If(strOrderBy, ""), "^[\w\s,\[\]\.]*$")

@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' caller's transaction. If no row has the given CompanyTradingNameID, no rows are added and no
     ''' error is raised.
     ''' </summary>
-    Friend Shared Overloads Sub FillSort( _
+    Friend Shared Sub FillSort( _
                                           ByVal dsDataSet As System.Data.DataSet, _
                                           ByVal strOrderBy As String, _
                                           ByVal lngCompanyTradingNameID As Long _
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' with a pending transaction needs the transaction overloads, because a command not enlisted
     ''' in that transaction is refused there.
     ''' </summary>
-    Friend Shared Overloads Sub Fill( _
+    Friend Shared Sub Fill( _
                                       ByVal dsDataSet As System.Data.DataSet, _
                                       ByVal scConnection As SqlConnection _
                                 )
@@ -127,7 +127,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' Same as the unfiltered Fill on the caller's connection, but sorted by the checked order.
     ''' </summary>
-    Friend Shared Overloads Sub FillSort( _
+    Friend Shared Sub FillSort( _
                                           ByVal dsDataSet As System.Data.DataSet, _
                                           ByVal strOrderBy As String, _
                                           ByVal scConnection As SqlConnection _
@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
 
     End Sub
 
-    Friend Shared Overloads Sub Fill( _
+    Friend Shared Sub Fill( _
                                       ByVal dsDataSet As System.Data.DataSet, _
                                       ByVal scConnection As SqlConnection, _
                                       ByVal ParamArray aspParams() As SqlParameter _
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' Filters as in the parameter Fill, then sorts by the checked order.
     ''' </summary>
-    Friend Shared Overloads Sub FillSort( _
+    Friend Shared Sub FillSort( _
                                           ByVal dsDataSet As System.Data.DataSet, _
                                           ByVal strOrderBy As String, _
                                           ByVal scConnection As SqlConnection, _
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' LIKE. The caller therefore supplies any wildcards (% and _). Other values, including DBNull,
     ''' use equality.
     ''' </summary>
-    Friend Shared Overloads Sub FillLike( _
+    Friend Shared Sub FillLike( _
                                           ByVal dsDataSet As System.Data.DataSet, _
                                           ByVal scConnection As SqlConnection, _
                                           ByVal ParamArray aspParams() As SqlParameter _
@@ -339,7 +339,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' Applies the pattern filter as in FillLike, then sorts by the checked order.
     ''' </summary>
-    Friend Shared Overloads Sub FillLikeSort( _
+    Friend Shared Sub FillLikeSort( _
                                               ByVal dsDataSet As System.Data.DataSet, _
                                               ByVal strOrderBy As String, _
                                               ByVal scConnection As SqlConnection, _
@@ -398,7 +398,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' Returns one row by ID on the caller's connection; the connection is not disposed here.
     ''' </summary>
-    Friend Shared Overloads Sub Fill( _
+    Friend Shared Sub Fill( _
                                       ByVal dsDataSet As System.Data.DataSet, _
                                       ByVal scConnection As SqlConnection, _
                                       ByVal lngCompanyTradingNameID As Long _
@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' Returns one row by ID on the caller's connection, sorted by the checked order.
     ''' </summary>
-    Friend Shared Overloads Sub FillSort( _
+    Friend Shared Sub FillSort( _
                                           ByVal dsDataSet As System.Data.DataSet, _
                                           ByVal strOrderBy As String, _
                                           ByVal scConnection As SqlConnection, _
@@ -486,7 +486,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
 
     'Transaction overloads
 
-    Friend Shared Overloads Sub Fill( _
+    Friend Shared Sub Fill( _
                                       ByVal dsDataSet As System.Data.DataSet, _
                                       ByVal scConnection As SqlConnection, _
                                       ByVal stTransaction As SqlTransaction _
@@ -529,7 +529,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' Unfiltered and sorted, run inside the caller's transaction.
     ''' </summary>
-    Friend Shared Overloads Sub FillSort( _
+    Friend Shared Sub FillSort( _
                                           ByVal dsDataSet As System.Data.DataSet, _
                                           ByVal strOrderBy As String, _
                                           ByVal scConnection As SqlConnection, _
@@ -571,7 +571,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' Equality filter built from the parameter names, run inside the caller's transaction.
     ''' </summary>
-    Friend Shared Overloads Sub Fill( _
+    Friend Shared Sub Fill( _
                                       ByVal dsDataSet As System.Data.DataSet, _
                                       ByVal scConnection As SqlConnection, _
                                       ByVal stTransaction As SqlTransaction, _
@@ -624,7 +624,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' Equality filter plus the checked sort order, run inside the caller's transaction.
     ''' </summary>
-    Friend Shared Overloads Sub FillSort( _
+    Friend Shared Sub FillSort( _
                                           ByVal dsDataSet As System.Data.DataSet, _
                                           ByVal strOrderBy As String, _
                                           ByVal scConnection As SqlConnection, _
@@ -679,7 +679,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' String values use LIKE and other values use equality, run inside the caller's transaction.
     ''' </summary>
-    Friend Shared Overloads Sub FillLike( _
+    Friend Shared Sub FillLike( _
                                       ByVal dsDataSet As System.Data.DataSet, _
                                       ByVal scConnection As SqlConnection, _
                                       ByVal stTransaction As SqlTransaction, _
@@ -737,7 +737,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' Pattern filter plus the checked sort order, run inside the caller's transaction.
     ''' </summary>
-    Friend Shared Overloads Sub FillLikeSort( _
+    Friend Shared Sub FillLikeSort( _
                                           ByVal dsDataSet As System.Data.DataSet, _
                                           ByVal strOrderBy As String, _
                                           ByVal scConnection As SqlConnection, _
@@ -797,7 +797,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <summary>
     ''' Returns one row by ID inside the caller's transaction.
     ''' </summary>
-    Friend Shared Overloads Sub Fill( _
+    Friend Shared Sub Fill( _
                                       ByVal dsDataSet As System.Data.DataSet, _
                                       ByVal scConnection As SqlConnection, _
                                       ByVal stTransaction As SqlTransaction, _

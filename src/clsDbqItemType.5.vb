@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 	''' space and "." are allowed. For example, "[ItemTypeName] DESC, [ItemTypeID]" passes, while a
 	''' semicolon, quote, dash or parenthesis throws.
 	''' </summary>
-	Private Shared Function SafeOrderBy(strOrderBy As String) As String
+	Private Shared Function SafeOrderBy5(strOrderBy As String) As String
 
 		'Only column names, brackets, commas and sort directions are allowed
 		If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 			Dim strSQL As String
 
 			strSQL = "SELECT [ItemTypeID], [ItemTypeName] " &
-			 "FROM [qItemType] " & "ORDER BY " & SafeOrderBy(strOrderBy)
+			 "FROM [qItemType] " & "ORDER BY " & SafeOrderBy5(strOrderBy)
 
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 30
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' ORDER BY has to follow the WHERE clause, so it is added only after the filters.
-			strSQL &= " ORDER BY " & SafeOrderBy(strOrderBy)
+			strSQL &= " ORDER BY " & SafeOrderBy5(strOrderBy)
 
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 30
@@ -433,7 +433,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 			If lstWhere.Count > 0 Then
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
-			strSQL &= " ORDER BY " & SafeOrderBy(strOrderBy)
+			strSQL &= " ORDER BY " & SafeOrderBy5(strOrderBy)
 
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 30
@@ -506,7 +506,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 			Dim strSQL As String
 
 			strSQL = "SELECT [ItemTypeID], [ItemTypeName] " & _
-			 "FROM [qItemType] WHERE [ItemTypeID] = @ItemTypeID ORDER BY " & SafeOrderBy(strOrderBy)
+			 "FROM [qItemType] WHERE [ItemTypeID] = @ItemTypeID ORDER BY " & SafeOrderBy5(strOrderBy)
 
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 30
@@ -585,7 +585,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 			Dim strSQL As String
 
 			strSQL = "SELECT [ItemTypeID], [ItemTypeName] " & _
-			         "FROM [qItemType] " & "ORDER BY " & SafeOrderBy(strOrderBy)
+			         "FROM [qItemType] " & "ORDER BY " & SafeOrderBy5(strOrderBy)
 
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 30
@@ -690,7 +690,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 			End If
 			' The sort is added after any WHERE clause. A rejected expression throws before the
 			' command is created, so no query is sent.
-			strSQL &= " ORDER BY " & SafeOrderBy(strOrderBy)
+			strSQL &= " ORDER BY " & SafeOrderBy5(strOrderBy)
 
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 30
@@ -804,7 +804,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 			If lstWhere.Count > 0 Then
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
-			strSQL &= " ORDER BY " & SafeOrderBy(strOrderBy)
+			strSQL &= " ORDER BY " & SafeOrderBy5(strOrderBy)
 
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 30

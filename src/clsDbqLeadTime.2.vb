@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
   ''' <summary>
   ''' Get a single row of data from e_qLeadTimeds
   ''' </summary>
-  Friend Overloads Shared Function GetDataRow() As clsDbqLeadTime.clsDrqLeadTime
+  Friend Shared Function GetDataRow() As clsDbqLeadTime.clsDrqLeadTime
 
     Dim strSql As String
     ' Returns Nothing when the table is empty. There is no ORDER BY, so when several rows exist,
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
   End Function
 
-  Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As _
+  Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As _
           clsDbqLeadTime.clsDrqLeadTime
 
     ' Builds an equality filter from the parameters, joined with AND, and returns the first
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
   End Function
 
-  Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As _
+  Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As _
           clsDbqLeadTime.clsDrqLeadTime
 
     ' Like GetDataRow with parameters, except string values are matched as patterns.
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
   ''' <summary>
   ''' Get a specific row of data from e_qLeadTimeds
   ''' </summary>
-  Friend Overloads Shared Function GetDataRow(ByVal lngLeadTimeID As Long) As clsDbqLeadTime.clsDrqLeadTime
+  Friend Shared Function GetDataRow(ByVal lngLeadTimeID As Long) As clsDbqLeadTime.clsDrqLeadTime
 
     Dim strSql As String
     Dim drReturnRow As clsDbqLeadTime.clsDrqLeadTime = Nothing
@@ -383,7 +383,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
   ''' <summary>
   ''' Get Data Table for all data from [qLeadTime]
   ''' </summary>
-  Friend Overloads Shared Function GetDataTable() As clsDbqLeadTime.clsDtqLeadTime
+  Friend Shared Function GetDataTable() As clsDbqLeadTime.clsDtqLeadTime
 
     ' Returns an empty table, not Nothing, when qLeadTime has no rows.
     Dim dtTable As clsDbqLeadTime.clsDtqLeadTime
@@ -419,7 +419,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
   ''' <summary>
   ''' Get Data Table for all data from [qLeadTime]
   ''' </summary>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDbqLeadTime.clsDtqLeadTime
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDbqLeadTime.clsDtqLeadTime
 
     Dim dtTable As clsDbqLeadTime.clsDtqLeadTime
 
@@ -459,7 +459,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
   ''' <summary>
   ''' Get Data Table for data from [qLeadTime]
   ''' </summary>
-  Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDbqLeadTime.clsDtqLeadTime
+  Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDbqLeadTime.clsDtqLeadTime
 
     ' Equality filter joined with AND. With no parameters, every row is returned.
     Dim dtTable As clsDbqLeadTime.clsDtqLeadTime
@@ -506,7 +506,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
   ''' <summary>
   ''' Get Data Table for data from [qLeadTime]
   ''' </summary>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                     ByVal ParamArray aspParams() As SqlParameter) As clsDbqLeadTime.clsDtqLeadTime
 
     ' Same filter as GetDataTable with parameters, plus a checked sort clause.
@@ -559,7 +559,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
   ''' <summary>
   ''' Get Data Table for data from [qLeadTime]
   ''' </summary>
-  Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDbqLeadTime.clsDtqLeadTime
+  Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDbqLeadTime.clsDtqLeadTime
 
     ' Strings are matched with LIKE and other types with "=". For example, @LeadTimeDescription =
     ' "%week%" and @LeadTimeIsActive = True give "WHERE [LeadTimeDescription] LIKE
@@ -612,7 +612,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
   ''' <summary>
   ''' Get Data Table for data from [qLeadTime]
   ''' </summary>
-  Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String,
+  Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String,
                                                         ByVal ParamArray aspParams() As SqlParameter) As clsDbqLeadTime.clsDtqLeadTime
 
     ' Pattern filter as in GetDataTableLike, followed by a checked sort clause.
@@ -668,7 +668,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
   ''' <summary>
   ''' Get Data Table for a specific e_qLeadTimed
   ''' </summary>
-  Friend Overloads Shared Function GetDataTable(ByVal lngLeadTimeID As Long) As clsDbqLeadTime.clsDtqLeadTime
+  Friend Shared Function GetDataTable(ByVal lngLeadTimeID As Long) As clsDbqLeadTime.clsDtqLeadTime
 
     ' Returns a table with the rows for this ID, or an empty table if none match.
     Dim dtTable As clsDbqLeadTime.clsDtqLeadTime
@@ -706,7 +706,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
   ''' <summary>
   ''' Get Data Table for a specific e_qLeadTimed
   ''' </summary>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                     ByVal lngLeadTimeID As Long) As clsDbqLeadTime.clsDtqLeadTime
 
     Dim dtTable As clsDbqLeadTime.clsDtqLeadTime

@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' be used instead of the '=' operator.
     ''' </remarks>
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetRecordLike(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetRecordLike(ByVal scConnection As SqlClient.SqlConnection, _
                                                    ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsqLeadTime
 
         Try
@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' <returns>   The first row returned. </returns>
     ''' 
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
                                                 ByVal stTransaction As SqlClient.SqlTransaction) As clsDrqLeadTime
 
         ' Stays Nothing when the query returns no rows, so callers must test for Nothing before
@@ -154,7 +154,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' of the column name. For example: @LeadTimeDescription.
     ''' </remarks>
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
                                                    ByVal stTransaction As SqlClient.SqlTransaction, _
                                                    ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrqLeadTime
 
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' of the column name. For example: @LeadTimeDescription.
     ''' </remarks>
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, _
                                                     ByVal stTransaction As SqlClient.SqlTransaction, _
                                                     ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrqLeadTime
 
@@ -291,7 +291,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' <returns>   The first row returned. </returns>
     ''' 
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
                                                 ByVal stTransaction As SqlClient.SqlTransaction, _
                                                 ByVal lngLeadTimeID As Long) As clsDrqLeadTime
 
@@ -340,7 +340,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' <returns>   All records from the qLeadTime table. </returns>
     ''' 
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
                                                   ByVal stTransaction As SqlClient.SqlTransaction) As clsDtqLeadTime
 
         Try
@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' <returns>   All records from the qLeadTime table. </returns>
     ''' 
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                       ByVal scConnection As SqlClient.SqlConnection, _
                      ByVal stTransaction As SqlClient.SqlTransaction) As clsDtqLeadTime
 
@@ -422,7 +422,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' of the column name. For example: @LeadTimeDescription.
     ''' </remarks>
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
                                                   ByVal stTransaction As SqlClient.SqlTransaction, _
                                                   ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtqLeadTime
 
@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' of the column name. For example: @LeadTimeDescription.
     ''' </remarks>
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                       ByVal scConnection As SqlClient.SqlConnection, _
                                                       ByVal stTransaction As SqlClient.SqlTransaction, _
                                                       ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtqLeadTime
@@ -543,7 +543,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' of the column name. For example: @LeadTimeDescription.
     ''' </remarks>
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, _
                                                       ByVal stTransaction As SqlClient.SqlTransaction, _
                                                       ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtqLeadTime
 
@@ -604,7 +604,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' of the column name. For example: @LeadTimeDescription.
     ''' </remarks>
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
                                                           ByVal scConnection As SqlClient.SqlConnection, _
                                                           ByVal stTransaction As SqlClient.SqlTransaction, _
                                                           ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtqLeadTime
@@ -663,7 +663,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' <returns>   The matching records. </returns>
     ''' 
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
                                                   ByVal stTransaction As SqlClient.SqlTransaction, _
                                                   ByVal lngLeadTimeID As Long) As clsDtqLeadTime
 
@@ -706,7 +706,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' <returns>   The matching records. </returns>
     ''' 
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                       ByVal scConnection As SqlClient.SqlConnection, _
                                                       ByVal stTransaction As SqlClient.SqlTransaction, _
                                                       ByVal lngLeadTimeID As Long) As clsDtqLeadTime
@@ -750,7 +750,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' <returns>   All records from the qLeadTime table. </returns>
     ''' 
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
                                                 ByVal stTransaction As SqlClient.SqlTransaction) As clsDsqLeadTime
 
         Try
@@ -789,7 +789,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' <returns>   All records from the qLeadTime table. </returns>
     ''' 
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
                                                     ByVal scConnection As SqlClient.SqlConnection, _
                                                     ByVal stTransaction As SqlClient.SqlTransaction) As clsDsqLeadTime
 
@@ -836,7 +836,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' of the column name. For example: @LeadTimeDescription.
     ''' </remarks>
     '''-------------------------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
                                                 ByVal stTransaction As SqlClient.SqlTransaction, _
                                                 ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsqLeadTime
 

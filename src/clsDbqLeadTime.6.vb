@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' Every method that appends an ORDER BY passes the caller's text through here first, so this
     ''' pattern is what limits what can reach the SQL.
     ''' </summary>
-    Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
+    Private Shared Function CheckOrderBy6(ByVal strOrderBy As String) As String
         ' Accepts a comma-separated list of column names, each bare (\w+) or in brackets,
         ' optionally dotted into qualified parts and optionally followed by ASC or DESC. For
         ' example, "[LeadTimeDescription] DESC, LeadTimeID" passes, while
@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
             If strParts.Count > 0 Then
                 strSql &= " WHERE " & Join(strParts.ToArray, " AND ")
             End If
-            strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSql &= " ORDER BY " & CheckOrderBy6(strOrderBy)
             ' Passing Nothing as the transaction runs the query outside one. If the connection has
             ' a pending local transaction, this command must be given that transaction. A closed
             ' connection is opened by Fill and closed again afterwards.
@@ -159,7 +159,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
                 strSql &= " WHERE " & Join(strParts.ToArray, " AND ")
             End If
 
-            strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSql &= " ORDER BY " & CheckOrderBy6(strOrderBy)
             Using cmdCommand As New SqlCommand(strSql, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 30
                 cmdCommand.Parameters.AddRange(aspParams)
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
             ' The sort expression is checked while the SQL is built, so an invalid one throws
             ' before any connection is opened.
             strSql = "SELECT [LeadTimeID], [LeadTimeDescription], [LeadTimeIsActive]" & _
-                " FROM [qLeadTime] ORDER BY " & CheckOrderBy(strOrderBy)
+                " FROM [qLeadTime] ORDER BY " & CheckOrderBy6(strOrderBy)
 
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -447,7 +447,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
             ' The ORDER BY is built after the WHERE clause, so the sort expression always comes
             ' last in the statement.
-            strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSql &= " ORDER BY " & CheckOrderBy6(strOrderBy)
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 scConnection.Open()
                 Using cmdCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -539,7 +539,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
                 strSql &= " WHERE " & Join(strParts.ToArray, " AND ")
             End If
 
-            strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSql &= " ORDER BY " & CheckOrderBy6(strOrderBy)
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 scConnection.Open()
                 Using cmdCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -600,7 +600,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
             Dim strSql As String
 
             strSql = "SELECT [LeadTimeID], [LeadTimeDescription], [LeadTimeIsActive]" & _
-                " FROM [qLeadTime] WHERE [LeadTimeID] = @LeadTimeID ORDER BY " & CheckOrderBy(strOrderBy)
+                " FROM [qLeadTime] WHERE [LeadTimeID] = @LeadTimeID ORDER BY " & CheckOrderBy6(strOrderBy)
 
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -657,7 +657,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
         Try
             Dim strSql As String
             strSql = "SELECT [LeadTimeID], [LeadTimeDescription], [LeadTimeIsActive]" & _
-                " FROM [qLeadTime] ORDER BY " & CheckOrderBy(strOrderBy)
+                " FROM [qLeadTime] ORDER BY " & CheckOrderBy6(strOrderBy)
 
             Using cmdCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 cmdCommand.CommandTimeout = 30

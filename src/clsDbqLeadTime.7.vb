@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 			' ORDER BY goes after the WHERE clause because SQL requires it last. A failed
 			' CheckOrderBy is wrapped by the handler below like any other error.
-			strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSQL += " ORDER BY " & CheckOrderBy7(strOrderBy)
 
 			Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 				scmCommand.CommandTimeout = 30
@@ -169,7 +169,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 			If lstrWhere.Count > 0 Then strSQL += " WHERE " & Join(lstrWhere.ToArray, " AND ")
 
-			strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSQL += " ORDER BY " & CheckOrderBy7(strOrderBy)
 
 			Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 				scmCommand.CommandTimeout = 30
@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 							 ByVal lngLeadTimeID As Int64)
 
 		Try
-			Dim strSQL As String = "SELECT [LeadTimeID], [LeadTimeDescription], [LeadTimeIsActive] FROM [qLeadTime] WHERE [LeadTimeID] = @LeadTimeID ORDER BY " & CheckOrderBy(strOrderBy)
+			Dim strSQL As String = "SELECT [LeadTimeID], [LeadTimeDescription], [LeadTimeIsActive] FROM [qLeadTime] WHERE [LeadTimeID] = @LeadTimeID ORDER BY " & CheckOrderBy7(strOrderBy)
 
 			Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 				scmCommand.CommandTimeout = 30
@@ -287,7 +287,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 								ByVal stTransaction As SqlClient.SqlTransaction)
 
 		Try
-			Dim strSQL As String = "SELECT [LeadTimeID], [LeadTimeDescription], [LeadTimeIsActive] FROM [qLeadTime] ORDER BY " & CheckOrderBy(strOrderBy)
+			Dim strSQL As String = "SELECT [LeadTimeID], [LeadTimeDescription], [LeadTimeIsActive] FROM [qLeadTime] ORDER BY " & CheckOrderBy7(strOrderBy)
 
 			Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				scmCommand.CommandTimeout = 30
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 			If lstrWhere.Count > 0 Then strSQL += " WHERE " & Join(lstrWhere.ToArray, " AND ")
 
-			strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSQL += " ORDER BY " & CheckOrderBy7(strOrderBy)
 
 			Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				scmCommand.CommandTimeout = 30
@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 			If lstrWhere.Count > 0 Then strSQL += " WHERE " & Join(lstrWhere.ToArray, " AND ")
 
-			strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSQL += " ORDER BY " & CheckOrderBy7(strOrderBy)
 
 			Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				scmCommand.CommandTimeout = 30
@@ -498,7 +498,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 	End Sub
 
-	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
+	Private Shared Function CheckOrderBy7(ByVal strOrderBy As String) As String
 
 		' The pattern allows only word characters, brackets, whitespace, commas and dots. For
 		' example, "[LeadTimeDescription] DESC, LeadTimeID" passes, while any quote, semicolon,

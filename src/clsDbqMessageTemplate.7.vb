@@ -33,7 +33,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         ' the connection is opened.
         Try
             ' Build the SQL SELECT Statement that will return the data values
-            Dim strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] WHERE [MessageTemplateID] = @MessageTemplateID ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] WHERE [MessageTemplateID] = @MessageTemplateID ORDER BY " & ValidateOrderBy7(strOrderBy)
 
             ' Call the Fill method
             Using scConnection As SqlConnection = New SqlConnection(g_strConnectionString)
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         ' Loads every row on the caller's connection in the validated sort order.
         Try
             ' Build the SQL SELECT Statement that will return the data values
-            Dim strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] ORDER BY " & ValidateOrderBy7(strOrderBy)
 
             ' Call the Fill method
             Using cmdSqlCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
@@ -243,7 +243,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
 
             ' ORDER BY must follow the WHERE clause, so it is appended only after the filter is
             ' complete. An invalid sort expression throws here, before the command is created.
-            strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            strSQL &= " ORDER BY " & ValidateOrderBy7(strOrderBy)
 
             ' Call the Fill method
             Using cmdSqlCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
@@ -367,7 +367,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                 strSQL &= " WHERE " & Join(astrParamSQL.ToArray, " AND ")
             End If
 
-            strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            strSQL &= " ORDER BY " & ValidateOrderBy7(strOrderBy)
 
             ' Call the Fill method
             Using cmdSqlCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
@@ -444,7 +444,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         ' single ID.
         Try
             ' Build the SQL SELECT Statement that will return the data values
-            Dim strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] WHERE [MessageTemplateID] = @MessageTemplateID ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] WHERE [MessageTemplateID] = @MessageTemplateID ORDER BY " & ValidateOrderBy7(strOrderBy)
 
             ' Call the Fill method
             Using cmdSqlCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
@@ -520,7 +520,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         ' All rows in the validated sort order, read inside the caller's transaction.
         Try
             ' Build the SQL SELECT Statement that will return the data values
-            Dim strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] ORDER BY " & ValidateOrderBy7(strOrderBy)
 
             ' Call the Fill method
             Using cmdSqlCommand As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -627,7 +627,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                 strSQL &= " WHERE " & Join(astrParamSQL.ToArray, " AND ")
             End If
 
-            strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            strSQL &= " ORDER BY " & ValidateOrderBy7(strOrderBy)
 
             ' Call the Fill method
             Using cmdSqlCommand As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -748,7 +748,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                 strSQL &= " WHERE " & Join(astrParamSQL.ToArray, " AND ")
             End If
 
-            strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            strSQL &= " ORDER BY " & ValidateOrderBy7(strOrderBy)
 
             ' Call the Fill method
             Using cmdSqlCommand As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -981,7 +981,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
     '''   each optionally followed by ASC or DESC
     ''' </summary>
     ''' -----------------------------------------------------------------------------
-    Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
+    Private Shared Function ValidateOrderBy7(ByVal strOrderBy As String) As String
 
         ' Only these four column names may appear in a sort expression. They are compared without
         ' regard to case, so "name" and "NAME" both match "Name".

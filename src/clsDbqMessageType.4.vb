@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 	''' DESC, MessageTypeID" passes, while any text with a semicolon, quote, parenthesis or hyphen
 	''' throws.
 	''' </summary>
-	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
+	Private Shared Function CheckOrderBy4(ByVal strOrderBy As String) As String
 		' Nothing is handed back unchanged and is not checked.
 		If strOrderBy Is Nothing Then Return strOrderBy
 		For Each chrValue As Char In strOrderBy
@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 
 			' The sort is appended after the WHERE clause because SQL Server needs ORDER BY to
 			' come last.
-			strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSQL &= " ORDER BY " & CheckOrderBy4(strOrderBy)
 
 			Using scmCommand As New SqlCommand(strSQL, scConnection)
 				' The timeout is in seconds.
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 			Next
 			If lstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
 
-			strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSQL &= " ORDER BY " & CheckOrderBy4(strOrderBy)
 
 			Using scmCommand As New SqlCommand(strSQL, scConnection)
 				scmCommand.CommandTimeout = 30
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[Name] " & _
 			"FROM [qMessageType] " & _
 			"WHERE [MessageTypeID] = @MessageTypeID " & _
-			"ORDER BY " & CheckOrderBy(strOrderBy)
+			"ORDER BY " & CheckOrderBy4(strOrderBy)
 
 			Using scmCommand As New SqlCommand(strSQL, scConnection)
 				scmCommand.CommandTimeout = 30
@@ -553,7 +553,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[MessageTypeID], " & _
 				"[Name] " & _
 			"FROM [qMessageType] " & _
-			"ORDER BY " & CheckOrderBy(strOrderBy)
+			"ORDER BY " & CheckOrderBy4(strOrderBy)
 
 			Using scmCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scmCommand.CommandTimeout = 30
@@ -630,7 +630,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 			Next
 			If lstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
 
-			strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSQL &= " ORDER BY " & CheckOrderBy4(strOrderBy)
 
 			Using scmCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scmCommand.CommandTimeout = 30

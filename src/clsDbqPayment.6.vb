@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class clsDbqPayment
             End If
             ' The sort text is checked after the WHERE clause is built but before the command
             ' exists, so an invalid ORDER BY throws without touching the database.
-            lstrSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
+            lstrSQL &= " ORDER BY " & CheckOrderByClause6(strOrderBy)
             'Initialize the command object
             Using loadCommand As New SqlCommand(lstrSQL, scConnection, stTransaction)
                 ' Thirty seconds matches the SqlCommand default. A query that runs longer raises a
@@ -276,7 +276,7 @@ Partial Friend NotInheritable Class clsDbqPayment
         ' opened.
         Try
             'Build the SQL string
-            Dim lstrSQL As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] ORDER BY " & CheckOrderByClause(strOrderBy)
+            Dim lstrSQL As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] ORDER BY " & CheckOrderByClause6(strOrderBy)
             'Open the database connection
             Using loadConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
                 loadConnection.Open()
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class clsDbqPayment
             If llstWhere.Count > 0 Then
                 lstrSQL &= " WHERE " & Join(llstWhere.ToArray(), " AND ")
             End If
-            lstrSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
+            lstrSQL &= " ORDER BY " & CheckOrderByClause6(strOrderBy)
             'Open the database connection
             Using loadConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
                 loadConnection.Open()
@@ -480,7 +480,7 @@ Partial Friend NotInheritable Class clsDbqPayment
             If llstWhere.Count > 0 Then
                 lstrSQL &= " WHERE " & Join(llstWhere.ToArray(), " AND ")
             End If
-            lstrSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
+            lstrSQL &= " ORDER BY " & CheckOrderByClause6(strOrderBy)
             'Open the database connection
             Using loadConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
                 loadConnection.Open()
@@ -541,7 +541,7 @@ Partial Friend NotInheritable Class clsDbqPayment
         ' that ID. It is still validated, and an invalid one throws.
         Try
             'Build the SQL string
-            Dim lstrSQL As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] WHERE [PaymentID] = @PaymentID ORDER BY " & CheckOrderByClause(strOrderBy)
+            Dim lstrSQL As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] WHERE [PaymentID] = @PaymentID ORDER BY " & CheckOrderByClause6(strOrderBy)
             'Open the database
             Using loadConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
                 loadConnection.Open()
@@ -602,7 +602,7 @@ Partial Friend NotInheritable Class clsDbqPayment
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
         Try
             'Build the SQL string
-            Dim lstrSQL As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] ORDER BY " & CheckOrderByClause(strOrderBy)
+            Dim lstrSQL As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] ORDER BY " & CheckOrderByClause6(strOrderBy)
             'Initialize the command object
             Using loadCommand As New SqlCommand(lstrSQL, scConnection)
                 loadCommand.CommandTimeout = 30
@@ -689,7 +689,7 @@ Partial Friend NotInheritable Class clsDbqPayment
             If llstWhere.Count > 0 Then
                 lstrSQL &= " WHERE " & Join(llstWhere.ToArray(), " AND ")
             End If
-            lstrSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
+            lstrSQL &= " ORDER BY " & CheckOrderByClause6(strOrderBy)
             'Initialize the command object
             Using loadCommand As New SqlCommand(lstrSQL, scConnection)
                 loadCommand.CommandTimeout = 30
@@ -712,7 +712,7 @@ Partial Friend NotInheritable Class clsDbqPayment
 #End Region
 
     ''' <summary>Accepts an ORDER BY list made only of column names with optional ASC/DESC.</summary>
-    Private Shared Function CheckOrderByClause(ByVal strOrderBy As String) As String
+    Private Shared Function CheckOrderByClause6(ByVal strOrderBy As String) As String
         ' A column is either a bracketed name, which may hold any character except a closing
         ' bracket, or a run of letters, digits and underscores. Dotted parts such as
         ' qPayment.PaymentID are allowed, and each column may end in ASC or DESC in any case.

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 	''' </summary>
 	''' <remarks>The primary key fields are used to locate the row to update and will not be updated by this method.</remarks>
 	''' <exception cref="ApplicationException">If there is any error while updating the row.</exception>
-	Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal lngQuoteID As Long, ByVal strQuoteNo As String, ByVal strQuoteDescription As String, ByVal dtQuoteDateTime As Date, ByVal blnQuoteColourLetterHead As Boolean, ByVal blnQuotePrintTermsConditions As Boolean, ByVal blnQuoteIsVerbal As Boolean, ByVal decQuoteGST As Nullable(Of Decimal), ByVal decQuoteFreight As Nullable(Of Decimal), ByVal strQuoteProfIndemnity As String, ByVal strQuoteCurrencyVariation As String, ByVal strQuoteLostTo As String, ByVal lngqQuoteCustomerCompanyCompanyID As Long, ByVal lngqCustomerContactContactID As Long, ByVal lngqEmployeeContactContactID As Long, ByVal blnQuoteIsActive As Boolean, ByVal lngStageID As Long, ByVal lngReferralID As Long, ByVal lngPaymentID As Long, ByVal lngTradingNameID As Long, ByVal dtQuoteEstConversionDate As Nullable(Of Date), ByVal shtQuoteEstSuccessRate As Short, ByVal dtQuoteActConversionDate As Nullable(Of Date), ByVal strQuoteHeader As String, ByVal lngParentID As Nullable(Of Long), ByVal intRevisionNo As Nullable(Of Integer), ByVal blnRevisionIsActive As Boolean)
+	Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal lngQuoteID As Long, ByVal strQuoteNo As String, ByVal strQuoteDescription As String, ByVal dtQuoteDateTime As Date, ByVal blnQuoteColourLetterHead As Boolean, ByVal blnQuotePrintTermsConditions As Boolean, ByVal blnQuoteIsVerbal As Boolean, ByVal decQuoteGST As Nullable(Of Decimal), ByVal decQuoteFreight As Nullable(Of Decimal), ByVal strQuoteProfIndemnity As String, ByVal strQuoteCurrencyVariation As String, ByVal strQuoteLostTo As String, ByVal lngqQuoteCustomerCompanyCompanyID As Long, ByVal lngqCustomerContactContactID As Long, ByVal lngqEmployeeContactContactID As Long, ByVal blnQuoteIsActive As Boolean, ByVal lngStageID As Long, ByVal lngReferralID As Long, ByVal lngPaymentID As Long, ByVal lngTradingNameID As Long, ByVal dtQuoteEstConversionDate As Nullable(Of Date), ByVal shtQuoteEstSuccessRate As Short, ByVal dtQuoteActConversionDate As Nullable(Of Date), ByVal strQuoteHeader As String, ByVal lngParentID As Nullable(Of Long), ByVal intRevisionNo As Nullable(Of Integer), ByVal blnRevisionIsActive As Boolean)
 
 		Try
 
@@ -140,7 +140,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 	''' </summary>
 	''' <remarks>The primary key fields are used to locate the row to update and will not be updated by this method.</remarks>
 	''' <exception cref="ApplicationException">If there is any error while updating the row.</exception>
-	Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal drRow As clsDbqQuote.clsDrqQuote)
+	Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal drRow As clsDbqQuote.clsDrqQuote)
 
 		Try
 
@@ -205,7 +205,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 	''' <remarks>The primary key fields are used to locate the row to update and will not be updated by this method. The names of the parameters 
 	''' must match the database field names exactly including case.</remarks>
 	''' <exception cref="ApplicationException">If there is any error while updating the row.</exception>
-	Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal lngQuoteID As Long, ByVal ParamArray aspParams() As SqlParameter)
+	Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal lngQuoteID As Long, ByVal ParamArray aspParams() As SqlParameter)
 
 		Dim strUpdate As String
 
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 	''' </summary>
 	''' <remarks>The primary key fields are used to locate the row to update and will not be updated by this method.</remarks>
 	''' <exception cref="ApplicationException">If there is any error while updating the row.</exception>
-	Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngQuoteID As Long, ByVal strQuoteNo As String, ByVal strQuoteDescription As String, ByVal dtQuoteDateTime As Date, ByVal blnQuoteColourLetterHead As Boolean, ByVal blnQuotePrintTermsConditions As Boolean, ByVal blnQuoteIsVerbal As Boolean, ByVal decQuoteGST As Nullable(Of Decimal), ByVal decQuoteFreight As Nullable(Of Decimal), ByVal strQuoteProfIndemnity As String, ByVal strQuoteCurrencyVariation As String, ByVal strQuoteLostTo As String, ByVal lngqQuoteCustomerCompanyCompanyID As Long, ByVal lngqCustomerContactContactID As Long, ByVal lngqEmployeeContactContactID As Long, ByVal blnQuoteIsActive As Boolean, ByVal lngStageID As Long, ByVal lngReferralID As Long, ByVal lngPaymentID As Long, ByVal lngTradingNameID As Long, ByVal dtQuoteEstConversionDate As Nullable(Of Date), ByVal shtQuoteEstSuccessRate As Short, ByVal dtQuoteActConversionDate As Nullable(Of Date), ByVal strQuoteHeader As String, ByVal lngParentID As Nullable(Of Long), ByVal intRevisionNo As Nullable(Of Integer), ByVal blnRevisionIsActive As Boolean)
+	Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngQuoteID As Long, ByVal strQuoteNo As String, ByVal strQuoteDescription As String, ByVal dtQuoteDateTime As Date, ByVal blnQuoteColourLetterHead As Boolean, ByVal blnQuotePrintTermsConditions As Boolean, ByVal blnQuoteIsVerbal As Boolean, ByVal decQuoteGST As Nullable(Of Decimal), ByVal decQuoteFreight As Nullable(Of Decimal), ByVal strQuoteProfIndemnity As String, ByVal strQuoteCurrencyVariation As String, ByVal strQuoteLostTo As String, ByVal lngqQuoteCustomerCompanyCompanyID As Long, ByVal lngqCustomerContactContactID As Long, ByVal lngqEmployeeContactContactID As Long, ByVal blnQuoteIsActive As Boolean, ByVal lngStageID As Long, ByVal lngReferralID As Long, ByVal lngPaymentID As Long, ByVal lngTradingNameID As Long, ByVal dtQuoteEstConversionDate As Nullable(Of Date), ByVal shtQuoteEstSuccessRate As Short, ByVal dtQuoteActConversionDate As Nullable(Of Date), ByVal strQuoteHeader As String, ByVal lngParentID As Nullable(Of Long), ByVal intRevisionNo As Nullable(Of Integer), ByVal blnRevisionIsActive As Boolean)
 
 		Try
 

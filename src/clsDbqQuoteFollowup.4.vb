@@ -248,7 +248,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' Retrieves a default instance of <see cref="clsDbqQuoteFollowup.clsDrqQuoteFollowup">clsDrqQuoteFollowup</see> with data from table 'qQuoteFollowup'.
     ''' </summary>
     ''' <param name="scConnection"><see cref="Data.SqlClient.SqlConnection">SqlConnection</see> to use. The connection must be pre-openned.</param>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As Data.SqlClient.SqlConnection) As clsDbqQuoteFollowup.clsDrqQuoteFollowup
+    Friend Shared Function GetDataRow(ByVal scConnection As Data.SqlClient.SqlConnection) As clsDbqQuoteFollowup.clsDrqQuoteFollowup
 
         ' The result stays Nothing unless the query returns at least one row.
         Dim drQuoteFollowup As clsDbqQuoteFollowup.clsDrqQuoteFollowup = Nothing
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' </summary>
     ''' <param name="scConnection"><see cref="Data.SqlClient.SqlConnection">SqlConnection</see> to use. The connection must be pre-openned.</param>
     ''' <param name="aspParams">Array of <see cref="Data.SqlClient.SqlParameter"/> to use for lookup SQL in 'qQuoteFollowup'. NULL values are ignored.</param>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDrqQuoteFollowup
+    Friend Shared Function GetDataRow(ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDrqQuoteFollowup
 
         Dim drQuoteFollowup As clsDbqQuoteFollowup.clsDrqQuoteFollowup = Nothing
 
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' </summary>
     ''' <param name="scConnection"><see cref="Data.SqlClient.SqlConnection">SqlConnection</see> to use. The connection must be pre-openned.</param>
     ''' <param name="aspParams">Array of <see cref="Data.SqlClient.SqlParameter"/> to use for lookup SQL in 'qQuoteFollowup'. NULL values are ignored. String values use a LIKE comparison.</param>
-    Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDrqQuoteFollowup
+    Friend Shared Function GetDataRowLike(ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDrqQuoteFollowup
 
         Dim drQuoteFollowup As clsDbqQuoteFollowup.clsDrqQuoteFollowup = Nothing
 
@@ -409,7 +409,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' </summary>
     ''' <param name="scConnection"><see cref="Data.SqlClient.SqlConnection">SqlConnection</see> to use. The connection must be pre-openned.</param>
     ''' <param name="lngQuoteFollowupID">Value for column [QuoteFollowupID]</param>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As Data.SqlClient.SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDbqQuoteFollowup.clsDrqQuoteFollowup
+    Friend Shared Function GetDataRow(ByVal scConnection As Data.SqlClient.SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDbqQuoteFollowup.clsDrqQuoteFollowup
 
         Dim drQuoteFollowup As clsDbqQuoteFollowup.clsDrqQuoteFollowup = Nothing
 
@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' Retrieves all the records in the table associated with the <see cref="clsDbqQuoteFollowup">clsDbqQuoteFollowup table</see>.
     ''' </summary>
     ''' <param name="scConnection"><see cref="Data.SqlClient.SqlConnection">SqlConnection</see> to use. The connection must be pre-openned.</param>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As Data.SqlClient.SqlConnection) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
+    Friend Shared Function GetDataTable(ByVal scConnection As Data.SqlClient.SqlConnection) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
 
         Try
             Dim strSQL As String = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]"
@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' </summary>
     ''' <param name="strOrderBy">SQL Order By clause.</param>
     ''' <param name="scConnection"><see cref="Data.SqlClient.SqlConnection">SqlConnection</see> to use. The connection must be pre-openned.</param>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As Data.SqlClient.SqlConnection) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As Data.SqlClient.SqlConnection) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
 
         Try
             ' The sort string is validated and rebuilt before the command is created, so a
@@ -516,7 +516,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' </summary>
     ''' <param name="scConnection"><see cref="Data.SqlClient.SqlConnection">SqlConnection</see> to use. The connection must be pre-openned.</param>
     ''' <param name="aspParams">Array of <see cref="Data.SqlClient.SqlParameter"/> to use for lookup SQL in 'qQuoteFollowup'. NULL values are ignored.</param>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
+    Friend Shared Function GetDataTable(ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
 
         Try
             Dim strSQL As String
@@ -568,7 +568,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <param name="strOrderBy">SQL Order By clause.</param>
     ''' <param name="scConnection"><see cref="Data.SqlClient.SqlConnection">SqlConnection</see> to use. The connection must be pre-openned.</param>
     ''' <param name="aspParams">Array of <see cref="Data.SqlClient.SqlParameter"/> to use for lookup SQL in 'qQuoteFollowup'. NULL values are ignored.</param>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
 
         Try
             Dim strSQL As String
@@ -620,7 +620,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' </summary>
     ''' <param name="scConnection"><see cref="Data.SqlClient.SqlConnection">SqlConnection</see> to use. The connection must be pre-openned.</param>
     ''' <param name="aspParams">Array of <see cref="Data.SqlClient.SqlParameter"/> to use for lookup SQL in 'qQuoteFollowup'. NULL values are ignored. String values use a LIKE comparison.</param>
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
+    Friend Shared Function GetDataTableLike(ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
 
         Try
             Dim strSQL As String
@@ -674,7 +674,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <param name="strOrderBy">SQL Order By clause.</param>
     ''' <param name="scConnection"><see cref="Data.SqlClient.SqlConnection">SqlConnection</see> to use. The connection must be pre-openned.</param>
     ''' <param name="aspParams">Array of <see cref="Data.SqlClient.SqlParameter"/> to use for lookup SQL in 'qQuoteFollowup'. NULL values are ignored. String values use a LIKE comparison.</param>
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As Data.SqlClient.SqlConnection, ByVal ParamArray aspParams() As Data.SqlClient.SqlParameter) As clsDbqQuoteFollowup.clsDtqQuoteFollowup
 
         Try
             Dim strSQL As String

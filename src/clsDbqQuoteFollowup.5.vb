@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:00 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDtqQuoteFollowup
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDtqQuoteFollowup
         ' Never Nothing on return: any failure throws, and an ID with no matching row gives an
         ' empty table rather than Nothing.
         Dim dtqReturn As clsDtqQuoteFollowup
@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:00 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDtqQuoteFollowup
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDtqQuoteFollowup
         Dim dtqReturn As clsDtqQuoteFollowup
 
         Try
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:00 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsqQuoteFollowup
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsqQuoteFollowup
         ' No WHERE clause: every row of the table is loaded, so the result grows with the table.
         Dim dsqReturn As clsDsqQuoteFollowup
 
@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:01 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsqQuoteFollowup
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsqQuoteFollowup
         Dim dsqReturn As clsDsqQuoteFollowup
 
         Try
@@ -180,7 +180,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:00 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
         ' Each parameter name, without its "@", is used as the column name, so names must match
         ' columns of qQuoteFollowup exactly. Criteria are joined with AND; a DBNull value matches
         ' no row, since "= NULL" is never true in SQL.
@@ -240,7 +240,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:01 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
         Dim dsqReturn As clsDsqQuoteFollowup
 
         Try
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:01 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
+    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
         ' String values are matched with LIKE and all other values with "=". The caller supplies
         ' any wildcards; a string with no "%" or "_" has to match the whole column value.
         Dim dsqReturn As clsDsqQuoteFollowup
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:01 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
         Dim dsqReturn As clsDsqQuoteFollowup
 
         Try
@@ -399,7 +399,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:00 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDsqQuoteFollowup
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDsqQuoteFollowup
         Dim dsqReturn As clsDsqQuoteFollowup
 
         Try
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:01 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDsqQuoteFollowup
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDsqQuoteFollowup
         Dim dsqReturn As clsDsqQuoteFollowup
 
         Try
@@ -471,7 +471,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:00 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDsqQuoteFollowup
+    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long) As clsDsqQuoteFollowup
         ' Despite the name, no row limit is applied: every row with this QuoteFollowupID is loaded
         ' into the DataSet.
         Dim dsqReturn As clsDsqQuoteFollowup
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:00 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
+    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
         ' Same criteria rules as GetDataSet: parameter names become column names, criteria are
         ' joined with AND, and an empty ParamArray returns every row.
         Dim dsqReturn As clsDsqQuoteFollowup
@@ -557,7 +557,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:01 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
+    Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteFollowup
         Dim dsqReturn As clsDsqQuoteFollowup
 
         Try
@@ -611,7 +611,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:00 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDrqQuoteFollowup
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDrqQuoteFollowup
         ' Stays Nothing when the query returns no rows, so callers must check for Nothing.
         Dim drqReturn As clsDrqQuoteFollowup = Nothing
 
@@ -661,7 +661,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:00 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrqQuoteFollowup
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrqQuoteFollowup
         ' The first row matching all criteria, in server order; an empty ParamArray gives the
         ' first row of the whole table.
         Dim drqReturn As clsDrqQuoteFollowup = Nothing
@@ -720,7 +720,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     ''' <remarks>
     ''' Created by clsDatabaseClassDP.vbgen v1.8.2, 11/7/2022 9:57:01 AM
     ''' </remarks>
-    Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrqQuoteFollowup
+    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrqQuoteFollowup
         ' Like GetDataRow, but string values are matched with LIKE, so a pattern matching several
         ' rows still yields just one of them.
         Dim drqReturn As clsDrqQuoteFollowup = Nothing

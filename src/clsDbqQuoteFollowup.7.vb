@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 		Try
 			' The sort order is validated while the SQL text is built, so an invalid order throws
 			' before any connection is opened.
-			strSqlSelect = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]" & " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSqlSelect = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]" & " ORDER BY " & CheckOrderBy7(strOrderBy)
 			Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()
 				Using scCommand As New SqlClient.SqlCommand(strSqlSelect, scConnection)
@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
 			' ORDER BY must come after the WHERE clause, so it is appended only once the
 			' conditions are in place.
-			strSqlSelect &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSqlSelect &= " ORDER BY " & CheckOrderBy7(strOrderBy)
 			Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()
 				Using scCommand As New SqlClient.SqlCommand(strSqlSelect, scConnection)
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
 			If slstWhere.Count > 0 Then strSqlSelect &= " WHERE " & Join(slstWhere.ToArray, " AND ")
 
-			strSqlSelect &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSqlSelect &= " ORDER BY " & CheckOrderBy7(strOrderBy)
 			Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()
 				Using scCommand As New SqlClient.SqlCommand(strSqlSelect, scConnection)
@@ -430,7 +430,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
 		Try
 			strSqlSelect = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup] " & _
-			   "WHERE [QuoteFollowupID] = @QuoteFollowupID ORDER BY " & CheckOrderBy(strOrderBy)
+			   "WHERE [QuoteFollowupID] = @QuoteFollowupID ORDER BY " & CheckOrderBy7(strOrderBy)
 			Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()
 				Using scCommand As New SqlClient.SqlCommand(strSqlSelect, scConnection)
@@ -484,7 +484,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 		Dim strSqlSelect As String
 
 		Try
-			strSqlSelect = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]" & " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSqlSelect = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]" & " ORDER BY " & CheckOrderBy7(strOrderBy)
 			Using scCommand As New SqlClient.SqlCommand(strSqlSelect, scConnection)
 				scCommand.CommandTimeout = 30
 				Using sdaSqlDataAdapter As New SqlClient.SqlDataAdapter(scCommand)
@@ -550,7 +550,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
 			If slstWhere.Count > 0 Then strSqlSelect &= " WHERE " & Join(slstWhere.ToArray, " AND ")
 
-			strSqlSelect &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSqlSelect &= " ORDER BY " & CheckOrderBy7(strOrderBy)
 			Using scCommand As New SqlClient.SqlCommand(strSqlSelect, scConnection)
 				scCommand.CommandTimeout = 30
 				scCommand.Parameters.AddRange(aspParams)
@@ -570,7 +570,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 	''' <summary>
 	''' Accepts only a sort list of this table's columns, each optionally followed by ASC or DESC
 	''' </summary>
-	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
+	Private Shared Function CheckOrderBy7(ByVal strOrderBy As String) As String
 		' Sort terms are checked against this fixed list of the six selected columns. Only text
 		' that passes the check is ever put into an ORDER BY, because a sort order cannot be sent
 		' as a parameter.

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal lngQuoteItemID As Long) As clsDtqQuoteItem
+    Friend Shared Function GetDataTable(ByVal lngQuoteItemID As Long) As clsDtqQuoteItem
         Dim dtData As clsDtqQuoteItem
         Try
             Dim strSQL As String = _
@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal lngQuoteItemID As Long) As clsDtqQuoteItem
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal lngQuoteItemID As Long) As clsDtqQuoteItem
         Dim dtData As clsDtqQuoteItem
         Try
             ' The sort clause is validated while this string is built, before the connection
@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSet() As clsDsqQuoteItem
+    Friend Shared Function GetDataSet() As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             Dim strSQL As String = _
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsqQuoteItem
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             ' An empty or unlisted sort clause throws here, before any connection is made.
@@ -173,7 +173,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
+    Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             Dim strSQL As String = _
@@ -234,7 +234,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             Dim strSQL As String = _
@@ -284,7 +284,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' with this data access layer linked, forcing them to be recompiled and redeployed. This is a highly undesirable situation.
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
+    Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             Dim strSQL As String = _
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' with this data access layer linked, forcing them to be recompiled and redeployed. This is a highly undesirable situation.
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             Dim strSQL As String = _
@@ -396,7 +396,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSet(ByVal lngQuoteItemID As Long) As clsDsqQuoteItem
+    Friend Shared Function GetDataSet(ByVal lngQuoteItemID As Long) As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             Dim strSQL As String = _
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal lngQuoteItemID As Long) As clsDsqQuoteItem
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal lngQuoteItemID As Long) As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             ' An empty or unlisted sort clause throws here, before any connection is made.
@@ -474,7 +474,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetRecord(ByVal lngQuoteItemID As Long) As clsDsqQuoteItem
+    Friend Shared Function GetRecord(ByVal lngQuoteItemID As Long) As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             Dim strSQL As String = _
@@ -511,7 +511,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
+    Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             Dim strSQL As String = _
@@ -559,7 +559,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' with this data access layer linked, forcing them to be recompiled and redeployed. This is a highly undesirable situation.
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' </remarks>
-    Friend Overloads Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
+    Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteItem
         Dim dsData As clsDsqQuoteItem
         Try
             Dim strSQL As String = _
@@ -616,7 +616,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrqQuoteItem
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrqQuoteItem
         ' The connection is not opened or closed here. SqlDataAdapter.Fill opens a closed
         ' connection for the query and closes it afterwards, and it leaves an open one open. The
         ' caller's connection state is therefore unchanged, and the caller keeps ownership and
@@ -658,7 +658,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ''' Thus its important to only add to the data access layer and never change it. There are some rare exceptions to this rule.
     ''' As per the rule above this function must never change, it must only be added to.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrqQuoteItem
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrqQuoteItem
         ' The caller's connection state is left as it was, and the caller still owns and disposes
         ' the connection.
         Dim drRow As clsDrqQuoteItem = Nothing

@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
       ' Column names cannot be sent as SQL parameters, so the sort text is spliced into the query
       ' and has to be checked before it is appended.
-      CheckOrderBy(strOrderBy)
+      CheckOrderBy6(strOrderBy)
       ' ORDER BY has to follow the WHERE clause built above, so this append stays last.
       strSelect &= " ORDER BY " & strOrderBy
 
@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
       strSelect &= " WHERE [QuoteItemID] = @QuoteItemID"
 
-      CheckOrderBy(strOrderBy)
+      CheckOrderBy6(strOrderBy)
       strSelect &= " ORDER BY " & strOrderBy
 
       Using scmSelect As New SqlCommand(strSelect, scConnection)
@@ -430,7 +430,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
       strSelect = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-      CheckOrderBy(strOrderBy)
+      CheckOrderBy6(strOrderBy)
       strSelect &= " ORDER BY " & strOrderBy
 
       Using scmSelect As New SqlCommand(strSelect, scConnection, stTransaction)
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
       If lstParam.Count > 0 Then strSelect &= " WHERE " & Join(lstParam.ToArray, " AND ")
       ' The WHERE clause is already in place, so ORDER BY follows it as SQL requires.
-      CheckOrderBy(strOrderBy)
+      CheckOrderBy6(strOrderBy)
       strSelect &= " ORDER BY " & strOrderBy
 
       Using scmSelect As New SqlCommand(strSelect, scConnection, stTransaction)
@@ -568,7 +568,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
   End Function 'GetDataTableLike
 
   'allows only column names, brackets, commas, dots and ASC/DESC in a sort clause
-  Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
+  Private Shared Sub CheckOrderBy6(ByVal strOrderBy As String)
     ' Only word characters, brackets, whitespace, commas and dots pass, so a sort like
     ' "[QuoteSectionID], QuoteItemDescription DESC" is accepted, while quotes, semicolons, dashes
     ' and parentheses are rejected. Nothing and an empty string also pass, but the bare ORDER BY

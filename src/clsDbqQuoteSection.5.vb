@@ -757,7 +757,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' Returns the first row of an unfiltered, unsorted SELECT. Without ORDER BY, SQL Server does
     ''' not guarantee which row comes first. The result is Nothing when the table is empty.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                                 ByVal stTransaction As SqlTransaction) _
                                                 As clsDrqQuoteSection
         Dim strSQL As String

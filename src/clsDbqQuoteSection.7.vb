@@ -11,7 +11,7 @@ Imports System.Data.SqlClient
 ''' <summary>
 '''     Contains data access functions for the queries associated with table "qQuoteSection".
 ''' </summary>
-Partial Friend Module clsDbqQuoteSection
+Partial Friend NotInheritable Class clsDbqQuoteSection
 
 #Region "Public Functions"
 
@@ -27,7 +27,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <exception cref="System.ApplicationException">
     '''     Thrown if a parameter name lacks the leading "@" or the query fails.
     ''' </exception>
-    Friend Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteSection
+    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteSection
 #If Not Debug Then
         ' Debug builds compile without this Try, so callers there see raw SqlException and other
         ' exceptions instead of ApplicationException.
@@ -115,7 +115,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <exception cref="System.ApplicationException">
     '''     Thrown if a parameter name lacks the leading "@" or the query fails.
     ''' </exception>
-    Friend Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteSection
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqQuoteSection
 #If Not Debug Then
         Try
 #End If
@@ -178,7 +178,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' </summary>
     ''' <param name="scConnection">A SqlConnection that you manage.</param>
     ''' <param name="stTransaction">A SqlTransaction within the above connection, or Nothing.</param>
-    Friend Function GetDataSet(
+    Friend Shared Function GetDataSet(
         ByVal scConnection As SqlConnection,
         ByVal stTransaction As SqlTransaction,
         ByVal lngQuoteSectionID As Int64
@@ -221,7 +221,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' </summary>
     ''' <param name="scConnection">A SqlConnection that you manage.</param>
     ''' <param name="stTransaction">A SqlTransaction within the above connection, or Nothing.</param>
-    Friend Function GetRecord(
+    Friend Shared Function GetRecord(
         ByVal scConnection As SqlConnection,
         ByVal stTransaction As SqlTransaction,
         ByVal lngQuoteSectionID As Int64
@@ -261,7 +261,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <param name="scConnection">A SqlConnection that you manage.</param>
     ''' <param name="stTransaction">A SqlTransaction within the above connection, or Nothing.</param>
     ''' <param name="aspParams">A list of SqlParameters to be applied within the function.</param>
-    Friend Function GetRecord(
+    Friend Shared Function GetRecord(
         ByVal scConnection As SqlConnection,
         ByVal stTransaction As SqlTransaction,
         ByVal ParamArray aspParams() As SqlParameter
@@ -325,7 +325,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <exception cref="System.ApplicationException">
     '''     Thrown if a parameter name lacks the leading "@" or the query fails.
     ''' </exception>
-    Friend Function GetRecordLike(
+    Friend Shared Function GetRecordLike(
         ByVal scConnection As SqlConnection,
         ByVal stTransaction As SqlTransaction,
         ByVal ParamArray aspParams() As SqlParameter
@@ -387,7 +387,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <param name="dsDataSet">
     '''     To be filled with data from the query.
     ''' </param>
-    Friend Sub Fill(ByVal dsDataSet As DataSet)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet)
 #If Not Debug Then
         Try
 #End If
@@ -435,7 +435,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <param name="strOrderBy">
     '''     An order by clause, without the words ORDER BY.
     ''' </param>
-    Friend Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String)
 #If Not Debug Then
         Try
 #End If
@@ -477,7 +477,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <param name="aspParams">
     '''     A list of named SqlParameters to be applied within the function.
     ''' </param>
-    Friend Sub Fill(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlParameter)
 #If Not Debug Then
         Try
 #End If
@@ -543,7 +543,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <param name="aspParams">
     '''     A list of named SqlParameters to be applied within the function.
     ''' </param>
-    Friend Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter)
 #If Not Debug Then
         Try
 #End If
@@ -612,7 +612,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <exception cref="System.ApplicationException">
     '''     Thrown if a parameter name lacks the leading "@" or the query fails.
     ''' </exception>
-    Friend Sub FillLike(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlParameter)
 #If Not Debug Then
         Try
 #End If
@@ -689,7 +689,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <exception cref="System.ApplicationException">
     '''     Thrown if a parameter name lacks the leading "@" or the query fails.
     ''' </exception>
-    Friend Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter)
 #If Not Debug Then
         Try
 #End If
@@ -755,7 +755,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <param name="dsDataSet">
     '''     To be filled with data from the query.
     ''' </param>
-    Friend Sub Fill(ByVal dsDataSet As DataSet, ByVal lngQuoteSectionID As Int64)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal lngQuoteSectionID As Int64)
 #If Not Debug Then
         Try
 #End If
@@ -798,7 +798,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <param name="dsDataSet">
     '''     To be filled with data from the query.
     ''' </param>
-    Friend Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal lngQuoteSectionID As Int64)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal lngQuoteSectionID As Int64)
 #If Not Debug Then
         Try
 #End If
@@ -844,7 +844,7 @@ Partial Friend Module clsDbqQuoteSection
     ''' <param name="scConnection">
     '''     A SqlConnection that you manage.
     ''' </param>
-    Friend Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection)
 #If Not Debug Then
         Try
 #End If
@@ -883,7 +883,7 @@ Partial Friend Module clsDbqQuoteSection
     '''     An order by clause, without the words ORDER BY.
     ''' </param>
     ''' <param name="scConnection">A SqlConnection that you manage.</param>
-    Friend Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
 #If Not Debug Then
         Try
 #End If
@@ -911,7 +911,7 @@ Partial Friend Module clsDbqQuoteSection
 
 #End Region
 
-End Module
+End Class
 
 #End Region
 

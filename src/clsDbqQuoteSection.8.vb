@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' belong to only one collection, so pass new instances on each call rather than ones already
     ''' given to another command.
     ''' </summary>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
     End Sub
 
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
 #Region " FillLike(dsDataSet, scConnection, aspParams) "
 
-    Friend Overloads Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' FillLike with strOrderBy appended after the WHERE clause. String parameters still use LIKE
     ''' and the others "=".
     ''' </summary>
-    Friend Overloads Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' <summary>
     ''' Loads the section with this id. An id that does not exist adds no rows and raises no error.
     ''' </summary>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal lngQuoteSectionID As Long)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal lngQuoteSectionID As Long)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -350,7 +350,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' Single-id load with an ORDER BY. strOrderBy must still be a valid, non-empty list, or the
     ''' command fails.
     ''' </summary>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngQuoteSectionID As Long)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngQuoteSectionID As Long)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -403,7 +403,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' connection that owns stTransaction. Rows inserted or deleted earlier in the same transaction
     ''' are reflected in the result.
     ''' </summary>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -445,7 +445,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' <summary>
     ''' Same rows as the transaction Fill, ordered by strOrderBy, which is appended verbatim.
     ''' </summary>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -490,7 +490,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' Same parameter rules as Fill(dsDataSet, scConnection, aspParams), run inside stTransaction.
     ''' No parameters loads every row.
     ''' </summary>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -553,7 +553,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' <summary>
     ''' Transaction Fill with a parameter filter and strOrderBy appended after the WHERE clause.
     ''' </summary>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -621,7 +621,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' FillLike inside stTransaction: string values match with LIKE and others with "=".
     ''' scConnection must own stTransaction.
     ''' </summary>
-    Friend Overloads Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -686,7 +686,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' <summary>
     ''' FillLike inside stTransaction, with strOrderBy appended verbatim after the WHERE clause.
     ''' </summary>
-    Friend Overloads Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -762,7 +762,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' Loads one section by id inside stTransaction. An id with no row adds nothing and raises no
     ''' error.
     ''' </summary>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngQuoteSectionID As Long)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngQuoteSectionID As Long)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -812,7 +812,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' any transaction the caller holds. An id that does not exist affects no rows and raises no
     ''' error.
     ''' </summary>
-    Friend Overloads Shared Sub Delete(ByVal lngQuoteSectionID As Long)
+    Friend Shared Sub Delete(ByVal lngQuoteSectionID As Long)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -861,7 +861,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
 #Region " Delete(ParamArray aspParams) "
 
-    Friend Overloads Shared Sub Delete(ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub Delete(ParamArray aspParams() As SqlParameter)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -937,7 +937,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' open afterwards. If the connection has a pending transaction, use the overload taking
     ''' stTransaction instead.
     ''' </summary>
-    Friend Overloads Shared Sub Delete(ByVal scConnection As SqlConnection, ByVal lngQuoteSectionID As Long)
+    Friend Shared Sub Delete(ByVal scConnection As SqlConnection, ByVal lngQuoteSectionID As Long)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -979,7 +979,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' transaction is attached, so SqlClient rejects this command while the connection has a
     ''' pending local transaction.
     ''' </summary>
-    Friend Overloads Shared Sub Delete(ByVal scConnection As SqlConnection, ParamArray aspParams() As SqlParameter)
+    Friend Shared Sub Delete(ByVal scConnection As SqlConnection, ParamArray aspParams() As SqlParameter)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************
@@ -1041,7 +1041,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     ''' Runs inside stTransaction, so the delete is undone if the caller rolls back. stTransaction
     ''' must belong to scConnection.
     ''' </summary>
-    Friend Overloads Shared Sub Delete(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngQuoteSectionID As Long)
+    Friend Shared Sub Delete(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngQuoteSectionID As Long)
         ' *****************************************************************************************
         ' Method declarations, constants, and variables...
         ' *****************************************************************************************

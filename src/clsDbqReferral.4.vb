@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' 0 selection parameter(s), returning an clsDtqReferral (inherits System.Data.DataTable).
     ''' Sorted by the specified strOrderBy.
     ''' </summary>
-    Friend Shared Shadows Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtqReferral
         ' Every failure inside this block is rethrown as an ApplicationException with the original
         ' as InnerException. This includes the name check and the ORDER BY check, which are
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' Performs a LIKE query on the Referral table with
     ''' 0 selection parameter(s), returning an clsDtqReferral (inherits System.Data.DataTable).
     ''' </summary>
-    Friend Shared Shadows Function GetDataTableLike( _
+    Friend Shared Function GetDataTableLike( _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtqReferral
         Try
             Dim strCommand As String
@@ -148,7 +148,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' 0 selection parameter(s), returning an clsDtqReferral (inherits System.Data.DataTable).
     ''' Sorted by the specified strOrderBy.
     ''' </summary>
-    Friend Shared Shadows Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtqReferral
         Try
             Dim strCommand As String
@@ -210,7 +210,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' Performs a SELECT query on the Referral table with
     ''' 1 selection parameter(s), returning an clsDtqReferral (inherits System.Data.DataTable).
     ''' </summary>
-    Friend Shared Shadows Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
         ByVal scConnection As SqlConnection, ByVal lngReferralID As System.Int64) As clsDtqReferral
         Try
             Dim strCommand As String
@@ -249,7 +249,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' 1 selection parameter(s), returning an clsDtqReferral (inherits System.Data.DataTable).
     ''' Sorted by the specified strOrderBy.
     ''' </summary>
-    Friend Shared Shadows Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal lngReferralID As System.Int64) As clsDtqReferral
         Try
             Dim strCommand As String
@@ -291,7 +291,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' Performs a SELECT query on the Referral table with
     ''' 0 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' </summary>
-    Friend Shared Shadows Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlConnection) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' 0 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' Sorted by the specified strOrderBy.
     ''' </summary>
-    Friend Shared Shadows Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -369,7 +369,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' Performs a SELECT query on the Referral table with
     ''' 0 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' </summary>
-    Friend Shared Shadows Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -420,7 +420,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' 0 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' Sorted by the specified strOrderBy.
     ''' </summary>
-    Friend Shared Shadows Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -474,7 +474,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' Performs a LIKE query on the Referral table with
     ''' 0 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' </summary>
-    Friend Shared Shadows Function GetDataSetLike( _
+    Friend Shared Function GetDataSetLike( _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -528,7 +528,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' 0 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' Sorted by the specified strOrderBy.
     ''' </summary>
-    Friend Shared Shadows Function GetDataSetLikeSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -587,7 +587,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' Performs a SELECT query on the Referral table with
     ''' 1 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' </summary>
-    Friend Shared Shadows Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlConnection, ByVal lngReferralID As System.Int64) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -626,7 +626,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' 1 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' Sorted by the specified strOrderBy.
     ''' </summary>
-    Friend Shared Shadows Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal lngReferralID As System.Int64) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -665,7 +665,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' Performs a SELECT query on the Referral table with
     ''' 1 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' </summary>
-    Friend Shared Shadows Function GetRecord( _
+    Friend Shared Function GetRecord( _
         ByVal scConnection As SqlConnection, ByVal lngReferralID As System.Int64) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -703,7 +703,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' Performs a SELECT query on the Referral table with
     ''' 0 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' </summary>
-    Friend Shared Shadows Function GetRecord( _
+    Friend Shared Function GetRecord( _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -753,7 +753,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' Performs a LIKE query on the Referral table with
     ''' 0 selection parameter(s), returning an clsDsqReferral (inherits System.Data.DataSet).
     ''' </summary>
-    Friend Shared Shadows Function GetRecordLike( _
+    Friend Shared Function GetRecordLike( _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqReferral
         Try
             Dim strCommand As String
@@ -812,7 +812,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' in a clsDrqReferral (inherits System.Data.DataRow),
     ''' based on a sample SQL SELECT query.
     ''' </summary>
-    Friend Shared Shadows Function GetDataRow( _
+    Friend Shared Function GetDataRow( _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction) As clsDrqReferral
         Try

@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 			If arlParams.Count > 0 Then
 				strSql &= " WHERE " & Join(arlParams.ToArray, " AND ")
 			End If
-			strSql &= " ORDER BY " & ValidateReferralOrderBy(strOrderBy)
+			strSql &= " ORDER BY " & ValidateReferralOrderBy7(strOrderBy)
 
 			' If scConnection has a pending local transaction, SqlClient refuses a command that
 			' carries none. Inside a transaction, use the overloads that take stTransaction.
@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 
 			strSql = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral]" _
 				& " WHERE [ReferralID] = @ReferralID" _
-				& " ORDER BY " & ValidateReferralOrderBy(strOrderBy)
+				& " ORDER BY " & ValidateReferralOrderBy7(strOrderBy)
 
 			Using sqlcmdCommand As New SqlCommand(strSql, scConnection)
 				sqlcmdCommand.CommandTimeout = 30
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 			Dim strSql As String
 
 			strSql = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral]" _
-				& " ORDER BY " & ValidateReferralOrderBy(strOrderBy)
+				& " ORDER BY " & ValidateReferralOrderBy7(strOrderBy)
 
 			Using sqlcmdCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				sqlcmdCommand.CommandTimeout = 30
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 			If arlParams.Count > 0 Then
 				strSql &= " WHERE " & Join(arlParams.ToArray, " AND ")
 			End If
-			strSql &= " ORDER BY " & ValidateReferralOrderBy(strOrderBy)
+			strSql &= " ORDER BY " & ValidateReferralOrderBy7(strOrderBy)
 
 			Using sqlcmdCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				sqlcmdCommand.CommandTimeout = 30
@@ -415,7 +415,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 			If arlParams.Count > 0 Then
 				strSql &= " WHERE " & Join(arlParams.ToArray, " AND ")
 			End If
-			strSql &= " ORDER BY " & ValidateReferralOrderBy(strOrderBy)
+			strSql &= " ORDER BY " & ValidateReferralOrderBy7(strOrderBy)
 
 			Using sqlcmdCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				sqlcmdCommand.CommandTimeout = 30
@@ -781,7 +781,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 	''' <summary>
 	''' Checks that a sort clause names only the columns of the table, each optionally followed by ASC or DESC
 	''' </summary>
-	Private Shared Function ValidateReferralOrderBy(ByVal strOrderBy As String) As String
+	Private Shared Function ValidateReferralOrderBy7(ByVal strOrderBy As String) As String
 
 		' Only these three column names pass, bare or in square brackets, each with an optional
 		' ASC or DESC. Anything else throws before a command is built. The caller's text is

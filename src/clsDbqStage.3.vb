@@ -618,7 +618,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' </summary>
     ''' <param name="scConnection">SQL Connection object.</param>
     ''' <returns>clsDrqStage object containing data retrieved from table qStage.</returns>
-    Friend Shared Shadows Function GetDataRow(ByVal scConnection As SqlConnection) _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) _
         As clsDrqStage
 
         ' Stays Nothing when the query returns no rows, and that is what the caller receives.
@@ -680,7 +680,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' <param name="scConnection">SQL Connection object.</param>
     ''' <param name="aspParams">Variable list of SqlParameter objects used for filtering of the dataset.</param>
     ''' <returns>clsDrqStage object containing data retrieved from table qStage.</returns>
-    Friend Shared Shadows Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
         As clsDrqStage
 
         ' Returns Nothing when no row matches the filters.
@@ -750,7 +750,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' <param name="scConnection">SQL Connection object.</param>
     ''' <param name="aspParams">Variable list of SqlParameter objects used for filtering of the dataset.</param>
     ''' <returns>clsDrqStage object containing data retrieved from table qStage.</returns>
-    Friend Shared Shadows Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
+    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
         As clsDrqStage
 
         ' Returns Nothing when no row matches. When a LIKE pattern matches several rows, only the
@@ -823,7 +823,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' <param name="scConnection">SQL Connection object.</param>
     ''' <param name="lngStageID">Value of [StageID] to filter on.</param>
     ''' <returns>clsDrqStage object containing data retrieved from table qStage.</returns>
-    Friend Shared Shadows Function GetDataRow(ByVal scConnection As SqlConnection, ByVal lngStageID As Long) _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal lngStageID As Long) _
         As clsDrqStage
 
         ' Looks up a row by [StageID] on the caller's connection and returns Nothing if the id
@@ -882,7 +882,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' </summary>
     ''' <param name="scConnection">SQL Connection object.</param>
     ''' <returns>clsDtqStage object containing data retrieved from table qStage.</returns>
-    Friend Shared Shadows Function GetDataTable(ByVal scConnection As SqlConnection) _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) _
         As clsDtqStage
 
         ' Returns every row of qStage in server order; the table is empty, not Nothing, when
@@ -932,7 +932,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' <param name="strOrderBy">Complete (other than the table prefix) ORDER BY clause; must specify [StageID], [StageDescription], [StageIsActive].</param>
     ''' <param name="scConnection">SQL Connection object.</param>
     ''' <returns>clsDtqStage object containing data retrieved from table qStage.</returns>
-    Friend Shared Shadows Function GetDataTableSort(ByVal strOrderBy As String,
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String,
         ByVal scConnection As SqlConnection) _
         As clsDtqStage
 
@@ -981,7 +981,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' <param name="scConnection">SQL Connection object.</param>
     ''' <param name="aspParams">Variable list of SqlParameter objects used for filtering of the dataset.</param>
     ''' <returns>clsDtqStage object containing data retrieved from table qStage.</returns>
-    Friend Shared Shadows Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
        As clsDtqStage
 
         ' Equality filters only; with no parameters every row is returned.
@@ -1045,7 +1045,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' <param name="scConnection">SQL Connection object.</param>
     ''' <param name="aspParams">Variable list of SqlParameter objects used for filtering of the dataset.</param>
     ''' <returns>clsDtqStage object containing data retrieved from table qStage.</returns>
-    Friend Shared Shadows Function GetDataTableSort(ByVal strOrderBy As String,
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String,
         ByVal scConnection As SqlConnection,
         ByVal ParamArray aspParams() As SqlParameter) _
        As clsDtqStage
@@ -1113,7 +1113,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' <param name="scConnection">SQL Connection object.</param>
     ''' <param name="aspParams">Variable list of SqlParameter objects used for filtering of the dataset.</param>
     ''' <returns>clsDtqStage object containing data retrieved from table qStage.</returns>
-    Friend Shared Shadows Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
        As clsDtqStage
 
         ' String values use LIKE and others use equality, with no sort.

@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' Fills the data set with rows from table [dbo].[qStage].
     ''' </summary>
     ''' <remarks>SELECT statement. Allows parameters to filter values by column.</remarks>
-    Friend Overloads Shared Sub Fill( _
+    Friend Shared Sub Fill( _
         ByVal dsDataSet As DataSet, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _
@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' Fills the data set with sorted rows from table [dbo].[qStage].
     ''' </summary>
     ''' <remarks>SELECT statement. Allows parameters to filter values by column.</remarks>
-    Friend Overloads Shared Sub FillSort( _
+    Friend Shared Sub FillSort( _
         ByVal dsDataSet As DataSet, _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' Fills the data set with rows from table [dbo].[qStage], matching string values with LIKE.
     ''' </summary>
     ''' <remarks>SELECT statement. Allows parameters to filter values by column.</remarks>
-    Friend Overloads Shared Sub FillLike( _
+    Friend Shared Sub FillLike( _
         ByVal dsDataSet As DataSet, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' Fills the data set with sorted rows from table [dbo].[qStage], matching string values with LIKE.
     ''' </summary>
     ''' <remarks>SELECT statement. Allows parameters to filter values by column.</remarks>
-    Friend Overloads Shared Sub FillLikeSort( _
+    Friend Shared Sub FillLikeSort( _
         ByVal dsDataSet As DataSet, _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
@@ -249,7 +249,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' Fills the data set with one row from table [dbo].[qStage].
     ''' </summary>
     ''' <remarks>Return a row for table [dbo].[qStage] given the row's primary key.</remarks>
-    Friend Overloads Shared Sub Fill( _
+    Friend Shared Sub Fill( _
         ByVal dsDataSet As DataSet, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
         Try
             ' The sort text is checked before any SQL is built or any connection is opened, so a
             ' bad sort fails without a database call. It still reaches the caller wrapped by the
@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
+    Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
         ' Unsorted, so row order is whatever SQL Server returns.
         Try
             Dim strWhere As System.Collections.Generic.List(Of String) = New System.Collections.Generic.List(Of String)
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
         Try
             ' String parameters filter with LIKE and others with '='. The sort is applied after
             ' the WHERE clause.
@@ -197,7 +197,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataSet(ByVal lngUserContactID As Long) As clsDsqUserContact
+    Friend Shared Function GetDataSet(ByVal lngUserContactID As Long) As clsDsqUserContact
         ' Filters on one UserContactID value and returns the result as a dataset.
         Try
             Dim strSQL As String = "SELECT [UserContactID], [ContactID], [UserID] FROM [qUserContact] WHERE [UserContactID] = @UserContactID"
@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal lngUserContactID As Long) As clsDsqUserContact
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal lngUserContactID As Long) As clsDsqUserContact
         Try
             strOrderBy = GetOrderByClause(strOrderBy)
             ' The validated sort is appended after the fixed single-key filter.
@@ -269,7 +269,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetRecord(ByVal lngUserContactID As Long) As clsDsqUserContact
+    Friend Shared Function GetRecord(ByVal lngUserContactID As Long) As clsDsqUserContact
         ' Runs the same query as GetDataSet(Long) and also returns a dataset, not a single row.
         Try
             Dim strSQL As String = "SELECT [UserContactID], [ContactID], [UserID] FROM [qUserContact] WHERE [UserContactID] = @UserContactID"
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' <param name="aspParams">All SqlParameter objects get placed into a WHERE clause</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
+    Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
         ' Same exact-match rules as GetDataSetSort but unsorted. Every matching row is returned,
         ' not only the first one.
         Try
@@ -357,7 +357,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' <param name="aspParams">All SqlParameter objects get placed into a WHERE clause</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
+    Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
         ' String values use LIKE and all other values use '='. Every matching row is returned.
         Try
             Dim strWhere As System.Collections.Generic.List(Of String) = New System.Collections.Generic.List(Of String)
@@ -411,7 +411,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDbqUserContact.clsDrqUserContact
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDbqUserContact.clsDrqUserContact
         ' The connection belongs to the caller and is neither opened nor closed here. Fill opens a
         ' closed connection and closes it again, and it leaves an open connection open.
         Try
@@ -446,7 +446,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbqUserContact.clsDrqUserContact
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbqUserContact.clsDrqUserContact
         ' Exact-match filter on the caller's connection. Only the first row found is returned, or
         ' Nothing.
         Try
@@ -496,7 +496,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbqUserContact.clsDrqUserContact
+    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbqUserContact.clsDrqUserContact
         ' LIKE for string values and '=' for others, on the caller's connection. Only the first
         ' row found is returned, or Nothing.
         Try
@@ -548,7 +548,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal lngUserContactID As Long) As clsDbqUserContact.clsDrqUserContact
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal lngUserContactID As Long) As clsDbqUserContact.clsDrqUserContact
         ' Looks up one UserContactID on the caller's connection and returns Nothing when there is
         ' no match.
         Try
@@ -582,7 +582,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDbqUserContact.clsDtqUserContact
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDbqUserContact.clsDtqUserContact
         ' Returns every row of the view, unfiltered and unsorted, using the caller's connection.
         Try
             Dim dttDataTable As clsDtqUserContact = Nothing
@@ -611,7 +611,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDbqUserContact.clsDtqUserContact
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDbqUserContact.clsDtqUserContact
         ' The sort expression comes first in the parameter list, ahead of the connection.
         Try
             strOrderBy = GetOrderByClause(strOrderBy)
@@ -640,7 +640,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbqUserContact.clsDtqUserContact
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbqUserContact.clsDtqUserContact
         ' Exact-match filter on the caller's connection. With no parameters, the whole view is
         ' returned.
         Try
@@ -684,7 +684,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbqUserContact.clsDtqUserContact
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbqUserContact.clsDtqUserContact
         ' Exact-match filter plus a validated sort, on the caller's connection. The connection's
         ' open or closed state is left as it was found.
         Try

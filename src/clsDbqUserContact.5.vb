@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="aspParams">Params to specify in form "... WHERE &lt;param&gt;=...".</param>
   ''' <returns>An instance of clsDrqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrqUserContact
+  Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrqUserContact
 
     'Holds the row to receive.
     Dim drqUserContact As clsDrqUserContact = Nothing
@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="stTransaction">The SqlTransaction to use.</param>
   ''' <returns>An instance of clsDrqUserContact, containing the selected row.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngUserContactID As Long) As clsDrqUserContact
+  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngUserContactID As Long) As clsDrqUserContact
 
     'Holds the row to receive.
     Dim drqUserContact As clsDrqUserContact = Nothing
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' </summary>
   ''' <returns>An instance of clsDtqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtqUserContact
+  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtqUserContact
 
     ' This overload has no filter and returns every row of the view in the order the server
     ' chooses.
@@ -208,7 +208,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' </summary>
   ''' <returns>An instance of clsDtqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtqUserContact
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtqUserContact
 
     ' ValidateqUserContactOrderBy runs inside this Try. A bad sort list therefore reaches the
     ' caller as ApplicationException with an inner ArgumentException, and this happens before the
@@ -252,7 +252,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="aspParams">Params to specify in form "... WHERE &lt;param&gt;=...".</param>
   ''' <returns>An instance of clsDtqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtqUserContact
+  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtqUserContact
 
     Try
 
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="aspParams">Params to specify in form "... WHERE &lt;param&gt;=...".</param>
   ''' <returns>An instance of clsDtqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtqUserContact
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtqUserContact
 
     Try
 
@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="aspParams">Params to specify in form "... WHERE &lt;param&gt; LIKE ...".</param>
   ''' <returns>An instance of clsDtqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtqUserContact
+  Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtqUserContact
 
     Try
 
@@ -444,7 +444,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="aspParams">Params to specify in form "... WHERE &lt;param&gt; LIKE ...".</param>
   ''' <returns>An instance of clsDtqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtqUserContact
+  Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtqUserContact
 
     Try
 
@@ -510,7 +510,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="lngUserContactID">. Matching records will be retrieved.</param>
   ''' <returns>An instance of clsDtqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngUserContactID As Long) As clsDtqUserContact
+  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngUserContactID As Long) As clsDtqUserContact
 
     Try
 
@@ -551,7 +551,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="lngUserContactID">. Matching records will be retrieved.</param>
   ''' <returns>An instance of clsDtqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngUserContactID As Long) As clsDtqUserContact
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngUserContactID As Long) As clsDtqUserContact
 
     ' The key filter runs first, so the sort only reorders rows that share this UserContactID.
     Try
@@ -595,7 +595,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' </summary>
   ''' <returns>An instance of clsDsqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsqUserContact
+  Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsqUserContact
 
     Try
 
@@ -635,7 +635,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' </summary>
   ''' <returns>An instance of clsDsqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsqUserContact
+  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsqUserContact
 
     ' Failures, including a rejected sort list, come back as ApplicationException.
     Try
@@ -677,7 +677,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="aspParams">Params to specify in form "... WHERE &lt;param&gt;=...".</param>
   ''' <returns>An instance of clsDsqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
+  Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
 
     Try
 
@@ -737,7 +737,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="aspParams">Params to specify in form "... WHERE &lt;param&gt;=...".</param>
   ''' <returns>An instance of clsDsqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
+  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
 
     Try
 
@@ -797,7 +797,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="aspParams">Params to specify in form "... WHERE &lt;param&gt; LIKE ...".</param>
   ''' <returns>An instance of clsDsqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
+  Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
 
     Try
 
@@ -861,7 +861,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="aspParams">Params to specify in form "... WHERE &lt;param&gt; LIKE ...".</param>
   ''' <returns>An instance of clsDsqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
+  Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsqUserContact
 
     Try
 
@@ -925,7 +925,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
   ''' <param name="lngUserContactID">. Matching records will be retrieved.</param>
   ''' <returns>An instance of clsDsqUserContact, containing the selected rows.</returns>
   ''' <exception cref="System.ApplicationException">If the database query fails.</exception>
-  Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngUserContactID As Long) As clsDsqUserContact
+  Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal lngUserContactID As Long) As clsDsqUserContact
 
     Try
 

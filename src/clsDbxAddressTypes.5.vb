@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="scConnection">An active SqlClient.SqlConnection object.</param>
   ''' <param name="stTransaction">An active SqlClient.SqlTransaction object.</param>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                               ByVal stTransaction As SqlTransaction _
                                               ) As clsDrxAddressTypes
     ' Returns only the first row of the whole table, or Nothing when the table is empty. With no
@@ -137,7 +137,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="aspParams">One or more SqlParameters to be used in the WHERE clause.</param>
   ''' <remarks>To build WHERE clause the parameter name is used. Name each parameter after its field, prefixed with an "@".</remarks>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                                ByVal stTransaction As SqlTransaction, _
                                                ByVal ParamArray aspParams As SqlParameter() _
                                                ) As clsDrxAddressTypes
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <remarks>To build WHERE clause the parameter name is used. Name each parameter after its field, prefixed with an "@".</remarks>
   ''' <remarks>Strings are automaticly concatenated using the LIKE keyword. If you need additional wildcard placement (before or after only), then design a stored procedure for this function.</remarks>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
                                                   ByVal stTransaction As SqlTransaction, _
                                                   ByVal ParamArray aspParams As SqlParameter() _
                                                   ) As clsDrxAddressTypes
@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="stTransaction">An active SqlClient.SqlTransaction object.</param>
   ''' <param name="lngAddressTypeID">[AddressTypeID] parameter</param>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                               ByVal stTransaction As SqlTransaction, _
                                               ByVal lngAddressTypeID As Long _
                                               ) As clsDrxAddressTypes
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="scConnection">An active SqlClient.SqlConnection object.</param>
   ''' <param name="stTransaction">An active SqlClient.SqlTransaction object.</param>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
                                                 ByVal stTransaction As SqlTransaction _
                                                 ) As clsDtxAddressTypes
     ' Returns every row of the table, unsorted. An empty table gives an empty typed table, not
@@ -340,7 +340,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="stTransaction">An active SqlClient.SqlTransaction object.</param>
   ''' <param name="strOrderBy">The column to sort on.</param>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                     ByVal scConnection As SqlConnection, _
                                                     ByVal stTransaction As SqlTransaction _
                                                     ) As clsDtxAddressTypes
@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="aspParams">One or more SqlParameters to be used in the WHERE clause.</param>
   ''' <remarks>To build WHERE clause the parameter name is used. Name each parameter after its field, prefixed with an "@".</remarks>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
                                                 ByVal stTransaction As SqlTransaction, _
                                                 ByVal ParamArray aspParams As SqlParameter() _
                                                 ) As clsDtxAddressTypes
@@ -433,7 +433,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="aspParams">One or more SqlParameters to be used in the WHERE clause.</param>
   ''' <remarks>To build WHERE clause the parameter name is used. Name each parameter after its field, prefixed with an "@".</remarks>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                     ByVal scConnection As SqlConnection, _
                                                     ByVal stTransaction As SqlTransaction, _
                                                     ByVal ParamArray aspParams As SqlParameter() _
@@ -494,7 +494,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <remarks>To build WHERE clause the parameter name is used. Name each parameter after its field, prefixed with an "@".</remarks>
   ''' <remarks>Strings are automaticly concatenated using the LIKE keyword. If you need additional wildcard placement (before or after only), then design a stored procedure for this function.</remarks>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
                                                     ByVal stTransaction As SqlTransaction, _
                                                     ByVal ParamArray aspParams As SqlParameter() _
                                                     ) As clsDtxAddressTypes
@@ -544,7 +544,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' Returns a populated DataTable containing the requested data from the table using the LIKE keyword.
   ''' <exception cref="ApplicationException"></exception>
   ''' </summary>
-  Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
                                                         ByVal scConnection As SqlConnection, _
                                                         ByVal stTransaction As SqlTransaction, _
                                                         ByVal ParamArray aspParams As SqlParameter() _
@@ -602,7 +602,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="stTransaction">An active SqlClient.SqlTransaction object.</param>
   ''' <param name="lngAddressTypeID">[AddressTypeID] parameter</param>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
                                                 ByVal stTransaction As SqlTransaction, _
                                                 ByVal lngAddressTypeID As Long _
                                                 ) As clsDtxAddressTypes
@@ -642,7 +642,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="stTransaction">An active SqlClient.SqlTransaction object.</param>
   ''' <param name="lngAddressTypeID">[AddressTypeID] parameter</param>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                     ByVal scConnection As SqlConnection, _
                                                     ByVal stTransaction As SqlTransaction, _
                                                     ByVal lngAddressTypeID As Long _
@@ -689,7 +689,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="scConnection">An active SqlClient.SqlConnection object.</param>
   ''' <param name="stTransaction">An active SqlClient.SqlTransaction object.</param>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, _
                                               ByVal stTransaction As SqlTransaction _
                                               ) As clsDsxAddressTypes
     ' Returns the whole table inside a new typed DataSet.
@@ -725,7 +725,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="scConnection">An active SqlClient.SqlConnection object.</param>
   ''' <param name="stTransaction">An active SqlClient.SqlTransaction object.</param>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
                                                   ByVal scConnection As SqlConnection, _
                                                   ByVal stTransaction As SqlTransaction _
                                                   ) As clsDsxAddressTypes
@@ -765,7 +765,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   ''' <param name="aspParams">One or more SqlParameters to be used in the WHERE clause.</param>
   ''' <remarks>To build WHERE clause the parameter name is used. Name each parameter after its field, prefixed with an "@".</remarks>
   ''' <exception cref="ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, _
                                               ByVal stTransaction As SqlTransaction, _
                                               ByVal ParamArray aspParams As SqlParameter() _
                                               ) As clsDsxAddressTypes

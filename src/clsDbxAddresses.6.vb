@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' </summary>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction, _
 	  ByVal ParamArray aspParams() As SqlClient.SqlParameter _
@@ -184,7 +184,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
 	''' <param name="lngAddressID">PK.</param>
-	Friend Shared Overloads Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction, _
 	  ByVal lngAddressID As Long _
@@ -235,7 +235,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' </summary>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction _
 	) As clsDtxAddresses
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' <param name="strOrderBy">ORDER BY.</param>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 	  ByVal strOrderBy As String, _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction _
@@ -326,7 +326,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' </summary>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction, _
 	  ByVal ParamArray aspParams() As SqlClient.SqlParameter _
@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' <param name="strOrderBy">ORDER BY.</param>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 	  ByVal strOrderBy As String, _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction, _
@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' </summary>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataTableLike( _
+	Friend Shared Function GetDataTableLike( _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction, _
 	  ByVal ParamArray aspParams() As SqlClient.SqlParameter _
@@ -505,7 +505,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' <param name="strOrderBy">ORDER BY.</param>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataTableLikeSort( _
+	Friend Shared Function GetDataTableLikeSort( _
 	  ByVal strOrderBy As String, _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction, _
@@ -570,7 +570,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
 	''' <param name="lngAddressID">PK.</param>
-	Friend Shared Overloads Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction, _
 	  ByVal lngAddressID As Long _
@@ -619,7 +619,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
 	''' <param name="lngAddressID">PK.</param>
-	Friend Shared Overloads Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 	  ByVal strOrderBy As String, _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction, _
@@ -665,7 +665,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' </summary>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction _
 	) As clsDsxAddresses
@@ -711,7 +711,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' <param name="strOrderBy">ORDER BY.</param>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 	  ByVal strOrderBy As String, _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction _
@@ -756,7 +756,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' </summary>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction, _
 	  ByVal ParamArray aspParams() As SqlClient.SqlParameter _
@@ -814,7 +814,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' <param name="strOrderBy">ORDER BY.</param>
 	''' <param name="scConnection">The database connection.</param>
 	''' <param name="stTransaction">The database transaction.</param>
-	Friend Shared Overloads Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 	  ByVal strOrderBy As String, _
 	  ByVal scConnection As SqlClient.SqlConnection, _
 	  ByVal stTransaction As SqlClient.SqlTransaction, _

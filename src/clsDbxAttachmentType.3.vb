@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDsxAttachmentType DataSet</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As clsDsxAttachmentType
+    Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As clsDsxAttachmentType
 
         ' Every failure here, including the '@' check and SQL errors, is rethrown as an
         ' ApplicationException holding the original as InnerException. Only ThreadAbortException
@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDsxAttachmentType DataSet</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
         ByVal ParamArray aspParams() As SqlParameter) As clsDsxAttachmentType
 
         ' Same rules as the unsorted version, plus a validated ORDER BY. Failures are reported
@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDsxAttachmentType DataSet</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsxAttachmentType
+    Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsxAttachmentType
 
         ' Same flow as GetDataSet, except that string values are matched with LIKE. Failures are
         ' reported under the GetDataSet name.
@@ -286,7 +286,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDsxAttachmentType DataSet</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, _
         ByVal ParamArray aspParams() As SqlParameter) As clsDsxAttachmentType
 
         ' LIKE filtering and a validated sort together. WHERE is built first and ORDER BY appended
@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDsxAttachmentType DataSet</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataSet(ByVal lngAttachmentTypeID As Long) As clsDsxAttachmentType
+    Friend Shared Function GetDataSet(ByVal lngAttachmentTypeID As Long) As clsDsxAttachmentType
 
         ' AddWithValue types a Long as bigint. An id with no match leaves the "xAttachmentType"
         ' table empty; the dataset itself is never Nothing on success.
@@ -446,7 +446,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDsxAttachmentType DataSet</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
         ByVal lngAttachmentTypeID As Long) As clsDsxAttachmentType
 
         ' The sort order is validated and applied even though only rows with this id are read. An
@@ -516,7 +516,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDsxAttachmentType DataSet</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetRecord(ByVal lngAttachmentTypeID As Long) As clsDsxAttachmentType
+    Friend Shared Function GetRecord(ByVal lngAttachmentTypeID As Long) As clsDsxAttachmentType
 
         ' Same query as GetDataSet(Long), but failures are reported under the GetRecord name.
         Try
@@ -580,7 +580,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDsxAttachmentType DataSet</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsxAttachmentType
+    Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsxAttachmentType
 
         ' Equality-only filtering, identical to GetDataSet with parameters. Failures are reported
         ' under GetRecord.
@@ -662,7 +662,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDsxAttachmentType DataSet</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsxAttachmentType
+    Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsxAttachmentType
 
         ' LIKE is used only for String values, as in GetDataSetLike. Failures are reported under
         ' GetRecord.
@@ -755,7 +755,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' <param name="scConnection">The open SqlConnection on which to read the table</param>
     ''' <returns>clsDrxAttachmentType DataRow</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrxAttachmentType
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrxAttachmentType
 
         'Declare return value
         GetDataRow = Nothing
@@ -823,7 +823,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' <param name="scConnection">The open SqlConnection on which to read the table</param>
     ''' <returns>clsDrxAttachmentType DataRow</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlParameter) As clsDrxAttachmentType
 
         'Declare return value
@@ -995,7 +995,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDrxAttachmentType DataRow</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal lngAttachmentTypeID As Long) As clsDrxAttachmentType
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal lngAttachmentTypeID As Long) As clsDrxAttachmentType
 
         'Declare return value
         GetDataRow = Nothing
@@ -1060,7 +1060,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDtxAttachmentType DataTable</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtxAttachmentType
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtxAttachmentType
 
         ' Reads the whole table without a filter on the caller's connection, which stays as the
         ' caller left it. An empty table gives an empty typed table, not Nothing.
@@ -1110,7 +1110,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDtxAttachmentType DataTable</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection) As clsDtxAttachmentType
 
         ' The sort order is validated before the command runs. A rejected one throws an
@@ -1161,7 +1161,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' </summary>
     ''' <returns>clsDtxAttachmentType DataTable</returns>
     ''' -----------------------------------------------------------------------------
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlParameter) As clsDtxAttachmentType
 
         ' Equality filters on the caller's connection. An empty aspParams returns every row.

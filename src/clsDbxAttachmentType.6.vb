@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             End If
 
             ' Verify that the sort sequence holds only column names and directions.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy6(strOrderBy)
 
             ' Specify the ORDER BY
             strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
@@ -624,7 +624,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             Dim strSQLCmd As String
 
             ' Verify that the sort sequence holds only column names and directions.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy6(strOrderBy)
 
             ' Create the SQL command with parameters.
             strSQLCmd = "SELECT " & _
@@ -844,7 +844,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             End If
 
             ' Verify that the sort sequence holds only column names and directions.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy6(strOrderBy)
 
             ' Specify the ORDER BY
             strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
@@ -1076,7 +1076,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             End If
 
             ' Verify that the sort sequence holds only column names and directions.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy6(strOrderBy)
 
             ' Specify the ORDER BY
             strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
@@ -1233,7 +1233,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             Dim strSQLCmd As String
 
             ' Verify that the sort sequence holds only column names and directions.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy6(strOrderBy)
 
             ' Create the SQL command with parameters.
             strSQLCmd = "SELECT " & _
@@ -1386,7 +1386,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             Dim strSQLCmd As String
 
             ' Verify that the sort sequence holds only column names and directions.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy6(strOrderBy)
 
             ' Create the SQL command with parameters.
             strSQLCmd = "SELECT " & _
@@ -1589,7 +1589,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             End If
 
             ' Verify that the sort sequence holds only column names and directions.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy6(strOrderBy)
 
             ' Specify the ORDER BY
             strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
@@ -1645,7 +1645,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' The desired sort sequence.
     ''' </param> 
     ''' -------------------------------------------------------------------------------
-    Private Shared Sub ValidateOrderBy(ByVal strOrderBy As String)
+    Private Shared Sub ValidateOrderBy6(ByVal strOrderBy As String)
 
         ' Nothing and an empty string return here without any pattern check.
         If String.IsNullOrEmpty(strOrderBy) Then Return

@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
 
          ' ORDER BY cannot be a parameter, so the text is appended only after CheckOrderBy accepts
          ' it. An invalid expression throws before any query runs.
-         strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+         strSQL &= " ORDER BY " & CheckOrderBy7(strOrderBy)
 
          Using cmdData As New SqlClient.SqlCommand(strSQL, scConnection)
 
@@ -160,7 +160,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
       Try
          Dim strSQL As String
 
-         strSQL = "SELECT [AttachmentTypeID], [AttachmentTypeDescription] FROM [xAttachmentType] WHERE [AttachmentTypeID] = @AttachmentTypeID ORDER BY " & CheckOrderBy(strOrderBy)
+         strSQL = "SELECT [AttachmentTypeID], [AttachmentTypeDescription] FROM [xAttachmentType] WHERE [AttachmentTypeID] = @AttachmentTypeID ORDER BY " & CheckOrderBy7(strOrderBy)
 
          Using cmdData As New SqlClient.SqlCommand(strSQL, scConnection)
 
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
       Try
          Dim strSQL As String
 
-         strSQL = "SELECT [AttachmentTypeID], [AttachmentTypeDescription] FROM [xAttachmentType] ORDER BY " & CheckOrderBy(strOrderBy)
+         strSQL = "SELECT [AttachmentTypeID], [AttachmentTypeDescription] FROM [xAttachmentType] ORDER BY " & CheckOrderBy7(strOrderBy)
 
          Using cmdData As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             strSQL &= " WHERE " & Join(aryWhere.ToArray, " AND ")
          End If
 
-         strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+         strSQL &= " ORDER BY " & CheckOrderBy7(strOrderBy)
 
          Using cmdData As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -429,7 +429,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             strSQL &= " WHERE " & Join(aryWhere.ToArray, " AND ")
          End If
 
-         strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+         strSQL &= " ORDER BY " & CheckOrderBy7(strOrderBy)
 
          Using cmdData As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -803,7 +803,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
    ''' least one name is required. The text is returned unchanged because callers paste it into the
    ''' SQL; it is not sent as a parameter.
    ''' </summary>
-   Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
+   Private Shared Function CheckOrderBy7(ByVal strOrderBy As String) As String
 
       Const strColumn As String = "\[?\w+\]?(\.\[?\w+\]?)?(\s+(ASC|DESC))?"
 

@@ -229,7 +229,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
     ''' Any CompanyID already in the row is not sent. The row is committed before the ID is read, so
     ''' a failure at that point leaves the row in the table with drRow unchanged.
     ''' </summary>
-    Friend Overloads Shared Sub InsertAutoKeys(ByVal drRow As clsDrxCompanies)
+    Friend Shared Sub InsertAutoKeys(ByVal drRow As clsDrxCompanies)
 
         ' ----------------------------------------------------------------
         ' Procedure:    InsertAutoKeys
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
     ''' Inserts every value in drRow, including its CompanyID, and writes nothing back. The same
     ''' IDENTITY_INSERT rule as the explicit-ID Insert applies when CompanyID is an identity column.
     ''' </summary>
-    Friend Overloads Shared Sub InsertManualKeys(ByVal drRow As clsDrxCompanies)
+    Friend Shared Sub InsertManualKeys(ByVal drRow As clsDrxCompanies)
 
         ' ----------------------------------------------------------------
         ' Procedure:    InsertManualKeys
@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
     ''' As the InsertAutoKeys above, but on the caller's open connection. The ID is read on that
     ''' same connection and written into drRow's CompanyID.
     ''' </summary>
-    Friend Overloads Shared Sub InsertAutoKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDrxCompanies)
+    Friend Shared Sub InsertAutoKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDrxCompanies)
 
         ' ----------------------------------------------------------------
         ' Procedure:    InsertAutoKeys
@@ -534,7 +534,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
     ''' As the InsertManualKeys above, on the caller's open connection. A caller needing
     ''' IDENTITY_INSERT can set it on this connection beforehand.
     ''' </summary>
-    Friend Overloads Shared Sub InsertManualKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDrxCompanies)
+    Friend Shared Sub InsertManualKeys(ByVal scConnection As SqlConnection, ByVal drRow As clsDrxCompanies)
 
         ' ----------------------------------------------------------------
         ' Procedure:    InsertManualKeys

@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
     '* EXCEPTIONS:	Application exception on an invalid expression.
     '*
     '* -----------------------------------------------------------------------
-    Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
+    Private Shared Sub CheckOrderBy4(ByVal strOrderBy As String)
 
         ' Every Sort method pastes the caller's sort text straight into the SQL, because an ORDER
         ' BY column cannot be passed as a SqlParameter. This check is what limits that text to
@@ -175,7 +175,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
             '* ----------------------------------------------------------------
             '*  verify the sort expression
             '* -----------------
-            CheckOrderBy(strOrderBy)
+            CheckOrderBy4(strOrderBy)
 
             '* ----------------------------------------------------------------
             '*  execute call and retrieve information in a DataTable
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
             End If
             ' The check runs after the WHERE clause is built but before anything is executed. An
             ' invalid sort still means no query reaches the server.
-            CheckOrderBy(strOrderBy)
+            CheckOrderBy4(strOrderBy)
             strSql = strSql & _
                       " ORDER BY " & strOrderBy
 
@@ -622,7 +622,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
             End If
             ' The sort text is checked only after the parameter names. Either failure stops the
             ' call before the server is contacted.
-            CheckOrderBy(strOrderBy)
+            CheckOrderBy4(strOrderBy)
             strSql = strSql & _
                       " ORDER BY " & strOrderBy
 
@@ -789,7 +789,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
             '* ----------------------------------------------------------------
             '*  verify the sort expression
             '* -----------------
-            CheckOrderBy(strOrderBy)
+            CheckOrderBy4(strOrderBy)
 
             '* ----------------------------------------------------------------
             '*  execute call and retrieve information in a DataTable
@@ -955,7 +955,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
             '* ----------------------------------------------------------------
             '*  verify the sort expression
             '* -----------------
-            CheckOrderBy(strOrderBy)
+            CheckOrderBy4(strOrderBy)
 
             '* ----------------------------------------------------------------
             '*  execute call and retrieve information in a DataTable
@@ -1159,7 +1159,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
             End If
             ' The check happens after the WHERE clause is built but before execution. A bad sort
             ' never reaches the server.
-            CheckOrderBy(strOrderBy)
+            CheckOrderBy4(strOrderBy)
             strSql = strSql & _
                       " ORDER BY " & strOrderBy
 
@@ -1366,7 +1366,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
                           " WHERE " & VB.Join(lstWheres.ToArray, " AND ")
             End If
             ' The check runs after the parameter names are checked and before execution.
-            CheckOrderBy(strOrderBy)
+            CheckOrderBy4(strOrderBy)
             strSql = strSql & _
                       " ORDER BY " & strOrderBy
 
@@ -1526,7 +1526,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
             '* ----------------------------------------------------------------
             '*  verify the sort expression
             '* -----------------
-            CheckOrderBy(strOrderBy)
+            CheckOrderBy4(strOrderBy)
 
             '* ----------------------------------------------------------------
             '*  execute call and retrieve information in a DataTable

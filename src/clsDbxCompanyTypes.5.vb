@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="scConnection">A <see cref="SqlConnection"/>.</param>
 	''' <param name="aspParams">Query parameters.</param>
 	''' <returns>A <see cref="clsDsxCompanyTypes"/>.</returns>
-	Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetRecord(ByVal scConnection As SqlConnection,
 			ParamArray aspParams() As SqlParameter) As clsDsxCompanyTypes
 
 		' The command carries no transaction. If the connection has an open local SqlTransaction,
@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="scConnection">A <see cref="SqlConnection"/>.</param>
 	''' <param name="aspParams">Query Criteria Parameters.</param>
 	''' <returns>A <see cref="clsDsxCompanyTypes"/>.</returns>
-	Friend Overloads Shared Function GetRecordLike(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection,
 			ParamArray aspParams() As SqlParameter) As clsDsxCompanyTypes
 
 		' Uses the same name rules as GetRecord. The difference is that String-valued parameters
@@ -190,7 +190,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="scConnection">A <see cref="SqlConnection"/>.</param>
 	''' <param name="stTransaction">The <see cref="SqlTransaction"/></param>
 	''' <returns>A <see cref="clsDbxCompanyTypes.clsDrxCompanyTypes"/> or Nothing.</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction) As clsDbxCompanyTypes.clsDrxCompanyTypes
 
 		' The result stays Nothing unless a row is read. An exception never returns a partial row,
@@ -257,7 +257,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="stTransaction">The <see cref="SqlTransaction"/></param>
 	''' <param name="aspParams">Query criteria parameters.</param>
 	''' <returns>A <see cref="clsDbxCompanyTypes.clsDrxCompanyTypes"/> or Nothing.</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction,
 			ParamArray aspParams() As SqlParameter) As clsDbxCompanyTypes.clsDrxCompanyTypes
 
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="stTransaction">The <see cref="SqlTransaction"/></param>
 	''' <param name="aspParams">Query criteria parameters.</param>
 	''' <returns>A <see cref="clsDbxCompanyTypes.clsDrxCompanyTypes"/> or Nothing.</returns>
-	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction,
 			ParamArray aspParams() As SqlParameter) As clsDbxCompanyTypes.clsDrxCompanyTypes
 
@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="stTransaction">The <see cref="SqlTransaction"/></param>
 	''' <param name="lngCompanyTypeID">ID value to match.</param>
 	''' <returns>A <see cref="clsDbxCompanyTypes.clsDrxCompanyTypes"/> or Nothing.</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction, ByVal lngCompanyTypeID As Long) As clsDbxCompanyTypes.clsDrxCompanyTypes
 		Dim drxCompanyTypes As clsDbxCompanyTypes.clsDrxCompanyTypes = Nothing
 		Dim strQuery As String
@@ -488,7 +488,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="scConnection">Active <see cref="SqlConnection"/> to use.</param>
 	''' <param name="stTransaction">Active <see cref="SqlTransaction"/> to use.</param>
 	''' <returns>A populate <see cref="clsDtxCompanyTypes"/></returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction) As clsDbxCompanyTypes.clsDtxCompanyTypes
 
 		' The table is assigned inside the Using. Any failure before that point throws, so Return
@@ -542,7 +542,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="scConnection">Active <see cref="SqlConnection"/> to use.</param>
 	''' <param name="stTransaction">Active <see cref="SqlTransaction"/> to use.</param>
 	''' <returns>A populate <see cref="clsDtxCompanyTypes"/></returns>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
 		 ByVal stTransaction As SqlTransaction) As clsDbxCompanyTypes.clsDtxCompanyTypes
 
 		Dim dtxCompanyTypes As clsDbxCompanyTypes.clsDtxCompanyTypes
@@ -593,7 +593,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="stTransaction">Active <see cref="SqlTransaction"/> to use.</param>
 	''' <param name="aspParams">Query Criteria</param>
 	''' <returns>A populate <see cref="clsDtxCompanyTypes"/></returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction,
 			ParamArray aspParams() As SqlParameter) As clsDbxCompanyTypes.clsDtxCompanyTypes
 
@@ -667,7 +667,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="stTransaction">Active <see cref="SqlTransaction"/> to use.</param>
 	''' <param name="aspParams">Query Criteria</param>
 	''' <returns>A populate <see cref="clsDtxCompanyTypes"/></returns>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction,
 			ParamArray aspParams() As SqlParameter) As clsDbxCompanyTypes.clsDtxCompanyTypes
 
@@ -744,7 +744,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="stTransaction">Active <see cref="SqlTransaction"/> to use.</param>
 	''' <param name="aspParams">Query Criteria</param>
 	''' <returns>A populate <see cref="clsDtxCompanyTypes"/></returns>
-	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction,
 			ParamArray aspParams() As SqlParameter) As clsDbxCompanyTypes.clsDtxCompanyTypes
 
@@ -822,7 +822,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="stTransaction">Active <see cref="SqlTransaction"/> to use.</param>
 	''' <param name="aspParams">Query Criteria</param>
 	''' <returns>A populate <see cref="clsDtxCompanyTypes"/></returns>
-	Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction,
 			ParamArray aspParams() As SqlParameter) As clsDbxCompanyTypes.clsDtxCompanyTypes
 
@@ -904,7 +904,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="stTransaction">Active <see cref="SqlTransaction"/> to use.</param>
 	''' <param name="lngCompanyTypeID">ID value to match.</param>
 	''' <returns>A populate <see cref="clsDtxCompanyTypes"/></returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction, ByVal lngCompanyTypeID As Long) As clsDbxCompanyTypes.clsDtxCompanyTypes
 
 		Dim dtxCompanyTypes As clsDbxCompanyTypes.clsDtxCompanyTypes
@@ -958,7 +958,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="stTransaction">Active <see cref="SqlTransaction"/> to use.</param>
 	''' <param name="lngCompanyTypeID">ID value to match.</param>
 	''' <returns>A populate <see cref="clsDtxCompanyTypes"/></returns>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
 			ByVal stTransaction As SqlTransaction, ByVal lngCompanyTypeID As Long) As clsDbxCompanyTypes.clsDtxCompanyTypes
 
 		' Sorting changes the result only when more than one row carries the given ID.
@@ -1011,7 +1011,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="scConnection">Active <see cref="SqlConnection"/> to use.</param>
 	''' <param name="stTransaction">Active <see cref="SqlTransaction"/> to use.</param>
 	''' <returns>A populate <see cref="clsDsxCompanyTypes"/> DataSet</returns>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection,
 		 ByVal stTransaction As SqlTransaction) As clsDsxCompanyTypes
 
 		' The table name "xCompanyTypes" given to Fill must match the table in clsDsxCompanyTypes.
@@ -1063,7 +1063,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 	''' <param name="scConnection">Active <see cref="SqlConnection"/> to use.</param>
 	''' <param name="stTransaction">Active <see cref="SqlTransaction"/> to use.</param>
 	''' <returns>A populate <see cref="clsDsxCompanyTypes"/> DataSet</returns>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
 		 ByVal stTransaction As SqlTransaction) As clsDsxCompanyTypes
 
 		' Same fill as GetDataSet, with the validated sort expression controlling the row order

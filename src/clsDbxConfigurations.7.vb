@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             End If
             ' CheckOrderBy runs before the command is built, so an invalid sort fails before any
             ' round trip to the server.
-            strSQL = strSQL & " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSQL = strSQL & " ORDER BY " & CheckOrderBy7(strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection)
                 ' 30 seconds per command; a slower query fails with a timeout, which is wrapped
@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 	Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal strConfigurationKey As System.String, ByVal strConfigurationPC As System.String)
 		Try
 
-			Dim strSQL As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC ORDER BY " & CheckOrderBy(strOrderBy)
+			Dim strSQL As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC ORDER BY " & CheckOrderBy7(strOrderBy)
 
 
 			Using cmdCommand As New SqlCommand(strSQL, scConnection)
@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 	Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction)
 		Try
 
-			Dim strSQL As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] ORDER BY " & CheckOrderBy(strOrderBy)
+			Dim strSQL As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] ORDER BY " & CheckOrderBy7(strOrderBy)
 
 
 			Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             If lstrCriteria.Count > 0 Then
                 strSQL = strSQL & " WHERE " & String.Join(" AND ", lstrCriteria.ToArray())
             End If
-            strSQL = strSQL & " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSQL = strSQL & " ORDER BY " & CheckOrderBy7(strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 30
@@ -307,7 +307,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             If lstrCriteria.Count > 0 Then
                 strSQL = strSQL & " WHERE " & String.Join(" AND ", lstrCriteria.ToArray())
             End If
-            strSQL = strSQL & " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSQL = strSQL & " ORDER BY " & CheckOrderBy7(strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 30
@@ -603,7 +603,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 	'' <summary>
 	'' Accepts only a list of column names, each optionally followed by ASC or DESC.
 	'' </summary>
-	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
+	Private Shared Function CheckOrderBy7(ByVal strOrderBy As String) As String
 		' Column names cannot be sent as SqlParameters, so the sort text is pasted into the
 		' statement and must match this pattern first. It accepts word-character column names,
 		' optionally in brackets, each optionally followed by ASC or DESC in any case, separated

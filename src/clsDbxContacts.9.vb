@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' </summary>
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="aspParams">An <see cref="Array"/> of start with '@' sign and named like the columns they represent.</param>
-    Friend Overloads Shared Sub FillLike(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
         ' Filter on a connection of its own. Each parameter is named "@Column" after a column in
@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="strOrderBy">The SQL <c>ORDER BY</c> statement. You dont need to incluse the words &quot;<c><b>ORDER BY </b></c>&quot;</param>
     ''' <param name="aspParams">An <see cref="Array"/> of start with '@' sign and named like the columns they represent.</param>
-    Friend Overloads Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, _
         ByVal strOrderBy As String, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' </summary>
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="lngContactID">The "where" clause for retrieving the data.</param>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, _
         ByVal lngContactID As Long)
 
         ' Loads the rows whose ContactID equals the given value, on a connection of its own.
@@ -205,7 +205,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="strOrderBy">The SQL <c>ORDER BY</c> statement. You dont need to incluse the words &quot;<c><b>ORDER BY </b></c>&quot;</param>
     ''' <param name="lngContactID">The "where" clause for retrieving the data.</param>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, _
         ByVal strOrderBy As String, _
         ByVal lngContactID As Long)
 
@@ -248,7 +248,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' </summary>
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, _
         ByVal scConnection As SqlConnection)
 
         ' Runs on the caller's connection, which this method never disposes. SqlDataAdapter.Fill
@@ -287,7 +287,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="strOrderBy">The SQL <c>ORDER BY</c> statement. You dont need to incluse the words &quot;<c><b>ORDER BY </b></c>&quot;</param>
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection)
 
@@ -326,7 +326,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
     ''' <param name="aspParams">An <see cref="Array"/> of start with '@' sign and named like the columns they represent.</param>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, _
         ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="strOrderBy">The SQL <c>ORDER BY</c> statement. You dont need to incluse the words &quot;<c><b>ORDER BY </b></c>&quot;</param>
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
     ''' <param name="aspParams">An <see cref="Array"/> of start with '@' sign and named like the columns they represent.</param>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter)
@@ -439,7 +439,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
     ''' <param name="aspParams">An <see cref="Array"/> of start with '@' sign and named like the columns they represent.</param>
-    Friend Overloads Shared Sub FillLike(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, _
         ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
@@ -496,7 +496,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="strOrderBy">The SQL <c>ORDER BY</c> statement. You dont need to incluse the words &quot;<c><b>ORDER BY </b></c>&quot;</param>
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
     ''' <param name="aspParams">An <see cref="Array"/> of start with '@' sign and named like the columns they represent.</param>
-    Friend Overloads Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter)
@@ -553,7 +553,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
     ''' <param name="lngContactID">The "where" clause for retrieving the data.</param>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, _
         ByVal scConnection As SqlConnection, _
         ByVal lngContactID As Long)
 
@@ -590,7 +590,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' </summary>
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal lngContactID As Long)
@@ -628,7 +628,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="dsDataSet">The <see cref="DataSet"/> to fill or refill.</param>
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
     ''' <param name="stTransaction">The <see cref="SqlTransaction"/> to use.</param>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction)
 
@@ -668,7 +668,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="strOrderBy">The SQL <c>ORDER BY</c> statement. You dont need to incluse the words &quot;<c><b>ORDER BY </b></c>&quot;</param>
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
     ''' <param name="stTransaction">The <see cref="SqlTransaction"/> to use.</param>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction)
@@ -707,7 +707,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
     ''' <param name="stTransaction">The <see cref="SqlTransaction"/> to use.</param>
     ''' <param name="aspParams">An <see cref="Array"/> of start with '@' sign and named like the columns they represent.</param>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter)
@@ -762,7 +762,7 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <param name="scConnection">The <see cref="SqlConnection"/> to use.</param>
     ''' <param name="stTransaction">The <see cref="SqlTransaction"/> to use.</param>
     ''' <param name="aspParams">An <see cref="Array"/> of start with '@' sign and named like the columns they represent.</param>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, _
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _

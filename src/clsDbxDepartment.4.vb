@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 	''' ApplicationException. Callers run this inside their Try, so it reaches their caller wrapped
 	''' as a retrieval error.
 	''' </summary>
-	Private Shared Function BuildOrderBy(ByVal strOrderBy As String) As String
+	Private Shared Function BuildOrderBy4(ByVal strOrderBy As String) As String
 		Dim astrColumns() As String = {"DepartmentID", "DepartmentCode", "DepartmentName"}
 		Dim lstTerms As New System.Collections.Generic.List(Of String)
 		' Terms keep the caller's order, so the first one is the primary sort key.
@@ -102,7 +102,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 
 		Try
 
-			Dim strCmdText As String = "SELECT [DepartmentID], [DepartmentCode], [DepartmentName] FROM [xDepartment] WHERE [DepartmentID] = @DepartmentID ORDER BY " & BuildOrderBy(strOrderBy)
+			Dim strCmdText As String = "SELECT [DepartmentID], [DepartmentCode], [DepartmentName] FROM [xDepartment] WHERE [DepartmentID] = @DepartmentID ORDER BY " & BuildOrderBy4(strOrderBy)
 
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCmdText, scConnection)
 				cmdSelect.CommandTimeout = 30
@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			If lstParams.Count > 0 Then
 				strCmdText &= " WHERE " & Join(lstParams.ToArray, " AND ")
 			End If
-			strCmdText &= " ORDER BY " & BuildOrderBy(strOrderBy)
+			strCmdText &= " ORDER BY " & BuildOrderBy4(strOrderBy)
 
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCmdText, scConnection)
 				cmdSelect.CommandTimeout = 30
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			If lstParams.Count > 0 Then
 				strCmdText &= " WHERE " & Join(lstParams.ToArray, " AND ")
 			End If
-			strCmdText &= " ORDER BY " & BuildOrderBy(strOrderBy)
+			strCmdText &= " ORDER BY " & BuildOrderBy4(strOrderBy)
 
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCmdText, scConnection)
 				cmdSelect.CommandTimeout = 30
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 
 		Try
 
-			Dim strCmdText As String = "SELECT [DepartmentID], [DepartmentCode], [DepartmentName] FROM [xDepartment] ORDER BY " & BuildOrderBy(strOrderBy)
+			Dim strCmdText As String = "SELECT [DepartmentID], [DepartmentCode], [DepartmentName] FROM [xDepartment] ORDER BY " & BuildOrderBy4(strOrderBy)
 
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCmdText, scConnection)
 				cmdSelect.CommandTimeout = 30
@@ -408,7 +408,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			If lstParams.Count > 0 Then
 				strCmdText &= " WHERE " & Join(lstParams.ToArray, " AND ")
 			End If
-			strCmdText &= " ORDER BY " & BuildOrderBy(strOrderBy)
+			strCmdText &= " ORDER BY " & BuildOrderBy4(strOrderBy)
 
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCmdText, scConnection)
 				cmdSelect.CommandTimeout = 30
@@ -494,7 +494,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			If lstParams.Count > 0 Then
 				strCmdText &= " WHERE " & Join(lstParams.ToArray, " AND ")
 			End If
-			strCmdText &= " ORDER BY " & BuildOrderBy(strOrderBy)
+			strCmdText &= " ORDER BY " & BuildOrderBy4(strOrderBy)
 
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCmdText, scConnection)
 				cmdSelect.CommandTimeout = 30
@@ -564,7 +564,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 
 		Try
 
-			Dim strCmdText As String = "SELECT [DepartmentID], [DepartmentCode], [DepartmentName] FROM [xDepartment] WHERE [DepartmentID] = @DepartmentID ORDER BY " & BuildOrderBy(strOrderBy)
+			Dim strCmdText As String = "SELECT [DepartmentID], [DepartmentCode], [DepartmentName] FROM [xDepartment] WHERE [DepartmentID] = @DepartmentID ORDER BY " & BuildOrderBy4(strOrderBy)
 
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCmdText, scConnection)
 				cmdSelect.CommandTimeout = 30

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
     ''' </summary>
     ''' <param name="strOrderBy">The ORDER BY list to check.</param>
     ''' <remarks>Throws an ApplicationException if the list holds anything else.</remarks>
-    Private Shared Sub ValidateOrderBy(ByVal strOrderBy As String)
+    Private Shared Sub ValidateOrderBy5(ByVal strOrderBy As String)
         ' Null is checked first because Regex.IsMatch throws ArgumentNullException on null input.
         ' The ^ and $ anchors make the whole string one or more comma-separated items, so an empty
         ' or blank list fails. Outside brackets only letters, digits, underscores, dots, commas
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 
             ' The sort list cannot be passed as a parameter and is joined into the SQL text as
             ' written, so it is checked before the text is built.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy5(strOrderBy)
 
             ' For example, "DepartmentName DESC" yields "... FROM [xDepartment] ORDER BY
             ' DepartmentName DESC".
@@ -352,7 +352,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
             ' The check runs after the WHERE text is built but before any command exists, so a bad
             ' sort list throws without contacting the database. ORDER BY is appended last because
             ' it must follow WHERE in the statement.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy5(strOrderBy)
             strSelect &= " ORDER BY " & strOrderBy
 
             Using scmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
@@ -459,7 +459,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 
             ' The sort list is only checked after the WHERE loop. A missing '@' is therefore
             ' reported before a bad sort list.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy5(strOrderBy)
             strSelect &= " ORDER BY " & strOrderBy
 
             Using scmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
@@ -521,7 +521,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 
             ' The check runs before the statement is built, so a bad list never reaches the
             ' database.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy5(strOrderBy)
 
             ' Sorting applies to the rows already filtered by @DepartmentID.
             strSelect = "SELECT [DepartmentID], [DepartmentCode], [DepartmentName] FROM [xDepartment] WHERE [DepartmentID] = @DepartmentID ORDER BY " & strOrderBy
@@ -584,7 +584,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
         Try
             Dim strSelect As String
 
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy5(strOrderBy)
 
             strSelect = "SELECT [DepartmentID], [DepartmentCode], [DepartmentName] FROM [xDepartment] ORDER BY " & strOrderBy
 
@@ -675,7 +675,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 
             ' Validation runs inside the Try, so a rejected list surfaces wrapped in
             ' ApplicationException like a SQL failure.
-            ValidateOrderBy(strOrderBy)
+            ValidateOrderBy5(strOrderBy)
             strSelect &= " ORDER BY " & strOrderBy
 
             Using scmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)

@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="dsDataSet">The DataSet to receive the data.</param>
     ''' <param name="scConnection">Connection to the database.</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
 
         Try
 
@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="aspParams">Parameter array to be added to the "WHERE" clause. If left blank all records will 
     '''   be retrieved.</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams As SqlParameter())
 
         Try
@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="aspParams">Parameter array to be added to the "WHERE" clause. If left blank all records will 
     '''   be retrieved.</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter())
 
         Try
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="aspParams">Parameter array to be added to the "WHERE" clause. If left blank all records will 
     '''   be retrieved. Use standard wildcards.</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
+    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams As SqlParameter())
 
         Try
@@ -300,7 +300,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="aspParams">Parameter array to be added to the "WHERE" clause. If left blank all records will 
     '''   be retrieved. Use standard wildcards.</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
+    Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter())
 
         Try
@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="scConnection">Connection to the database.</param>
     ''' <param name="lngLogId">Primary Key column.</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
         ByVal lngLogId As Long)
 
         Try
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="scConnection">Connection to the database.</param>
     ''' <param name="lngLogId">Primary Key column.</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal lngLogId As Long)
 
         Try
@@ -486,7 +486,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="scConnection">Connection to the database.</param>
     ''' <param name="stTransaction">The SqlTransaction to use to execute the command.</param>
     ''' <remarks>WITH Transaction.</remarks>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction)
 
         Try
@@ -530,7 +530,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="scConnection">Connection to the database.</param>
     ''' <param name="stTransaction">The SqlTransaction to use to execute the command.</param>
     ''' <remarks>WITH Transaction.</remarks>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction)
 
         Try
@@ -581,7 +581,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="aspParams">Parameter array to be added to the "WHERE" clause. If left blank all records will 
     '''   be retrieved.</param>
     ''' <remarks>WITH Transaction.</remarks>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter())
 
         Try
@@ -651,7 +651,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="aspParams">Parameter array to be added to the "WHERE" clause. If left blank all records will 
     '''   be retrieved.</param>
     ''' <remarks>WITH Transaction.</remarks>
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
         ByVal ParamArray aspParams As SqlParameter())
 
@@ -728,7 +728,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="aspParams">Parameter array to be added to the "WHERE" clause. If left blank all records will 
     '''   be retrieved. Use standard wildcards.</param>
     ''' <remarks>WITH Transaction.</remarks>
-    Friend Overloads Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
+    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter())
 
         Try
@@ -803,7 +803,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="aspParams">Parameter array to be added to the "WHERE" clause. If left blank all records will 
     '''   be retrieved. Use standard wildcards.</param>
     ''' <remarks>WITH Transaction.</remarks>
-    Friend Overloads Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
+    Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
         ByVal ParamArray aspParams As SqlParameter())
 
@@ -886,7 +886,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="stTransaction">The SqlTransaction to use to execute the command.</param>
     ''' <param name="lngLogId">Primary Key column.</param>
     ''' <remarks>WITH Transaction.</remarks>
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, ByVal lngLogId As Long)
 
         Try
@@ -936,7 +936,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' </summary>
     ''' <param name="lngLogId">Primary Key column.</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub Delete(ByVal lngLogId As Long)
+    Friend Shared Sub Delete(ByVal lngLogId As Long)
 
         Try
 
@@ -986,7 +986,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="aspParams">Parameter array to be added to the "WHERE" clause. If left blank all records will 
     '''   be deleted!</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub Delete(ByVal ParamArray aspParams As SqlParameter())
+    Friend Shared Sub Delete(ByVal ParamArray aspParams As SqlParameter())
 
         Try
 
@@ -1061,7 +1061,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="scConnection">Connection to the database.</param>
     ''' <param name="lngLogId">Primary Key column.</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub Delete(ByVal scConnection As SqlConnection, ByVal lngLogId As Long)
+    Friend Shared Sub Delete(ByVal scConnection As SqlConnection, ByVal lngLogId As Long)
 
         Try
 
@@ -1103,7 +1103,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="aspParams">Parameter array to be added to the "WHERE" clause. If left blank all records will 
     '''   be deleted!</param>
     ''' <remarks>Does not use Transaction.</remarks>
-    Friend Overloads Shared Sub Delete(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter())
+    Friend Shared Sub Delete(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter())
 
         Try
 
@@ -1171,7 +1171,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     ''' <param name="stTransaction">The SqlTransaction to use to execute the command.</param>
     ''' <param name="lngLogId">Primary Key column.</param>
     ''' <remarks>WITH Transaction.</remarks>
-    Friend Overloads Shared Sub Delete(ByVal scConnection As SqlConnection, _
+    Friend Shared Sub Delete(ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, ByVal lngLogId As Long)
 
         Try

@@ -159,7 +159,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 			Try
 				' The sort text is checked before the connection is opened, so a rejected sort
 				' never reaches the database.
-				CheckOrderBy(strOrderBy)
+				CheckOrderBy6(strOrderBy)
 				Dim strSQL As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] " & _
 				                       "FROM [xLicenseServer] " & _
 				                       "ORDER BY " & strOrderBy
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 				If asWhere.Count > 0 Then strSQL &= " WHERE " & Join(asWhere.ToArray(), " AND ")
 				' The sort is checked only after the WHERE clause is built, because ORDER BY has
 				' to follow WHERE in the statement. It still runs before the connection opens.
-				CheckOrderBy(strOrderBy)
+				CheckOrderBy6(strOrderBy)
 				strSQL &= " ORDER BY " & strOrderBy
 				Using scConnection As New SqlConnection(g_strConnectionString)
 					scConnection.Open()
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 					End If
 				Next
 				If asWhere.Count > 0 Then strSQL &= " WHERE " & Join(asWhere.ToArray(), " AND ")
-				CheckOrderBy(strOrderBy)
+				CheckOrderBy6(strOrderBy)
 				strSQL &= " ORDER BY " & strOrderBy
 				Using scConnection As New SqlConnection(g_strConnectionString)
 					scConnection.Open()
@@ -388,7 +388,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 			' The sort is checked before the statement is assembled. The key filter is fixed, so
 			' only the ORDER BY text comes from the caller.
 			Try
-				CheckOrderBy(strOrderBy)
+				CheckOrderBy6(strOrderBy)
 				Dim strSQL As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] " & _
 				                       "FROM [xLicenseServer] " & _
 				                       "WHERE [LicenseServerKey] = @LicenseServerKey " & _
@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 		''' <param name="scConnection">A SqlConnection object that represents the connection to the database.</param>
 		Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
 			Try
-				CheckOrderBy(strOrderBy)
+				CheckOrderBy6(strOrderBy)
 				Dim strSQL As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] " & _
 				                       "FROM [xLicenseServer] " & _
 				                       "ORDER BY " & strOrderBy
@@ -521,7 +521,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 					asWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				Next
 				If asWhere.Count > 0 Then strSQL &= " WHERE " & Join(asWhere.ToArray(), " AND ")
-				CheckOrderBy(strOrderBy)
+				CheckOrderBy6(strOrderBy)
 				strSQL &= " ORDER BY " & strOrderBy
 				Using cmdFill As New SqlCommand(strSQL, scConnection)
 					cmdFill.CommandTimeout = 30
@@ -598,7 +598,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 					End If
 				Next
 				If asWhere.Count > 0 Then strSQL &= " WHERE " & Join(asWhere.ToArray(), " AND ")
-				CheckOrderBy(strOrderBy)
+				CheckOrderBy6(strOrderBy)
 				strSQL &= " ORDER BY " & strOrderBy
 				Using cmdFill As New SqlCommand(strSQL, scConnection)
 					cmdFill.CommandTimeout = 30
@@ -651,7 +651,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 	''' Ensures that an ORDER BY list holds only column names with an optional direction.
 	''' </summary>
 	''' <param name="strOrderBy">The fields to order by and direction (ASC or DESC).</param>
-	Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
+	Private Shared Sub CheckOrderBy6(ByVal strOrderBy As String)
 		' This accepts one or more comma-separated column names, each with optional brackets and
 		' an optional ASC or DESC in any case, for example "[LicenseServerDate] DESC,
 		' LicenseServerKey". Expressions, quotes, semicolons, an empty string and Nothing are

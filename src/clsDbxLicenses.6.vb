@@ -25,7 +25,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet)
         ' Opens its own connection from g_strConnectionString and disposes it before returning.
         ' Rows go into the table named xLicenses in dsDataSet. An existing table of that name
         ' keeps its rows and gets these added, unless a primary key lets rows with matching keys
@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String)
         ' strOrderBy is placed after ORDER BY exactly as given, so it must be complete ORDER BY
         ' text such as "[LicenseDate] DESC". An empty or Nothing value leaves the clause
         ' incomplete, and the call fails with ApplicationException.
@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' Each parameter both filters and names its column, so "@LicenseKey" becomes "[LicenseKey]
         ' = @LicenseKey". With no parameters there is no WHERE clause and every row is returned,
         ' as in the plain Fill.
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' The WHERE clause is built as in Fill, then ORDER BY is appended, since SQL requires
         ' ORDER BY to follow WHERE.
         Try
@@ -216,7 +216,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' String values are matched with LIKE and all other values with "=", and the conditions
         ' are joined with AND. With no parameters every row is returned.
         Try
@@ -272,7 +272,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' This combines FillLike's LIKE or "=" choice per parameter with an ORDER BY clause taken
         ' from strOrderBy.
         Try
@@ -327,7 +327,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with the primary key column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal strLicenseKey As String)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal strLicenseKey As String)
         ' This filters on one key value through a fixed placeholder, so no parameter name checking
         ' is needed.
         Try
@@ -367,7 +367,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with the primary key column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal strLicenseKey As String)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal strLicenseKey As String)
         ' The key filter comes first and strOrderBy follows it, so strOrderBy must be complete
         ' ORDER BY text.
         Try
@@ -410,7 +410,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection)
         ' The caller owns scConnection, which is never opened, closed or disposed here. The data
         ' adapter opens a closed connection for the fill and closes it again, and leaves an open
         ' one open. If a transaction is pending on the connection, use the transaction overloads,
@@ -441,7 +441,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection)
         ' This uses the caller's connection as above, with strOrderBy appended after ORDER BY as
         ' given.
         Try
@@ -471,7 +471,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' The WHERE clause is built from parameter names as in the first parameter Fill, run on
         ' the caller's connection, which stays in the state it was given.
         Try
@@ -514,7 +514,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' This builds WHERE from the parameters, then ORDER BY, on the caller's connection.
         Try
             Dim lstrWhere As New List(Of String)
@@ -556,7 +556,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Sub FillLike(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' String values use LIKE and others "=", as in FillLike, on the caller's connection.
         Try
             Dim lstrWhere As New List(Of String)
@@ -601,7 +601,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' This combines FillLike's filter with strOrderBy, on the caller's connection.
         Try
             Dim lstrWhere As New List(Of String)
@@ -647,7 +647,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with the primary key column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection, ByVal strLicenseKey As String)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection, ByVal strLicenseKey As String)
         ' This is a single key lookup on the caller's connection, which is not opened or closed
         ' here.
         Try
@@ -679,7 +679,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with the primary key column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal strLicenseKey As String)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal strLicenseKey As String)
         ' This is a key lookup with ORDER BY on the caller's connection, and strOrderBy must be
         ' valid ORDER BY text.
         Try
@@ -714,7 +714,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction)
         ' stTransaction must belong to scConnection, and the caller commits or rolls it back.
         ' Running inside it lets the read see that transaction's own uncommitted changes.
         Try
@@ -745,7 +745,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction)
+    Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction)
         Try
             Dim strSQLCommand As String = _
                 "SELECT [LicenseKey], [LicenseValue], [LicenseDate] " & _
@@ -775,7 +775,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     ' Summary: Fill DataSet with with the column set [LicenseKey], [LicenseValue], [LicenseDate]
     '          from table xLicenses.
     ' ************************************************************************************************
-    Friend Overloads Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Sub Fill(ByVal dsDataSet As DataSet, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' The WHERE clause is built from parameter names joined with AND and run inside the
         ' caller's transaction. With no parameters every row is returned.
         Try

@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 	''' <param name="strOrderBy">Comma separated list of columns to sort by.</param>
 	''' <returns>The checked ORDER BY list.</returns>
 	''' <exception cref="ApplicationException">Raised if the list holds anything else.</exception>
-	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
+	Private Shared Function CheckOrderBy5(ByVal strOrderBy As String) As String
 		' Nothing is tested first because IsMatch does not accept a null input. An empty or blank
 		' list also fails, because each item needs at least one word character.
 		If strOrderBy Is Nothing OrElse Not rxOrderBy.IsMatch(strOrderBy) Then
@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 			' CheckOrderBy runs while the text is built, before any command exists, so a bad list
 			' fails without a round trip to the server. Its ApplicationException is then wrapped
 			' again by the catch below.
-			strCommand = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes] ORDER BY " & CheckOrderBy(strOrderBy)
+			strCommand = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes] ORDER BY " & CheckOrderBy5(strOrderBy)
 
 			' Create command object.
 			Using cmTmp As New SqlCommand(strCommand, scConnection, stTransaction)
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 
 			' ORDER BY must follow the WHERE clause, so it is appended only after all criteria.
 			' The list is checked before the command is created.
-			strCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			strCommand &= " ORDER BY " & CheckOrderBy5(strOrderBy)
 
 			' Create command object.
 			Using cmTmp As New SqlCommand(strCommand, scConnection, stTransaction)
@@ -479,7 +479,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 
 			' The sort is appended after the WHERE clause and checked before the command is
 			' created. An invalid list raises before anything reaches the server.
-			strCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			strCommand &= " ORDER BY " & CheckOrderBy5(strOrderBy)
 
 			' Create command object.
 			Using cmTmp As New SqlCommand(strCommand, scConnection, stTransaction)
@@ -564,7 +564,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 			' The sort list is checked even though the filter is a single ID. An invalid list
 			' raises before the query runs.
 			strCommand = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes]" & _
-										" WHERE [PostcodeID] = @PostcodeID ORDER BY " & CheckOrderBy(strOrderBy)
+										" WHERE [PostcodeID] = @PostcodeID ORDER BY " & CheckOrderBy5(strOrderBy)
 
 			' Create command object.
 			Using cmTmp As New SqlCommand(strCommand, scConnection, stTransaction)
@@ -642,7 +642,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 		Try
 			' The list is checked before the command exists. Only column names, optional
 			' qualifiers and ASC or DESC can follow ORDER BY.
-			strCommand = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes] ORDER BY " & CheckOrderBy(strOrderBy)
+			strCommand = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes] ORDER BY " & CheckOrderBy5(strOrderBy)
 
 			' Create command object.
 			Using cmTmp As New SqlCommand(strCommand, scConnection, stTransaction)
@@ -761,7 +761,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 
 			' ORDER BY goes after the WHERE clause. A rejected list is wrapped by the catch below
 			' like any other error.
-			strCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			strCommand &= " ORDER BY " & CheckOrderBy5(strOrderBy)
 
 			' Create command object.
 			Using cmTmp As New SqlCommand(strCommand, scConnection, stTransaction)
@@ -891,7 +891,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 
 			' ORDER BY goes after the WHERE clause, and the list is checked before any command is
 			' created.
-			strCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			strCommand &= " ORDER BY " & CheckOrderBy5(strOrderBy)
 
 			' Create command object.
 			Using cmTmp As New SqlCommand(strCommand, scConnection, stTransaction)

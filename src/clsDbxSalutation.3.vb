@@ -31,7 +31,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataSetLike: Retrieves records meeting specified criteria, using LIKE for string values.
   '   Ret: Dataset containing the records
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsxSalutation
+  Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsxSalutation
     Try
       Dim lst As New List(Of String)
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]"
@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataSetLikeSort: Retrieves records meeting specified criteria, using LIKE for string values.
   '   Ret: Dataset containing the records, in the order specified
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsxSalutation
+  Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsxSalutation
     Try
       Dim lst As New List(Of String)
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]"
@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataSet: Retrieves records meeting specified criteria.
   '   Ret: Dataset containing the records
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataSet(ByVal lngSalutationID As Long) As clsDsxSalutation
+  Friend Shared Function GetDataSet(ByVal lngSalutationID As Long) As clsDsxSalutation
     Try
       ' The ID is passed as a parameter, so this query text is fixed and needs no validation.
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation] WHERE [SalutationID] = @SalutationID"
@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataSetSort: Retrieves records meeting specified criteria.
   '   Ret: Dataset containing the records, in the order specified
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal lngSalutationID As Long) As clsDsxSalutation
+  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal lngSalutationID As Long) As clsDsxSalutation
     Try
       ' The check runs before the query text is built, so a rejected sort clause never reaches the
       ' server.
@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetRecord: Retrieves records meeting specified criteria.
   '   Ret: Dataset containing the record
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetRecord(ByVal lngSalutationID As Long) As clsDsxSalutation
+  Friend Shared Function GetRecord(ByVal lngSalutationID As Long) As clsDsxSalutation
     Try
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation] WHERE [SalutationID] = @SalutationID"
       Using cnSql As New SqlConnection(g_strConnectionString)
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetRecord: Retrieves a record meeting specified criteria.
   '   Ret: Dataset containing the record
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsxSalutation
+  Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsxSalutation
     Try
       Dim lst As New List(Of String)
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]"
@@ -261,7 +261,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetRecordLike: Retrieves a record meeting specified criteria, using LIKE for string values.
   '   Ret: Dataset containing the record
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsxSalutation
+  Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsxSalutation
     Try
       Dim lst As New List(Of String)
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]"
@@ -300,7 +300,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataRow: Retrieve the first record meeting specified criteria.
   '   Ret: DataRow containing the first record, or Nothing if no matching record
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrxSalutation
+  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrxSalutation
     ' Nothing is returned when no row matches. Errors are not signalled by Nothing; they still
     ' raise an ApplicationException.
     GetDataRow = Nothing
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataRow: Retrieve the first record meeting specified criteria.
   '   Ret: DataRow containing the first record, or Nothing if no matching record
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrxSalutation
+  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrxSalutation
     ' Nothing is returned when no row matches all the given parameters. With no parameters, the
     ' first row of the whole table is returned.
     GetDataRow = Nothing
@@ -375,7 +375,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataRowLike: Retrieves the first record meeting specified criteria, using LIKE for string values.
   '   Ret: DataRow containing the first record, or Nothing if no matching record
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrxSalutation
+  Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrxSalutation
     ' Nothing is returned when no row matches the given criteria.
     GetDataRowLike = Nothing
     Try
@@ -418,7 +418,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataRow: Retrieve the first record meeting specified criteria.
   '   Ret: DataRow containing the first record, or Nothing if no matching record
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal lngSalutationID As Long) As clsDrxSalutation
+  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal lngSalutationID As Long) As clsDrxSalutation
     GetDataRow = Nothing
     Try
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation] WHERE [SalutationID] = @SalutationID"
@@ -449,7 +449,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataTable: Retrieves records meeting specified criteria.
   '   Ret: Datatable containing the records
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtxSalutation
+  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtxSalutation
     Try
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]"
 
@@ -477,7 +477,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataTableSort: Retrieves records meeting specified criteria.
   '   Ret: Datatable containing the records, in the order specified
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtxSalutation
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtxSalutation
     Try
       ' Validation comes first, so an invalid sort clause fails before the command is created.
       CheckOrderBy(strOrderBy)
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataTable: Retrieves multiple records meeting specified criteria.
   '   Ret: Datatable containing the records
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxSalutation
+  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxSalutation
     Try
       Dim lst As New List(Of String)
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]"
@@ -536,7 +536,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataTableSort: Retrieves multiple records meeting specified criteria.
   '   Ret: Datatable containing the records, in the order specified
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxSalutation
+  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxSalutation
     Try
       Dim lst As New List(Of String)
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]"
@@ -572,7 +572,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
   ' GetDataTableLike: Retrieves records meeting specified criteria, using LIKE for string values.
   '   Ret: Datatable containing the records
   '---------------------------------------------------------------------------------------
-  Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxSalutation
+  Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxSalutation
     Try
       Dim lst As New List(Of String)
       Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]"

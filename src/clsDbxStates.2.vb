@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="aspParams">A parameter array of SqlParameter objects.</param>
     ''' <returns>A clsDrxStates object.</returns>
     ''' <remarks>The search parameters are built from the array. Only the first row is returned. WHERE [ParameterName] = ParameterName.</remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrxStates
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrxStates
         ' Stays Nothing when no row matches. When several rows match, only the first is kept, and
         ' with no ORDER BY that is whichever row SQL Server returns first.
         Dim drx As clsDrxStates = Nothing
@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="aspParams">A parameter array of SqlParameter objects.</param>
     ''' <returns>A clsDrxStates object.</returns>
     ''' <remarks>If the select command returns no rows, then 'Nothing' is returned.</remarks>
-    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrxStates
+    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrxStates
         ' Returns Nothing when no row matches. Otherwise it returns the first row SQL Server sends
         ' back, with no ORDER BY applied.
         Dim drx As clsDrxStates = Nothing
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' </summary>
     ''' <returns>A clsDrxStates object.</returns>
     ''' <remarks>If the select command returns no rows, then 'Nothing' is returned.</remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal lngStateID As Long) As clsDrxStates
+    Friend Shared Function GetDataRow(ByVal lngStateID As Long) As clsDrxStates
         ' lngStateID is a Long, so StateID is compared against a bigint parameter. Nothing is
         ' returned for an ID that has no row.
         Dim drx As clsDrxStates = Nothing
@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' </summary>
     ''' <returns>A clsDtxStates object.</returns>
     ''' <remarks>No schema, sort order, or WHERE are applied.</remarks>
-    Friend Overloads Shared Function GetDataTable() As clsDtxStates
+    Friend Shared Function GetDataTable() As clsDtxStates
         ' dtx is assigned only inside the Try. Every failure path throws, so the Return below
         ' never hands back an unassigned table. An empty xStates yields an empty table, not
         ' Nothing.
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="strOrderBy">The sort order to to apply to the query.</param>
     ''' <returns>A clsDtxStates object.</returns>
     ''' <remarks>No schema or WHERE are applied. ORDER BY [strOrderBy] is appended.</remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtxStates
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtxStates
         ' ValidateOrderBy runs while the query string is built, before any connection opens. A
         ' rejected sort order is therefore wrapped by the catch below like any other error.
         Dim dtx As clsDtxStates
@@ -260,7 +260,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="aspParams">A parameter array of SqlParameter objects.</param>
     ''' <returns>A clsDtxStates object.</returns>
     ''' <remarks>No schema or order are applied. WHERE [ParameterName] = ParameterName is appended.</remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxStates
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxStates
         ' With an empty array the whole table is returned. Each supplied parameter narrows the
         ' result through an AND condition on the column of the same name.
         Dim dtx As clsDtxStates
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="aspParams">A parameter array of SqlParameter objects.</param>
     ''' <returns>A clsDtxStates object.</returns>
     ''' <remarks>No schema is applied. WHERE [ParameterName] = ParameterName. ORDER BY strOrderBy.</remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxStates
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxStates
         ' The same name-to-column rule applies here. The sort text is checked by ValidateOrderBy,
         ' but the parameter names are checked only for their leading '@'.
         Dim dtx As clsDtxStates
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="aspParams">A parameter array of SqlParameter objects.</param>
     ''' <returns>A clsDtxStates object.</returns>
     ''' <remarks>No schema or order are applied. WHERE [ParameterName] LIKE ParameterName or [ParameterName] = ParameterName is appended.</remarks>
-    Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxStates
+    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxStates
         ' String values use LIKE and all others use "=". A mix of both is allowed, and every
         ' condition is joined with AND.
         Dim dtx As clsDtxStates
@@ -417,7 +417,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="aspParams">A parameter array of SqlParameter objects.</param>
     ''' <returns>A clsDtxStates object.</returns>
     ''' <remarks>No schema is applied. WHERE [ParameterName] LIKE ParameterName or [ParameterName] = ParameterName. ORDER BY strOrderBy.</remarks>
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxStates
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxStates
         Dim dtx As clsDtxStates
         Try
             ' Build query.
@@ -472,7 +472,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' </summary>
     ''' <returns>A clsDtxStates object.</returns>
     ''' <remarks>No schema or order are applied. WHERE [PrimaryKey] = PrimaryKey is appended.</remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal lngStateID As Long) As clsDtxStates
+    Friend Shared Function GetDataTable(ByVal lngStateID As Long) As clsDtxStates
         ' Unlike GetDataRow, this returns a table rather than Nothing: it holds zero rows when no
         ' state has this ID.
         Dim dtx As clsDtxStates
@@ -512,7 +512,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="strOrderBy">The sort order to to apply to the query.</param>
     ''' <returns>A clsDtxStates object.</returns>
     ''' <remarks>No schema is applied. WHERE [PrimaryKey] = PrimaryKey. ORDER BY strOrderBy.</remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal lngStateID As Long) As clsDtxStates
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal lngStateID As Long) As clsDtxStates
         ' The sort applies only to the rows that match this one StateID.
         Dim dtx As clsDtxStates
         Try
@@ -552,7 +552,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' </summary>
     ''' <returns>A clsDsxStates object.</returns>
     ''' <remarks>The default table schema is applied. No sort order. No WHERE is applied.</remarks>
-    Friend Overloads Shared Function GetDataSet() As clsDsxStates
+    Friend Shared Function GetDataSet() As clsDsxStates
         ' Fill targets the table named "xStates". That name must match the typed table in
         ' clsDsxStates for the rows to land there; any other name makes Fill add a separate
         ' untyped table to the dataset.
@@ -589,7 +589,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' </summary>
     ''' <returns>A clsDsxStates object.</returns>
     ''' <remarks>The default table schema is applied. Supplied sort order. No WHERE is applied.</remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsxStates
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsxStates
         Dim dsx As clsDsxStates
         Try
             ' Build query.
@@ -624,7 +624,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="aspParams">A parameter array of SqlParameter objects.</param>
     ''' <returns>A clsDsxStates object.</returns>
     ''' <remarks>The default table schema is applied. No sort order. WHERE [ParameterName] = ParameterName is appended.</remarks>
-    Friend Overloads Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsxStates
+    Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsxStates
         ' Same rules as the table methods: parameter names become column names, and conditions are
         ' joined with AND. The result is a dataset whose "xStates" table holds the rows.
         Dim dsx As clsDsxStates
@@ -673,7 +673,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="aspParams">A parameter array of SqlParameter objects.</param>
     ''' <returns>A clsDsxStates object.</returns>
     ''' <remarks>The default table schema is applied. WHERE [ParameterName] = ParameterName. ORDER BY strOrderBy.</remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsxStates
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsxStates
         Dim dsx As clsDsxStates
         Try
             ' Build query.
@@ -720,7 +720,7 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="aspParams">A parameter array of SqlParameter objects.</param>
     ''' <returns>A clsDsxStates object.</returns>
     ''' <remarks>The default table schema is applied. WHERE [ParameterName] LIKE ParameterName or [ParameterName] = ParameterName is appended.</remarks>
-    Friend Overloads Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsxStates
+    Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsxStates
         ' String parameters match with LIKE and the caller supplies the wildcards. Other values,
         ' including Nothing, use "=".
         Dim dsx As clsDsxStates

@@ -145,7 +145,7 @@ Partial Friend NotInheritable Class clsDbxStatus
         Try
             ' CheckOrderBy runs before the connection is opened, so a bad sort expression fails
             ' without any database round trip.
-            Dim lsSingleSql As String = "SELECT [StatusID], [StatusName] FROM [xStatus] ORDER BY " & CheckOrderBy(strOrderBy)
+            Dim lsSingleSql As String = "SELECT [StatusID], [StatusName] FROM [xStatus] ORDER BY " & CheckOrderBy6(strOrderBy)
 
             Using sqlconn As New SqlConnection(g_strConnectionString)
                 sqlconn.Open()
@@ -241,7 +241,7 @@ Partial Friend NotInheritable Class clsDbxStatus
 
             ' The sort expression is validated only after the parameter names have been checked.
             ' Either failure is raised before any connection is opened.
-            lsSingleSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            lsSingleSql &= " ORDER BY " & CheckOrderBy6(strOrderBy)
 
             ' Retrieve just the one record requested
             Using sqlConn As New SqlConnection(g_strConnectionString)
@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbxStatus
                 lsSingleSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
-            lsSingleSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            lsSingleSql &= " ORDER BY " & CheckOrderBy6(strOrderBy)
 
             ' Retrieve just the one record requested
             Using sqlConn As New SqlConnection(g_strConnectionString)
@@ -415,7 +415,7 @@ Partial Friend NotInheritable Class clsDbxStatus
             Dim lsSingleSql As String
 
             ' Build the SQL to retrieve only the one requested record
-            lsSingleSql = "SELECT [StatusID], [StatusName] FROM [xStatus] WHERE [StatusID] = @StatusID ORDER BY " & CheckOrderBy(strOrderBy)
+            lsSingleSql = "SELECT [StatusID], [StatusName] FROM [xStatus] WHERE [StatusID] = @StatusID ORDER BY " & CheckOrderBy6(strOrderBy)
 
             ' Retrieve just the one record requested
             Using sqlConn As New SqlConnection(g_strConnectionString)
@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class clsDbxStatus
             Dim lsSingleSql As String
 
             ' Build the SQL to retrieve only the one requested record
-            lsSingleSql = "SELECT [StatusID], [StatusName] FROM [xStatus] ORDER BY " & CheckOrderBy(strOrderBy)
+            lsSingleSql = "SELECT [StatusID], [StatusName] FROM [xStatus] ORDER BY " & CheckOrderBy6(strOrderBy)
 
             ' Use the passed-in connection to retrieve records
             Using sqlCmd As New SqlCommand(lsSingleSql, scConnection)
@@ -565,7 +565,7 @@ Partial Friend NotInheritable Class clsDbxStatus
                 lsSingleSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
-            lsSingleSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            lsSingleSql &= " ORDER BY " & CheckOrderBy6(strOrderBy)
 
             ' Retrieve just the one record requested
             Using sqlCmd As New SqlCommand(lsSingleSql, scConnection)
@@ -657,7 +657,7 @@ Partial Friend NotInheritable Class clsDbxStatus
                 lsSingleSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
-            lsSingleSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            lsSingleSql &= " ORDER BY " & CheckOrderBy6(strOrderBy)
 
             ' Retrieve just the one record requested
             Using sqlCmd As New SqlCommand(lsSingleSql, scConnection)
@@ -717,7 +717,7 @@ Partial Friend NotInheritable Class clsDbxStatus
             Dim lsSingleSql As String
 
             ' Build the SQL to retrieve only the one requested record
-            lsSingleSql = "SELECT [StatusID], [StatusName] FROM [xStatus] WHERE [StatusID] = @StatusID ORDER BY " & CheckOrderBy(strOrderBy)
+            lsSingleSql = "SELECT [StatusID], [StatusName] FROM [xStatus] WHERE [StatusID] = @StatusID ORDER BY " & CheckOrderBy6(strOrderBy)
 
             ' Retrieve just the one record requested
             Using sqlCmd As New SqlCommand(lsSingleSql, scConnection)
@@ -777,7 +777,7 @@ Partial Friend NotInheritable Class clsDbxStatus
             Dim lsSingleSql As String
 
             ' Build the SQL to retrieve only the one requested record
-            lsSingleSql = "SELECT [StatusID], [StatusName] FROM [xStatus] ORDER BY " & CheckOrderBy(strOrderBy)
+            lsSingleSql = "SELECT [StatusID], [StatusName] FROM [xStatus] ORDER BY " & CheckOrderBy6(strOrderBy)
 
             ' Use the passed-in connection to retrieve records
             Using sqlCmd As New SqlCommand(lsSingleSql, scConnection, stTransaction)
@@ -797,7 +797,7 @@ Partial Friend NotInheritable Class clsDbxStatus
     End Sub
 
     ' Accepts only a list of column names, each optionally followed by ASC or DESC
-    Private Shared Function CheckOrderBy(strOrderBy As String) As String
+    Private Shared Function CheckOrderBy6(strOrderBy As String) As String
         ' Nothing is read as an empty string, and an empty item never matches, so Nothing, "" or a
         ' trailing comma all throw. The caller's catch then wraps this ArgumentException in an
         ' ApplicationException.

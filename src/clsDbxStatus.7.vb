@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbxStatus
 	''' <remarks>
 	''' Processing is done via straight SQL statements.
 	''' </remarks>
-	Friend Overloads Shared Sub Fill(ByVal dsDataSet As System.Data.DataSet, _
+	Friend Shared Sub Fill(ByVal dsDataSet As System.Data.DataSet, _
 	  ByVal scConnection As System.Data.SqlClient.SqlConnection, _
 	  ByVal stTransaction As System.Data.SqlClient.SqlTransaction, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter)
 
@@ -252,7 +252,7 @@ Partial Friend NotInheritable Class clsDbxStatus
 	''' <remarks>
 	''' Processing is done via straight SQL statements.
 	''' </remarks>
-	Friend Overloads Shared Sub Fill(ByVal dsDataSet As System.Data.DataSet, _
+	Friend Shared Sub Fill(ByVal dsDataSet As System.Data.DataSet, _
 	  ByVal scConnection As System.Data.SqlClient.SqlConnection, _
 	  ByVal stTransaction As System.Data.SqlClient.SqlTransaction, ByVal lngStatusID As Long)
 

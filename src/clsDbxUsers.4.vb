@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtxUsers
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtxUsers
         Try
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
             Using scmd As New SqlCommand(sql, scConnection)
@@ -35,11 +35,11 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtxUsers
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtxUsers
         Try
             ' The sort expression is checked against the column list before it is placed in the
             ' SQL.
-            Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] ORDER BY " & ValidateOrderBy4(strOrderBy)
             Using scmd As New SqlCommand(sql, scConnection)
                 scmd.CommandTimeout = 30
                 Using sda As New SqlDataAdapter(scmd)
@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
         Try
             Dim asbWhere As New List(Of String)
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
@@ -96,7 +96,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
         Try
             Dim asbWhere As New List(Of String)
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbxUsers
                 sql &= " WHERE " & Join(asbWhere.ToArray, " AND ")
             End If
             ' ORDER BY must follow WHERE, so it is appended after the filter clause.
-            sql &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            sql &= " ORDER BY " & ValidateOrderBy4(strOrderBy)
             Using scmd As New SqlCommand(sql, scConnection)
                 scmd.CommandTimeout = 30
                 scmd.Parameters.AddRange(aspParams)
@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
         Try
             Dim asbWhere As New List(Of String)
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
@@ -173,7 +173,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
         Try
             Dim asbWhere As New List(Of String)
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
@@ -194,7 +194,7 @@ Partial Friend NotInheritable Class clsDbxUsers
             End If
             ' The sort is validated after the filter clauses are built, and it still throws inside
             ' Try.
-            sql &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            sql &= " ORDER BY " & ValidateOrderBy4(strOrderBy)
             Using scmd As New SqlCommand(sql, scConnection)
                 scmd.CommandTimeout = 30
                 scmd.Parameters.AddRange(aspParams)
@@ -212,7 +212,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves a specific record matching the specified primary key value(s)
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal lngUserID As Long) As clsDtxUsers
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal lngUserID As Long) As clsDtxUsers
         Try
             ' Filters on a single UserID. An ID that is not present yields an empty table, not an
             ' error.
@@ -235,10 +235,10 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves a specific record matching the specified primary key value(s)
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngUserID As Long) As clsDtxUsers
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngUserID As Long) As clsDtxUsers
         Try
             ' The sort only orders rows that share the one UserID.
-            Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] WHERE [UserID] = @UserID ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] WHERE [UserID] = @UserID ORDER BY " & ValidateOrderBy4(strOrderBy)
             Using scmd As New SqlCommand(sql, scConnection)
                 scmd.CommandTimeout = 30
                 ' The key is passed as a parameter. Only the sort column is concatenated into the
@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsxUsers
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsxUsers
         Try
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
             Using scmd As New SqlCommand(sql, scConnection)
@@ -279,9 +279,9 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsxUsers
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsxUsers
         Try
-            Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] ORDER BY " & ValidateOrderBy4(strOrderBy)
             Using scmd As New SqlCommand(sql, scConnection)
                 scmd.CommandTimeout = 30
                 Using sda As New SqlDataAdapter(scmd)
@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
         Try
             Dim asbWhere As New List(Of String)
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
@@ -331,7 +331,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
         Try
             Dim asbWhere As New List(Of String)
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbxUsers
                 sql &= " WHERE " & Join(asbWhere.ToArray, " AND ")
             End If
             ' The validated sort goes after WHERE.
-            sql &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            sql &= " ORDER BY " & ValidateOrderBy4(strOrderBy)
             Using scmd As New SqlCommand(sql, scConnection)
                 scmd.CommandTimeout = 30
                 scmd.Parameters.AddRange(aspParams)
@@ -364,7 +364,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
+    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
         Try
             Dim asbWhere As New List(Of String)
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
@@ -400,7 +400,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
         Try
             Dim asbWhere As New List(Of String)
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
@@ -420,7 +420,7 @@ Partial Friend NotInheritable Class clsDbxUsers
                 sql &= " WHERE " & Join(asbWhere.ToArray, " AND ")
             End If
             ' The sort is appended after the LIKE and '=' conditions.
-            sql &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            sql &= " ORDER BY " & ValidateOrderBy4(strOrderBy)
             Using scmd As New SqlCommand(sql, scConnection)
                 scmd.CommandTimeout = 30
                 scmd.Parameters.AddRange(aspParams)
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves a specific record matching the specified primary key value(s)
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal lngUserID As Long) As clsDsxUsers
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal lngUserID As Long) As clsDsxUsers
         Try
             ' An absent UserID leaves the data set's xUsers table empty.
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] WHERE [UserID] = @UserID"
@@ -459,10 +459,10 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves a specific record matching the specified primary key value(s)
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngUserID As Long) As clsDsxUsers
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngUserID As Long) As clsDsxUsers
         Try
             ' The key is parameterised, and the sort is checked against the column list.
-            Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] WHERE [UserID] = @UserID ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] WHERE [UserID] = @UserID ORDER BY " & ValidateOrderBy4(strOrderBy)
             Using scmd As New SqlCommand(sql, scConnection)
                 scmd.CommandTimeout = 30
                 scmd.Parameters.AddWithValue("@UserID", lngUserID)
@@ -480,7 +480,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves a specific record matching the specified primary key value(s)
     ''' </summary>
-    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal lngUserID As Long) As clsDsxUsers
+    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal lngUserID As Long) As clsDsxUsers
         Try
             ' Runs the same query as GetDataSet by key. An absent ID gives an empty xUsers table
             ' in the returned data set.
@@ -504,7 +504,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Retrieves all records matching the specified criteria
     ''' </summary>
-    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
+    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
         Try
             Dim asbWhere As New List(Of String)
             Dim sql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
@@ -537,7 +537,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     ''' <summary>
     ''' Checks a sort expression against the columns of the table and returns it in bracketed form
     ''' </summary>
-    Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
+    Private Shared Function ValidateOrderBy4(ByVal strOrderBy As String) As String
         ' Only these columns may appear in ORDER BY. The result is pasted into the SQL text rather
         ' than passed as a parameter, so anything outside this list is refused.
         Dim astrColumns() As String = {"UserID", "UserName", "UserPassword", "UserIsActive", "PrivilegeID"}

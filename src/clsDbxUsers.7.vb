@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 	Private Shared ReadOnly s_astrSortColumns() As String = {"UserID", "UserName", "UserPassword", "UserIsActive", "PrivilegeID"}
 
 	''' <summary>Build an ORDER BY list from a sort clause such as "ColumnName1, ColumnName2 DESC".</summary>
-	Private Shared Function BuildOrderBy(ByVal strOrderBy As String) As String
+	Private Shared Function BuildOrderBy7(ByVal strOrderBy As String) As String
 		Dim strTerms As New Generic.List(Of String)
 		For Each strPart As String In If(strOrderBy, "").Split(","c)
 			' Each comma-separated term must be a column alone or a column followed by one
@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 			If strWheres.Count > 0 Then strSql += " WHERE " + Join(strWheres.ToArray(), " AND ")
 			' ORDER BY must follow the WHERE clause. BuildOrderBy throws on an invalid clause
 			' before any query is sent, and the catch below wraps that error.
-			strSql += " ORDER BY " + BuildOrderBy(strOrderBy)
+			strSql += " ORDER BY " + BuildOrderBy7(strOrderBy)
 
 			Using sqlCmd As New SqlCommand(strSql, scConnection)
 				sqlCmd.CommandTimeout = 30
@@ -246,7 +246,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 			Next
 			If strWheres.Count > 0 Then strSql += " WHERE " + Join(strWheres.ToArray(), " AND ")
 			' The WHERE clause is built first so that ORDER BY comes last in the statement.
-			strSql += " ORDER BY " + BuildOrderBy(strOrderBy)
+			strSql += " ORDER BY " + BuildOrderBy7(strOrderBy)
 
 			Using sqlCmd As New SqlCommand(strSql, scConnection)
 				sqlCmd.CommandTimeout = 30
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 		Try
 			' BuildOrderBy runs inside the Try, so an invalid sort clause arrives wrapped, and
 			' nothing is sent to the server.
-			Dim cstrSQL As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] WHERE [UserID] = @UserID ORDER BY " + BuildOrderBy(strOrderBy)
+			Dim cstrSQL As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] WHERE [UserID] = @UserID ORDER BY " + BuildOrderBy7(strOrderBy)
 			Using sqlCmd As New SqlCommand(cstrSQL, scConnection)
 				sqlCmd.CommandTimeout = 30
 				sqlCmd.Parameters.AddWithValue _
@@ -382,7 +382,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 			' Create the SQL query string in form: 
 			'SELECT * FROM [xUsers] ORDER BY ColumnName
 			'=====================================================================
-			Dim strSql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] ORDER BY " + BuildOrderBy(strOrderBy)
+			Dim strSql As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] ORDER BY " + BuildOrderBy7(strOrderBy)
 
 			Using sqlCmd As New SqlCommand(strSql, scConnection, stTransaction)
 				sqlCmd.CommandTimeout = 30
@@ -472,7 +472,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 				strWheres.Add("[" + sp.ParameterName.Trim("@"c) + "] = " + sp.ParameterName)
 			Next
 			If strWheres.Count > 0 Then strSql += " WHERE " + Join(strWheres.ToArray(), " AND ")
-			strSql += " ORDER BY " + BuildOrderBy(strOrderBy)
+			strSql += " ORDER BY " + BuildOrderBy7(strOrderBy)
 
 			Using sqlCmd As New SqlCommand(strSql, scConnection, stTransaction)
 				sqlCmd.CommandTimeout = 30
@@ -566,7 +566,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 			Next
 			If strWheres.Count > 0 Then strSql += " WHERE " + Join(strWheres.ToArray(), " AND ")
 			' The WHERE clause is built first so that ORDER BY comes last in the statement.
-			strSql += " ORDER BY " + BuildOrderBy(strOrderBy)
+			strSql += " ORDER BY " + BuildOrderBy7(strOrderBy)
 
 			Using sqlCmd As New SqlCommand(strSql, scConnection, stTransaction)
 				sqlCmd.CommandTimeout = 30

@@ -37,10 +37,10 @@ Friend Class clsDsxPostcodes
         If (IsBinarySerialized(info, context) = True) Then
             InitVars(False)
 
-            Dim schameChangedEventHandler As System.ComponentModel.CollectionChangeEventHandler = AddressOf SchemaChanged
+            Dim schameChangedEventHandler2 As System.ComponentModel.CollectionChangeEventHandler = AddressOf SchemaChanged
 
-            AddHandler Tables.CollectionChanged, schameChangedEventHandler
-            AddHandler Relations.CollectionChanged, schameChangedEventHandler
+            AddHandler Tables.CollectionChanged, schameChangedEventHandler2
+            AddHandler Relations.CollectionChanged, schameChangedEventHandler2
 
             Return
         End If

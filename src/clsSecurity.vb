@@ -39,7 +39,7 @@ Public Class clsSecurity
             myWriter.Write(InputStream, 0, InputStream.Length)
             myWriter.FlushFinalBlock()
             myWriter.Close()
-            strEnc = Convert.ToBase64String(EncryptedStream.ToArray())
+            strEnc = System.Convert.ToBase64String(EncryptedStream.ToArray())
         Catch ex As Exception
             ExceptionHandler(ex)
         End Try

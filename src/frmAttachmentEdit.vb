@@ -4,7 +4,7 @@ Public Class frmAttachmentEdit
         ' Types must be bound before PopulateForm sets cboType.Value, or the stored type ID has no
         ' row to match.
         PopulateAttachmentType()
-        PopulateForm(g_lngAttachmentForiegnID)
+        PopulateForm(g_lngAttachmentID)
 
     End Sub
 
@@ -36,7 +36,7 @@ Public Class frmAttachmentEdit
 
         Dim dsAttachment As New DataSet
 
-        dsAttachment = clsDatabaseFunctions.AttachmentGetDataset(lngAttachmentID)
+        dsAttachment = clsDbxAttachment.GetDataSet(lngAttachmentID)
 
         ' Only the first row is used; with no rows the form stays blank.
         If dsAttachment.Tables(0).Rows.Count > 0 Then

@@ -34,25 +34,25 @@ Public Class frmAttachmentView
             Case "Insert"
                 ' Zero goes to the edit dialog; after OK the global is read back to select
                 ' whatever ID it then holds.
-                ApplicationVariables.g_lngAttachmentTypeID = 0
+                ApplicationVariables.g_lngAttachmentID = 0
                 Using frm As New frmAttachmentEdit
                     res = frm.ShowDialog
                 End Using
                 If res = DialogResult.OK Then
                     PopulateDG(CInt(ApplicationVariables.g_lngAttachmentForiegnID))
-                    uspGrid.SelectedID = ApplicationVariables.g_lngAttachmentTypeID
+                    uspGrid.SelectedID = ApplicationVariables.g_lngAttachmentID
                 End If
             Case "Update"
                 If dg.ActiveRow Is Nothing Then
                     Exit Sub
                 End If
-                ApplicationVariables.g_lngAttachmentTypeID = uspGrid.SelectedID
+                ApplicationVariables.g_lngAttachmentID = uspGrid.SelectedID
                 Using frm As New frmAttachmentEdit
                     res = frm.ShowDialog
                 End Using
                 If res = DialogResult.OK Then
                     ' Unlike Insert, the selection is set before the reload.
-                    uspGrid.SelectedID = ApplicationVariables.g_lngAttachmentTypeID
+                    uspGrid.SelectedID = ApplicationVariables.g_lngAttachmentID
                     PopulateDG(CInt(ApplicationVariables.g_lngAttachmentForiegnID))
                 End If
             Case "Delete"

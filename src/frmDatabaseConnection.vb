@@ -44,7 +44,7 @@ Public Class frmDatabaseConnection
                 g_strConnectionString = connectionString.ConnectionString
 
                 ' save strings to application settings
-                g_AppSettings.SaveSettings()
+                SaveConnectionSettings(g_strConnectionString)
 
                 ' Yes closes the modal dialog and tells the caller the settings were saved; the
                 ' Exit button returns No.

@@ -84,11 +84,7 @@ Public Class frmDatabaseEnterprise
 
                         'Save connection string to app settings as current connection string
 
-                        g_strConnectionString = strConnectionString
-                        g_AppSettings.SaveSettings()
-
-                        g_strConnectionString = strConnectionString
-                        g_AppSettings.SaveSettings()
+                        SaveConnectionSettings(strConnectionString)
 
                         ' Setting DialogResult closes the modal dialog. Callers check for Yes, not
                         ' OK.

@@ -53,7 +53,7 @@ Public Class frmItemTypeView
         PopulateDG()
     End Sub
 
-    Private Sub UltraExplorerBar1_ItemClick(sender As Object, e As ItemEventArgs) Handles UltraExplorerBar1.ItemClick
+    Private Sub UltraExplorerBar1_ItemClick(sender As Object, e As UltraWinExplorerBar.ItemEventArgs) Handles UltraExplorerBar1.ItemClick
         ' Actions are matched on the item's display text, so renaming an item in the designer
         ' stops that action from running.
         Select Case e.Item.Text

@@ -170,7 +170,7 @@ Public Class frmItemView
 
                                     'Refresh the grid.
                                     Call PopulateDG(Me.txtItemCode.Text, Me.txtItemDescription.Text, Me.cboItemSupplier.Text)
-                                    uspGrid.SelectedID = m_lngItemID
+                                    uspGrid.SelectedID = objItem.ItemID
 
                                 Else
                                     'Nothing.

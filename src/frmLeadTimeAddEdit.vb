@@ -1,13 +1,14 @@
 Public Class frmLeadTimeAddEdit
     ''' <summary>
     ''' -1 means add mode: nothing is loaded, and saving inserts a new row instead of updating.
+    ''' Callers pass an empty combo's 0, which also means add mode.
     ''' </summary>
     Private m_lngLeadTimeID As Long = -1
     Public Sub New(Optional ByVal lngLeadTimeID As Long = -1)
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
-        m_lngLeadTimeID = lngLeadTimeID
+        If lngLeadTimeID <> 0 Then m_lngLeadTimeID = lngLeadTimeID
     End Sub
 
     Private Sub frmLeadTimeAddEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

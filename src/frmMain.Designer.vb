@@ -66,6 +66,12 @@ Partial Class frmMain
         Dim UltraExplorerBarItem13 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem()
         Dim Appearance45 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim Appearance46 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim UltraExplorerBarItem16 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem()
+        Dim Appearance50 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim Appearance51 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim UltraExplorerBarItem17 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem()
+        Dim Appearance52 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim Appearance53 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim UltraExplorerBarGroup4 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup()
         Dim UltraExplorerBarItem14 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem()
         Dim Appearance47 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
@@ -85,6 +91,21 @@ Partial Class frmMain
         Dim Appearance39 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim ButtonTool6 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Database")
         Dim Appearance40 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim ButtonTool7 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Database Setup")
+        Dim ButtonTool8 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Activate Software")
+        Dim ButtonTool9 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Check For Updates")
+        Dim ButtonTool10 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("About")
+        Dim ButtonTool11 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Exit")
+        Dim ButtonTool12 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Database Setup")
+        Dim Appearance54 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim ButtonTool13 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Activate Software")
+        Dim Appearance55 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim ButtonTool14 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Check For Updates")
+        Dim Appearance56 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim ButtonTool15 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("About")
+        Dim Appearance57 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim ButtonTool16 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Exit")
+        Dim Appearance58 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Me.imlLoadingAnimation = New System.Windows.Forms.ImageList(Me.components)
         Me.timLoadingAnimation = New System.Windows.Forms.Timer(Me.components)
         Me.UltraTabbedMdiManager1 = New Infragistics.Win.UltraWinTabbedMdi.UltraTabbedMdiManager(Me.components)
@@ -223,7 +244,19 @@ Partial Class frmMain
         Appearance46.Image = Global.My.Resources.Resources.Settings24
         UltraExplorerBarItem13.Settings.AppearancesSmall.Appearance = Appearance46
         UltraExplorerBarItem13.Text = "Message Template"
-        UltraExplorerBarGroup3.Items.AddRange(New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem() {UltraExplorerBarItem9, UltraExplorerBarItem10, UltraExplorerBarItem11, UltraExplorerBarItem12, UltraExplorerBarItem13})
+        UltraExplorerBarItem16.Key = "Defaults"
+        Appearance50.Image = Global.My.Resources.Resources.Settings
+        UltraExplorerBarItem16.Settings.AppearancesLarge.Appearance = Appearance50
+        Appearance51.Image = Global.My.Resources.Resources.Settings24
+        UltraExplorerBarItem16.Settings.AppearancesSmall.Appearance = Appearance51
+        UltraExplorerBarItem16.Text = "Defaults"
+        UltraExplorerBarItem17.Key = "Attachment Type"
+        Appearance52.Image = Global.My.Resources.Resources.Settings
+        UltraExplorerBarItem17.Settings.AppearancesLarge.Appearance = Appearance52
+        Appearance53.Image = Global.My.Resources.Resources.Settings24
+        UltraExplorerBarItem17.Settings.AppearancesSmall.Appearance = Appearance53
+        UltraExplorerBarItem17.Text = "Attachment Type"
+        UltraExplorerBarGroup3.Items.AddRange(New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem() {UltraExplorerBarItem9, UltraExplorerBarItem10, UltraExplorerBarItem11, UltraExplorerBarItem12, UltraExplorerBarItem13, UltraExplorerBarItem16, UltraExplorerBarItem17})
         UltraExplorerBarGroup3.Key = "Maintenance"
         UltraExplorerBarGroup3.Text = "Maintenance"
         UltraExplorerBarItem14.Key = "Users"
@@ -294,7 +327,17 @@ Partial Class frmMain
         ButtonTool3.InstanceProps.IsFirstInGroup = True
         ButtonTool3.InstanceProps.MinimumSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
         ButtonTool3.InstanceProps.PreferredSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Normal
-        RibbonGroup1.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {ButtonTool1, ButtonTool2, ButtonTool3})
+        ButtonTool7.InstanceProps.MinimumSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
+        ButtonTool7.InstanceProps.PreferredSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
+        ButtonTool8.InstanceProps.MinimumSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
+        ButtonTool8.InstanceProps.PreferredSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
+        ButtonTool9.InstanceProps.MinimumSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
+        ButtonTool9.InstanceProps.PreferredSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
+        ButtonTool10.InstanceProps.MinimumSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
+        ButtonTool10.InstanceProps.PreferredSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
+        ButtonTool11.InstanceProps.MinimumSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
+        ButtonTool11.InstanceProps.PreferredSizeOnRibbon = Infragistics.Win.UltraWinToolbars.RibbonToolSize.Large
+        RibbonGroup1.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {ButtonTool1, ButtonTool2, ButtonTool3, ButtonTool7, ButtonTool8, ButtonTool9, ButtonTool10, ButtonTool11})
         RibbonTab1.Groups.AddRange(New Infragistics.Win.UltraWinToolbars.RibbonGroup() {RibbonGroup1})
         Me.UltraToolbarsManager1.Ribbon.NonInheritedRibbonTabs.AddRange(New Infragistics.Win.UltraWinToolbars.RibbonTab() {RibbonTab1})
         Me.UltraToolbarsManager1.Ribbon.Visible = True
@@ -307,7 +350,22 @@ Partial Class frmMain
         Appearance40.Image = Global.My.Resources.Resources.DatabaseConfigure32
         ButtonTool6.SharedPropsInternal.AppearancesLarge.Appearance = Appearance40
         ButtonTool6.SharedPropsInternal.Caption = "Database"
-        Me.UltraToolbarsManager1.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {ButtonTool4, ButtonTool5, ButtonTool6})
+        Appearance54.Image = Global.My.Resources.Resources.IconDatabaseSettings
+        ButtonTool12.SharedPropsInternal.AppearancesLarge.Appearance = Appearance54
+        ButtonTool12.SharedPropsInternal.Caption = "Database Setup"
+        Appearance55.Image = Global.My.Resources.Resources.IconUserPermissions
+        ButtonTool13.SharedPropsInternal.AppearancesLarge.Appearance = Appearance55
+        ButtonTool13.SharedPropsInternal.Caption = "Activate Software"
+        Appearance56.Image = Global.My.Resources.Resources.IconProcess
+        ButtonTool14.SharedPropsInternal.AppearancesLarge.Appearance = Appearance56
+        ButtonTool14.SharedPropsInternal.Caption = "Check For Updates"
+        Appearance57.Image = Global.My.Resources.Resources.CompanyInfo
+        ButtonTool15.SharedPropsInternal.AppearancesLarge.Appearance = Appearance57
+        ButtonTool15.SharedPropsInternal.Caption = "About"
+        Appearance58.Image = Global.My.Resources.Resources.IconClose
+        ButtonTool16.SharedPropsInternal.AppearancesLarge.Appearance = Appearance58
+        ButtonTool16.SharedPropsInternal.Caption = "Exit"
+        Me.UltraToolbarsManager1.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {ButtonTool4, ButtonTool5, ButtonTool6, ButtonTool12, ButtonTool13, ButtonTool14, ButtonTool15, ButtonTool16})
         '
         '_frmMain_Toolbars_Dock_Area_Right
         '

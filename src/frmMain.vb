@@ -99,7 +99,7 @@ Public Class frmMain
         'Setup Status strip
         Me.LoadStatusStrip()
 
-        Me.SetSelectedItem("Quote", "List Quotes")
+        Me.SetSelectedItem("Quotation", "Quotes")
 
     End Sub
 
@@ -185,6 +185,21 @@ Public Class frmMain
                             LoadStatusStrip()
                         End If
                     End Using
+
+                Case "Database Setup"
+                    mnuFileDBSettings_Click(sender, e)
+
+                Case "Activate Software"
+                    mnuHelpActivateSoftware_Click(sender, e)
+
+                Case "Check For Updates"
+                    mnuHelpCheckForUpdates_Click(sender, e)
+
+                Case "About"
+                    mnuHelpAbout_Click(sender, e)
+
+                Case "Exit"
+                    mnuFileExit_Click(sender, e)
 
                 Case "Logout"
                     If MessageBox.Show("Are you sure you want to continue?", "Logging out", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then

@@ -20,7 +20,7 @@ Public Class frmPrivilegeEdit
         ValidateForm = True
 
         Try
-            If Not String.IsNullOrWhiteSpace(txtPrivilegeLevel.Text) AndAlso Int32.Parse(txtPrivilegeLevel.Text, m_intLevel) = 0 Then
+            If Not String.IsNullOrWhiteSpace(txtPrivilegeLevel.Text) AndAlso Int32.TryParse(txtPrivilegeLevel.Text, m_intLevel) = 0 Then
                 SetClearError(txtPrivilegeLevel, strError:="Privilege level already exists.")
                 txtPrivilegeLevel.Focus()
                 txtPrivilegeLevel.SelectAll()

@@ -461,6 +461,7 @@ Partial Public Class frmQuoteAddEdit
 
                 End Using
 
+                m_intCurrentSectionIndex = 0
                 PopulateForm()
                 MessageBox.Show("Revision has been loaded successfully!", "Information")
             End If
@@ -472,8 +473,11 @@ Partial Public Class frmQuoteAddEdit
 
 
     Private Sub btnPreviewRevision_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPreviewRevision.Click
-
-
+        If dgRevision.ActiveRow IsNot Nothing Then
+            Using frmRevisionPreview As New frmReportViewer(uspRevision.SelectedID, g_strQuoteReportFileName)
+                frmRevisionPreview.ShowDialog()
+            End Using
+        End If
     End Sub
 
 

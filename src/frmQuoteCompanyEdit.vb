@@ -270,7 +270,7 @@ Public Class frmQuoteCompanyEdit
                                 sStatus.ShowSuccess("Company updated.")
                             End If
                         Case "Close"
-                            Me.Close()
+                            Me.DialogResult = If(m_lngCompanyID = -1, DialogResult.Cancel, DialogResult.OK)
                     End Select
 
                 Case "Trading Names"
@@ -337,7 +337,7 @@ Public Class frmQuoteCompanyEdit
                             End If
                         Case "Close"
                             'Close the window
-                            Me.Close()
+                            Me.DialogResult = If(m_lngCompanyID = -1, DialogResult.Cancel, DialogResult.OK)
                     End Select
 
                 Case "Addresses"
@@ -398,7 +398,7 @@ Public Class frmQuoteCompanyEdit
                             End If
                         Case "Close"
                             'Exit
-                            Me.Close()
+                            Me.DialogResult = If(m_lngCompanyID = -1, DialogResult.Cancel, DialogResult.OK)
                     End Select
 
                 Case "Contacts"
@@ -454,7 +454,7 @@ Public Class frmQuoteCompanyEdit
                                 sStatus.ShowError("There are no records to update.")
                             End If
                         Case "Close"
-                            Me.Close()
+                            Me.DialogResult = If(m_lngCompanyID = -1, DialogResult.Cancel, DialogResult.OK)
                     End Select
             End Select
         Catch e1 As Exception

@@ -243,6 +243,7 @@ Public Class frmQuoteContactEdit
         End If
     End Sub
     Private Sub btnSalutation_Click(sender As Object, e As EventArgs) Handles btnSalutation.Click
+        g_lngSalutationID = 0
         Dim frmSalutationEdit As New frmSalutationEdit
 
         frmSalutationEdit.ShowDialog()
@@ -250,6 +251,8 @@ Public Class frmQuoteContactEdit
         PoplulateSalutation()
     End Sub
     Private Sub btnAdd_Click(sender As Object, e As EventArgs) Handles btnAdd.Click
+        g_lngAttachmentID = 0
+        g_lngContactID = m_lngContactID
         Using frm As New frmAttachmentEdit
             frm.ShowDialog(Me)
         End Using
@@ -266,6 +269,7 @@ Public Class frmQuoteContactEdit
         End Try
 
         g_lngAttachmentID = lngAttachmentID
+        g_lngContactID = m_lngContactID
 
         Using frm As New frmAttachmentEdit
             frm.ShowDialog()

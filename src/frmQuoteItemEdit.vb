@@ -21,7 +21,7 @@ Public Class frmQuoteItemEdit
     ''' <summary>
     ''' Update QuoteItem Constructor
     ''' </summary>
-    Public Overloads Sub New(ByVal lngItemID As Long, ByVal intFormMode As mdlDeclarations.FormMode, Optional ByVal lngQuoteID As Long = -1, Optional ByVal lngSectionID As Long = -1)
+    Public Sub New(ByVal lngItemID As Long, ByVal intFormMode As mdlDeclarations.FormMode, Optional ByVal lngQuoteID As Long = -1, Optional ByVal lngSectionID As Long = -1)
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()

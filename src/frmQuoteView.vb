@@ -340,7 +340,7 @@ Partial Public Class frmQuoteView
         If Not Me.dg.ActiveRow Is Nothing Then
 
             Using frmQuoteAddEdit As New frmQuoteAddEdit(uspGrid.SelectedID, False, False)
-                frmQuoteAddEdit.ShowDialog()
+                If frmQuoteAddEdit.ShowDialog = System.Windows.Forms.DialogResult.OK Then PopulateDG(txtQuoteNo.Text, txtCustomer.Text, txtFirstName.Text, txtLastName.Text, cboStage.Text, dtpFrom.Value, dtpTo.Value, txtItemCode.Text, txtItemDesc.Text)
             End Using
 
         End If

@@ -11,7 +11,7 @@ Public Class frmReportQuoteByEmployee
 
         Dim dsEmployeeContact As DataSet
 
-        dsEmployeeContact = GetEmployeeContact()
+        dsEmployeeContact = clsDatabaseFunctions.GetEmployeeContact()
 
         If dsEmployeeContact IsNot Nothing AndAlso dsEmployeeContact.Tables(0).Rows.Count > 0 Then
 

@@ -208,9 +208,13 @@ Public Class frmReportViewer
         ''populate with data
         Select Case New System.IO.FileInfo(strReportFile).Name
             Case "rptQuotePreview.rpt"
-                ' Only this exact file name gets a data source. Any other report file is loaded
-                ' and returned without data.
+                ' Only this exact file name gets the quote of m_lngQuoteID.
                 rdReportDocument.SetDataSource(GetQuoteReportData(m_lngQuoteID))
+            Case Else
+                ' Any other report (the Reports pages set g_strReportFileName, g_dStartDate and
+                ' g_dEndDate) is loaded again and filled by clsGeneralMethods.
+                rdReportDocument.Dispose()
+                Return clsGeneralMethods.LoadReportDocument(strReportFile)
         End Select
 
         'return reportdocument

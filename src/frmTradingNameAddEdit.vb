@@ -60,7 +60,7 @@ Public Class frmTradingNameAddEdit
             Else
                 Dim drq As clsDbqTradingNames.clsDrqTradingNames = clsDbqTradingNames.GetDataRow(clsDbqTradingNames.ParamTradingNameCode(Me.txtTradingNameCode.Text))
                 If Not drq Is Nothing Then
-                    If drq.CompanyID <> Me.m_lngTradingNameID Then
+                    If drq.TradingNameID <> Me.m_lngTradingNameID Then
                         Call SetClearError(Me.txtTradingNameCode, "Code already exists.")
                         Me.txtTradingNameCode.Focus()
                         Me.txtTradingNameCode.SelectAll()
@@ -81,7 +81,7 @@ Public Class frmTradingNameAddEdit
             Else
                 Dim drq As clsDbqTradingNames.clsDrqTradingNames = clsDbqTradingNames.GetDataRow(clsDbqTradingNames.ParamTradingNameDescription(Me.txtTradingNameDescription.Text))
                 If Not drq Is Nothing Then
-                    If drq.CompanyID <> Me.m_lngTradingNameID Then
+                    If drq.TradingNameID <> Me.m_lngTradingNameID Then
                         Call SetClearError(Me.txtTradingNameDescription, "Trading name already exists.")
                         Me.txtTradingNameDescription.Focus()
                         Me.txtTradingNameDescription.SelectAll()

@@ -50,6 +50,7 @@ Public Class frmUserEdit
 
     Private Sub btnPrivilege_Click(sender As Object, e As EventArgs) Handles btnPrivilege.Click
 
+        g_lngPrivilegeID = 0
         Dim ofrmEdit As New frmPrivilegeEdit()
 
         ofrmEdit.ShowDialog()

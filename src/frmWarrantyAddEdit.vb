@@ -1,6 +1,7 @@
 Public Class frmWarrantyAddEdit
     ''' <summary>
-    ''' -1 marks add mode. Any other value is the ID of the warranty being edited.
+    ''' -1 marks add mode, and so does an empty combo's 0 from callers. Any other value is the ID
+    ''' of the warranty being edited.
     ''' </summary>
     Private m_lngWarrantyID As Long = -1
 
@@ -10,7 +11,7 @@ Public Class frmWarrantyAddEdit
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        m_lngWarrantyID = lngWarrantyID
+        If lngWarrantyID <> 0 Then m_lngWarrantyID = lngWarrantyID
 
     End Sub
 

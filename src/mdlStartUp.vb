@@ -22,7 +22,7 @@ Module mdlStartUp
     ''' </summary>
     Private Sub LoadConfigurations()
         ' connection string
-        g_strConnectionString = BuildConnectionString(g_AppSettings.SQLUseWindowAuth, g_AppSettings.SQLServerName, g_AppSettings.SQLDBName, g_AppSettings.SQLConnectionTimeOut, g_AppSettings.SQLUserName, m_clsSecurity.DESDecryptString(g_AppSettings.SQLUserPass))
+        g_strConnectionString = clsMethods.BuildConnectionString(g_AppSettings.SQLUseWindowAuth, g_AppSettings.SQLServerName, g_AppSettings.SQLDBName, g_AppSettings.SQLConnectionTimeOut, g_AppSettings.SQLUserName, m_clsSecurity.DESDecryptString(g_AppSettings.SQLUserPass))
         ' get bcc email address
         g_strBCCEmailAddress = g_AppSettings.BCCEmailAddress
         g_blnEnableBCCEmail = g_AppSettings.EnableBCCEmail
@@ -105,7 +105,7 @@ Module mdlStartUp
             Do
                 Dim blnSuccess As Boolean = False
 
-                Dim strDBConStr As String = BuildConnectionString(g_AppSettings.SQLUseWindowAuth, g_AppSettings.SQLServerName, g_AppSettings.SQLDBName, 3, g_AppSettings.SQLUserName, m_clsSecurity.DESDecryptString(g_AppSettings.SQLUserPass))
+                Dim strDBConStr As String = clsMethods.BuildConnectionString(g_AppSettings.SQLUseWindowAuth, g_AppSettings.SQLServerName, g_AppSettings.SQLDBName, 3, g_AppSettings.SQLUserName, m_clsSecurity.DESDecryptString(g_AppSettings.SQLUserPass))
 
                 Try
                     Using g_dbaMainCon As New SqlClient.SqlConnection(strDBConStr)
@@ -124,6 +124,13 @@ Module mdlStartUp
                     'Check the database version and perform any required upgrades
                     Try
                         clsDBUpgrade.CheckDatabaseVersion()
+                    Catch ex As Exception
+                        Windows.Forms.MessageBox.Show(ex.Message, "Error")
+                    End Try
+
+                    'Create the default stages, company types etc. that are missing
+                    Try
+                        LoadProgramDefaults()
                     Catch ex As Exception
                         Windows.Forms.MessageBox.Show(ex.Message, "Error")
                     End Try

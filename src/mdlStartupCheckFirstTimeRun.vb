@@ -32,6 +32,7 @@ Module mdlStartUpCheckFirstTimeRun
                     If dgrsConnectionLost = DialogResult.No Then
                         Return False
                     End If
+                    Return True
 
                 ElseIf dgrsConnectionLost = DialogResult.OK Then
 
@@ -43,7 +44,7 @@ Module mdlStartUpCheckFirstTimeRun
                         If CreateDatabaseForSingle(strError) Then
                             If RunCreateScriptsForSingleEnterprise(strError, connectionString) Then
                                 g_AppSettings.FirstRun = False
-                                g_AppSettings.SaveSettings()
+                                SaveConnectionSettings(connectionString)
                                 MsgBox("Database and tables created.", MsgBoxStyle.Information, "Create new database")
                                 Return True
                             Else
@@ -217,11 +218,12 @@ Module mdlStartUpCheckFirstTimeRun
 
         Dim connectionString As New SqlConnectionStringBuilder
 
-        'Update server settings for default Cyrofen instance
-        connectionString.DataSource = Environment.MachineName
+        'Update server settings for default Cyrofen instance, or the server the caller created the database on
+        connectionString.DataSource = "(local)\CYROFEN"
         connectionString.InitialCatalog = g_AppSettings.DatabaseName
         connectionString.UserID = "sa"
         connectionString.Password = "<SA_PASSWORD>"
+        If Not String.IsNullOrEmpty(strConnectionString) Then connectionString.ConnectionString = strConnectionString
 
         Try
 
@@ -250,5 +252,18 @@ Module mdlStartUpCheckFirstTimeRun
 
     End Function
 
+    ''' <summary>
+    ''' Keeps a connection string in the settings fields the start builds its connection from
+    ''' </summary>
+    Sub SaveConnectionSettings(ByVal strConnectionString As String)
+        Dim builder As New SqlConnectionStringBuilder(strConnectionString)
+        g_strConnectionString = strConnectionString
+        g_AppSettings.SQLServerName = builder.DataSource
+        g_AppSettings.SQLDBName = builder.InitialCatalog
+        g_AppSettings.SQLUseWindowAuth = builder.IntegratedSecurity
+        g_AppSettings.SQLUserName = builder.UserID
+        g_AppSettings.SQLUserPass = New clsSecurity().DESEncryptString(builder.Password)
+        g_AppSettings.SaveSettings()
+    End Sub
 
 End Module
