@@ -301,6 +301,7 @@ Namespace Infragistics.Win.UltraWinExplorerBar
         Private m_style As UltraExplorerBarStyle
         Private m_selectedGroup As UltraExplorerBarGroup
         Private m_initializing As Boolean
+        Private m_rebuildQueued As Boolean
         Private m_imageSizeLarge As Size = New Size(32, 32)
         Private m_imageSizeSmall As Size = New Size(16, 16)
 
@@ -385,13 +386,21 @@ Namespace Infragistics.Win.UltraWinExplorerBar
         End Property
 
         Friend Sub SelectGroup(ByVal group As UltraExplorerBarGroup)
+            If group Is m_selectedGroup Then Return
             m_selectedGroup = group
             Changed()
         End Sub
 
+        ' Once shown, the buttons are rebuilt after the current event (an item's click may be what
+        ' changed the bar, and its button must not be disposed while it is being clicked).
         Friend Sub Changed()
             If m_initializing Then Return
-            Rebuild()
+            If Not IsHandleCreated Then
+                Rebuild()
+            ElseIf Not m_rebuildQueued Then
+                m_rebuildQueued = True
+                BeginInvoke(New MethodInvoker(AddressOf Rebuild))
+            End If
         End Sub
 
         Private Function ItemImage(ByVal item As UltraExplorerBarItem, ByVal large As Boolean) As Image
@@ -405,6 +414,7 @@ Namespace Infragistics.Win.UltraWinExplorerBar
         End Function
 
         Private Sub Rebuild()
+            m_rebuildQueued = False
             SuspendLayout()
             Try
                 For i As Integer = Controls.Count - 1 To 0 Step -1

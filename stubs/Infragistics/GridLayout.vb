@@ -386,48 +386,41 @@ Namespace Infragistics.Win.UltraWinGrid
             If Layout IsNot Nothing Then Layout.ColumnChanged(column)
         End Sub
 
-        ''' <summary>Makes the columns those of the data: designer columns whose key is in the data (in
-        ''' their order), then the other data columns (hidden when the layout says so), then the
-        ''' unbound columns. Settings of columns already known by key are kept.</summary>
+        ''' <summary>Makes the columns those of the data, in the data's order (so Columns(0) and
+        ''' Cells(0) are the data's first column), then the unbound columns. A designer column
+        ''' gives its settings to the data column with its key; other data columns are hidden when
+        ''' the layout says so. Settings of columns already known by key are kept.</summary>
         Friend Sub MergeColumns(ByVal data As DataColumnCollection, ByVal loadStyle As NewColumnLoadStyle)
             Dim previous As New List(Of UltraGridColumn)(m_columns.List)
             m_columns.List.Clear()
-            Dim used As New HashSet(Of DataColumn)
             For Each c As UltraGridColumn In DesignerColumns
                 c.DataColumn = Nothing
-                If data Is Nothing Then
-                    m_columns.List.Add(c)
-                    Continue For
-                End If
-                Dim dc As DataColumn = FindDataColumn(data, c.Key)
-                If dc IsNot Nothing AndAlso Not used.Contains(dc) Then
-                    c.DataColumn = dc
-                    used.Add(dc)
-                    m_columns.List.Add(c)
-                End If
             Next
-            If data IsNot Nothing Then
+            If data Is Nothing Then
+                m_columns.List.AddRange(DesignerColumns)
+            Else
                 For Each dc As DataColumn In data
-                    If used.Contains(dc) Then Continue For
-                    Dim c As UltraGridColumn = Nothing
-                    For Each p As UltraGridColumn In previous
-                        If Not p.FromDesigner AndAlso Not p.IsUnbound AndAlso String.Equals(p.Key, dc.ColumnName, StringComparison.OrdinalIgnoreCase) Then c = p : Exit For
-                    Next
+                    Dim c As UltraGridColumn = FindByKey(DesignerColumns, dc.ColumnName)
+                    If c IsNot Nothing AndAlso c.DataColumn IsNot Nothing Then c = Nothing
+                    If c Is Nothing Then
+                        For Each p As UltraGridColumn In previous
+                            If Not p.FromDesigner AndAlso Not p.IsUnbound AndAlso String.Equals(p.Key, dc.ColumnName, StringComparison.OrdinalIgnoreCase) Then c = p : Exit For
+                        Next
+                    End If
                     If c Is Nothing Then
                         c = New UltraGridColumn(dc.ColumnName) With {.Band = Me}
                         If loadStyle = NewColumnLoadStyle.Hide Then c.Hidden = True
                     End If
                     c.DataColumn = dc
-                    used.Add(dc)
                     m_columns.List.Add(c)
                 Next
             End If
             m_columns.List.AddRange(UnboundColumns)
         End Sub
 
-        Private Shared Function FindDataColumn(ByVal data As DataColumnCollection, ByVal key As String) As DataColumn
-            For Each dc As DataColumn In data
-                If String.Equals(dc.ColumnName, key, StringComparison.OrdinalIgnoreCase) Then Return dc
+        Private Shared Function FindByKey(ByVal columns As List(Of UltraGridColumn), ByVal key As String) As UltraGridColumn
+            For Each c As UltraGridColumn In columns
+                If String.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase) Then Return c
             Next
             Return Nothing
         End Function

@@ -913,7 +913,7 @@ Namespace Infragistics.Win.UltraWinToolbars
                         End If
                         AddHandler lbl.Click, Sub(s, e)
                                                   m_ribbonTabIndex = tabIndex
-                                                  Build()
+                                                  BeginInvoke(New MethodInvoker(AddressOf Build))
                                               End Sub
                         tabRow.Items.Add(lbl)
                         index += 1
@@ -939,21 +939,32 @@ Namespace Infragistics.Win.UltraWinToolbars
                     strips.Add(groupRow)
                 End If
                 For Each tb As UltraToolbar In m_manager.Toolbars
-                    Dim strip As New ToolStrip() With {.GripStyle = ToolStripGripStyle.Hidden, .Dock = DockStyle.Top, .Text = tb.Text}
+                    Dim strip As New ToolStrip() With {.GripStyle = ToolStripGripStyle.Hidden, .Dock = DockStyle.Top, .Text = tb.Text, .LayoutStyle = ToolStripLayoutStyle.Flow}
                     AddTools(strip, tb.NonInheritedTools, False)
                     strips.Add(strip)
                 Next
-                Dim total As Integer = 0
                 For i As Integer = strips.Count - 1 To 0 Step -1
                     Controls.Add(strips(i))
                 Next
-                For Each s As ToolStrip In strips
-                    total += s.PreferredSize.Height
-                Next
-                Height = total
+                FitHeight()
             Finally
                 ResumeLayout()
             End Try
+        End Sub
+
+        ''' <summary>The top area is as high as its tool strips (toolbars wrap their tools to its width).</summary>
+        Private Sub FitHeight()
+            If m_position <> DockedPosition.Top Then Return
+            Dim total As Integer = 0
+            For Each s As ToolStrip In Controls.OfType(Of ToolStrip)()
+                total += s.GetPreferredSize(New Size(Math.Max(Width, 100), 0)).Height
+            Next
+            If Height <> total Then Height = total
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            If m_manager IsNot Nothing Then FitHeight()
         End Sub
 
         Private Sub AddTools(ByVal strip As ToolStrip, ByVal tools As ToolsCollection, ByVal large As Boolean)

@@ -266,7 +266,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Private Sub RowsChanged() Implements IGridOwner.RowsChanged
             m_itemsDirty = True
-            If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf SyncItems))
+            SyncItems()
         End Sub
 
         Private Sub LayoutChanged(ByVal column As UltraGridColumn) Implements IGridOwner.LayoutChanged
@@ -276,7 +276,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>Brings the list up to date with the data; a selected row that is gone is
         ''' unselected (RowSelected).</summary>
         Private Sub SyncItems()
-            If Not m_itemsDirty OrElse m_binding Then Return
+            If Not m_itemsDirty OrElse m_binding OrElse m_syncing > 0 Then Return
             RebuildList()
             If m_selectedRow IsNot Nothing AndAlso Not m_core.Rows.Contains(m_selectedRow) Then
                 SelectRow(Nothing, String.Empty)
@@ -335,6 +335,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
             If m_syncing > 0 OrElse m_binding Then Return
+            SyncItems()
             If m_selectedRow IsNot Nothing AndAlso String.Equals(DisplayText(m_selectedRow), Text, StringComparison.OrdinalIgnoreCase) Then Return
             Dim match As UltraGridRow = Nothing
             If SelectedIndex >= 0 AndAlso String.Equals(Items(SelectedIndex).ToString(), Text, StringComparison.OrdinalIgnoreCase) Then

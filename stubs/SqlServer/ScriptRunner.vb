@@ -65,7 +65,7 @@ Public Module ScriptRunner
     End Function
 
     ''' <summary>Creates the database from the .sql files of a folder (in name order) unless it exists.
-    ''' A file that creates the database itself is run from master; the others run in the database.</summary>
+    ''' While it doesn't exist, a file that creates a database runs from master; the rest run in it.</summary>
     Public Function CreateDatabase(server As Server, name As String, scriptsDir As String) As Integer
         If server.FindFile(name) IsNot Nothing Then
             Console.WriteLine("Database '" & server.CanonicalName(name) & "' already exists.")
@@ -76,17 +76,19 @@ Public Module ScriptRunner
             Return 1
         End If
         Dim files = Directory.GetFiles(scriptsDir, "*.sql").OrderBy(Function(f) Path.GetFileName(f), StringComparer.OrdinalIgnoreCase).ToList()
-        Dim createsDb = files.Any(Function(f) CreatesDatabase(IO.File.ReadAllText(f)))
         Dim sink As New ConsoleSink(server)
-        If Not createsDb Then
-            Using s As New Session(server)
-                s.OpenDatabase("master")
-                s.ExecuteBatch("CREATE DATABASE " & Catalog.Q(name).Replace("""", "") & "", sink)
-            End Using
-        End If
         For Each f In files
-            Dim db = If(server.FindFile(name) IsNot Nothing, name, "master")
-            RunFile(server, db, f, sink)
+            If server.FindFile(name) Is Nothing Then
+                If CreatesDatabase(IO.File.ReadAllText(f)) Then
+                    RunFile(server, "master", f, sink)
+                    Continue For
+                End If
+                Using s As New Session(server)
+                    s.OpenDatabase("master")
+                    s.ExecuteBatch("CREATE DATABASE [" & name.Replace("]", "]]") & "]", sink)
+                End Using
+            End If
+            RunFile(server, name, f, sink)
         Next
         If server.FindFile(name) Is Nothing Then
             Console.Error.WriteLine("The scripts did not create database '" & name & "'.")

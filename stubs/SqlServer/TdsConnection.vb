@@ -322,11 +322,11 @@ Public Class TdsConnection
             Select Case request
                 Case 5 ' begin
                     r.Byte() ' isolation level
-                    Dim name = If(r.Remaining > 0, r.BVarChar(), "")
+                    Dim name = If(r.Remaining > 0, r.TmName(), "")
                     Trace("TM begin " & name)
                     _session.BeginTransaction(If(name = "", Nothing, name), sink)
                 Case 7, 8 ' commit / rollback
-                    Dim name = If(r.Remaining > 0, r.BVarChar(), "")
+                    Dim name = If(r.Remaining > 0, r.TmName(), "")
                     Dim flags = If(r.Remaining > 0, r.Byte(), CByte(0))
                     Trace(If(request = 7, "TM commit ", "TM rollback ") & name)
                     If request = 7 Then
@@ -336,11 +336,11 @@ Public Class TdsConnection
                     End If
                     If (flags And 1) <> 0 Then
                         r.Byte()
-                        Dim newName = If(r.Remaining > 0, r.BVarChar(), "")
+                        Dim newName = If(r.Remaining > 0, r.TmName(), "")
                         _session.BeginTransaction(If(newName = "", Nothing, newName), sink)
                     End If
                 Case 9 ' save
-                    Dim name = r.BVarChar()
+                    Dim name = r.TmName()
                     _session.SaveTransaction(name)
                 Case Else
                     Throw New TsqlException(40000, "Distributed transactions are not supported by this server.")
@@ -403,6 +403,12 @@ Public Class TdsReader
         Dim s = Encoding.Unicode.GetString(_b, _p, n * 2)
         _p += n * 2
         Return s
+    End Function
+
+    ''' <summary>Transaction names in transaction-manager requests: a byte count, then UCS-2.</summary>
+    Public Function TmName() As String
+        Dim n = [Byte]()
+        Return UnicodeChars(n \ 2)
     End Function
 
     Public Function BVarChar() As String
