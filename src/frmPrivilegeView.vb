@@ -52,10 +52,7 @@ Public Class frmPrivilegeView
 
             Case "Delete"
                 If dg.ActiveRow Is Nothing Then Exit Sub
-                ' Users log in through their privilege, so one still in use is kept.
-                If clsDbxUsers.GetDataRow(clsDbxUsers.ParamPrivilegeID(uspGrid.SelectedID)) IsNot Nothing Then
-                    MsgBox("This privilege is given to at least one user and cannot be deleted.", MsgBoxStyle.Information, "Delete Privilege")
-                ElseIf MsgBox("Are you sure you want to delete this privilege?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Delete Privilege") = MsgBoxResult.Yes Then
+                If MsgBox("Are you sure you want to delete this privilege?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Delete Privilege") = MsgBoxResult.Yes Then
                     Try
                         clsDbxPrivileges.Delete(uspGrid.SelectedID)
                         PopulateDG(txtPrivilegeDescription.Text)
