@@ -93,6 +93,9 @@ Public Module Ddl
         If cd.Unique Then
             AddKey(s, td, New ConstraintDefinition With {.Kind = "UNIQUE", .Name = cd.UniqueName, .Columns = New List(Of String) From {cd.Name}}, Nothing)
         End If
+        For Each ck In cd.Checks
+            AddKey(s, td, New ConstraintDefinition With {.Kind = "CHECK", .Name = ck.Item1, .CheckText = ck.Item2}, Nothing)
+        Next
     End Sub
 
     ''' <summary>Adds a table-level constraint. explicitNull: columns declared NULL in this CREATE TABLE

@@ -2,6 +2,7 @@
 ' one SQLite file per database in a data folder, answers SQL Browser requests on UDP 1434, or runs T-SQL
 ' script files straight into a database (as sqlcmd would, GO separating batches).
 '   dotnet SqlServer.dll [--data DIR] [--port N] [--instance NAME] [--browser-port N|--no-browser] [--trace]
+'                        [--parent-pid PID]   (stops when that process has ended)
 '   dotnet SqlServer.dll --data DIR --run-script DB file.sql...
 '   dotnet SqlServer.dll --data DIR --create-db NAME --scripts DIR
 Imports System.IO
@@ -20,6 +21,7 @@ Module Program
         Dim files As New List(Of String)
         Dim createDb As String = Nothing
         Dim scriptsDir As String = Nothing
+        Dim parentPid = 0
         Dim i = 0
         Try
             While i < args.Length
@@ -31,6 +33,7 @@ Module Program
                     Case "--browser-port" : i += 1 : browserPort = Integer.Parse(args(i))
                     Case "--no-browser" : browserPort = 0
                     Case "--trace" : trace = True
+                    Case "--parent-pid" : i += 1 : parentPid = Integer.Parse(args(i))
                     Case "--run-script"
                         i += 1 : runDb = args(i)
                         While i + 1 < args.Length AndAlso Not args(i + 1).StartsWith("--")
@@ -60,11 +63,29 @@ Module Program
             If scriptsDir Is Nothing Then Usage() : Return 2
             Return ScriptRunner.CreateDatabase(server, createDb, scriptsDir)
         End If
+        If parentPid > 0 Then WatchParent(parentPid)
         Return Serve(server, browserPort)
     End Function
 
+    ''' <summary>Ends this server once the process that started it (a test run) has gone.</summary>
+    Private Sub WatchParent(pid As Integer)
+        Dim t As New Threading.Thread(Sub()
+                                          Do
+                                              Threading.Thread.Sleep(1000)
+                                              Try
+                                                  If Process.GetProcessById(pid).HasExited Then Environment.Exit(0)
+                                              Catch ex As ArgumentException
+                                                  Environment.Exit(0)
+                                              Catch ex As InvalidOperationException
+                                                  Environment.Exit(0)
+                                              End Try
+                                          Loop
+                                      End Sub) With {.IsBackground = True}
+        t.Start()
+    End Sub
+
     Private Sub Usage()
-        Console.Error.WriteLine("usage: SqlServer [--data DIR] [--port N] [--instance NAME] [--browser-port N | --no-browser] [--trace]")
+        Console.Error.WriteLine("usage: SqlServer [--data DIR] [--port N] [--instance NAME] [--browser-port N | --no-browser] [--trace] [--parent-pid PID]")
         Console.Error.WriteLine("       SqlServer --data DIR --run-script DB file.sql...")
         Console.Error.WriteLine("       SqlServer --data DIR --create-db NAME --scripts DIR")
     End Sub

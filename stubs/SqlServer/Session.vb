@@ -266,7 +266,6 @@ Public Class Session
             Throw New TsqlException(2812, "Could not find stored procedure '" & String.Join(".", ex.Name) & "'.")
         ElseIf TypeOf st Is ReturnStatement Then
             _returned = True
-        ElseIf TypeOf st Is NoOpStatement Then
         Else
             Throw New TsqlException(40000, "Unsupported statement.")
         End If
@@ -492,6 +491,14 @@ Public Class Session
         If String.IsNullOrEmpty(name) Then Throw TsqlException.Syntax("SAVE")
         Catalog.Exec(_cn, "SAVEPOINT " & Catalog.Q("sp_" & name))
         _savepoints.Add(name)
+    End Sub
+
+    ''' <summary>After a cancelled statement: SQLite may have ended the transaction with it.</summary>
+    Public Sub NoteInterrupted()
+        If TranCount > 0 AndAlso _cn IsNot Nothing AndAlso SQLitePCL.raw.sqlite3_get_autocommit(_cn.Handle) <> 0 Then
+            TranCount = 0
+            _savepoints.Clear()
+        End If
     End Sub
 
     ' ================= errors =================

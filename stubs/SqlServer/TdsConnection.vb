@@ -4,6 +4,7 @@
 Imports System.IO
 Imports System.Net.Sockets
 Imports System.Text
+Imports System.Threading
 
 Public Class TdsConnection
     Private ReadOnly _server As Server
@@ -112,6 +113,7 @@ Public Class TdsConnection
                     _session.ResetConnection(sink, (status And &H10) <> 0)
                     w.EnvChangeBytes(18, New Byte() {}, New Byte() {})
                 End If
+                Dim watcher = WatchForAttention()
                 Select Case type
                     Case PktBatch
                         Dim p = SkipAllHeaders(msg)
@@ -129,6 +131,18 @@ Public Class TdsConnection
                         sink.Error(New TsqlException(40000, "Unsupported TDS message type " & type & "."))
                         sink.Finish()
                 End Select
+                Dim cancelled = watcher.Finish()
+                If watcher.ClientClosed Then Exit Do
+                If cancelled Then
+                    ' cancelled: the partial results are dropped and the attention is acknowledged
+                    Trace("attention during the request")
+                    ReadMessage(type, status)
+                    _session.NoteInterrupted()
+                    Dim ack As New TdsWriter()
+                    ack.Done(TdsWriter.TokenDone, TdsWriter.DoneAttn, 0, 0)
+                    Send(ack)
+                    Continue Do
+                End If
                 Send(w)
             Loop
         Catch ex As IOException
@@ -141,6 +155,17 @@ Public Class TdsConnection
             _client.Close()
         End Try
     End Sub
+
+    ''' <summary>Watches the socket while a request runs: an attention packet from the client interrupts
+    ''' the statement SQLite is running.</summary>
+    Private Function WatchForAttention() As AttentionWatcher
+        Dim aw As New AttentionWatcher(_client.Client, Sub()
+                                                           Dim cn = _session.Connection
+                                                           If cn IsNot Nothing Then SQLitePCL.raw.sqlite3_interrupt(cn.Handle)
+                                                       End Sub)
+        aw.Start()
+        Return aw
+    End Function
 
     Private Function SkipAllHeaders(msg As Byte()) As Integer
         If _tdsVersion < &H72000000UI OrElse msg.Length < 4 Then Return 0
@@ -353,6 +378,60 @@ Public Class TdsConnection
         End Try
         sink.Finish()
     End Sub
+End Class
+
+Public Class AttentionWatcher
+    Private ReadOnly _socket As Socket
+    Private ReadOnly _onAttention As Action
+    Private _stop As Boolean
+    Private _seen As Boolean
+    Private _closed As Boolean
+    Private _thread As Threading.Thread
+
+    Public Sub New(socket As Socket, onAttention As Action)
+        _socket = socket
+        _onAttention = onAttention
+    End Sub
+
+    Public Sub Start()
+        _thread = New Threading.Thread(AddressOf Run) With {.IsBackground = True}
+        _thread.Start()
+    End Sub
+
+    Private Sub Run()
+        Dim hdr(0) As Byte
+        Try
+            While Not Volatile.Read(_stop)
+                If Not _socket.Poll(20000, SelectMode.SelectRead) Then Continue While
+                If _socket.Receive(hdr, 0, 1, SocketFlags.Peek) <> 1 Then
+                    ' the client has gone: nobody will read the results
+                    Volatile.Write(_closed, True)
+                    _onAttention()
+                    Return
+                End If
+                If hdr(0) = 6 Then
+                    Volatile.Write(_seen, True)
+                    _onAttention()
+                End If
+                Return
+            End While
+        Catch ex As SocketException
+        Catch ex As ObjectDisposedException
+        End Try
+    End Sub
+
+    Public ReadOnly Property ClientClosed As Boolean
+        Get
+            Return Volatile.Read(_closed)
+        End Get
+    End Property
+
+    ''' <summary>Stops watching; True when an attention came while the request ran.</summary>
+    Public Function Finish() As Boolean
+        Volatile.Write(_stop, True)
+        _thread.Join()
+        Return Volatile.Read(_seen)
+    End Function
 End Class
 
 ''' <summary>Reads RPC parameter values (TYPE_INFO + value) from a request.</summary>

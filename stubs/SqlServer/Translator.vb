@@ -409,6 +409,11 @@ Public Class Translator
         Dim qual = c.Qualifier
         If qual Is Nothing OrElse qual = "" Then
             Dim sc = scope
+            ' in ORDER BY a select-list alias comes before a column of the same name
+            If sc.Aliases IsNot Nothing AndAlso sc.Aliases.ContainsKey(col) Then
+                Dim a = sc.Aliases(col)
+                Return New Typed(Q(a.Name), a.Type) With {.Name = col, .Nullable = a.Nullable}
+            End If
             While sc IsNot Nothing
                 Dim hits As New List(Of Tuple(Of SourceInfo, BoundColumn))
                 For Each src In sc.Sources
@@ -704,6 +709,10 @@ Public Class Translator
                 Return New Typed("length(rtrim(" & a.Sql & ", ' '))", If(a.Type IsNot Nothing AndAlso a.Type.Length = -1, TsqlType.BigInt, TsqlType.Int))
             Case "DATALENGTH"
                 Dim a = Arg(f, 0, scope)
+                If a.Type IsNot Nothing AndAlso a.Type.IsFixedChar AndAlso a.Type.Length > 0 Then
+                    ' char(n)/nchar(n) values are n characters long (padded)
+                    Return New Typed("CASE WHEN " & a.Sql & " IS NULL THEN NULL ELSE " & If(a.Type.IsUnicode, a.Type.Length * 2, a.Type.Length) & " END", TsqlType.Int)
+                End If
                 If a.Type IsNot Nothing AndAlso a.Type.IsUnicode Then Return New Typed("(length(" & a.Sql & ") * 2)", TsqlType.Int)
                 Return New Typed("length(CAST(" & a.Sql & " AS BLOB))", TsqlType.Int)
             Case "UPPER", "LOWER", "LTRIM", "RTRIM", "TRIM", "REVERSE"

@@ -273,7 +273,8 @@ Public Class ColumnDefinition
     Public PrimaryKeyClustered As Boolean = True
     Public Unique As Boolean
     Public UniqueName As String
-    Public OtherClauses As New List(Of String)
+    ''' <summary>Column-level CHECK constraints: (name or Nothing, "(expression)").</summary>
+    Public Checks As New List(Of Tuple(Of String, String))
 End Class
 
 Public Class ConstraintDefinition
@@ -408,9 +409,5 @@ Public Class ExecStatement
 End Class
 
 Public Class ReturnStatement
-    Inherits Statement
-End Class
-
-Public Class NoOpStatement
     Inherits Statement
 End Class

@@ -114,7 +114,6 @@ Public Class TsqlParser
         Dim list As New List(Of Statement)
         While Cur.Kind <> TokKind.EOF
             If AcceptOp(";") Then Continue While
-            If Cur.IsWord("GO") Then Advance() : Continue While
             list.Add(ParseStatement())
         End While
         Return list
@@ -988,7 +987,9 @@ Public Class TsqlParser
             ElseIf Cur.IsWord("CHECK") Then
                 Advance()
                 If Cur.IsWord("NOT") Then Advance() : Advance() : Advance()
+                Dim startTok = _p
                 SkipParens()
+                cd.Checks.Add(Tuple.Create(constraintName, TextBetween(startTok, _p)))
             ElseIf Cur.IsWord("FOREIGN") OrElse Cur.IsWord("REFERENCES") Then
                 If AcceptWord("FOREIGN") Then ExpectWord("KEY")
                 ExpectWord("REFERENCES")
