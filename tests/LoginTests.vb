@@ -7,9 +7,11 @@ Imports Xunit
 Public Class LoginTests
     Implements IClassFixture(Of SqlServerFixture)
 
-    Private ReadOnly m_strConnectionString As String
+    Private ReadOnly m_fixture As SqlServerFixture
+    Private m_strConnectionString As String
 
     Public Sub New(ByVal fixture As SqlServerFixture)
+        m_fixture = fixture
         m_strConnectionString = fixture.ConnectionString
         g_strConnectionString = m_strConnectionString
     End Sub
@@ -123,6 +125,10 @@ Public Class LoginTests
 
     <Fact>
     Public Sub LoadProgramDefaults_RunTwice_LeavesOneRowOfEach()
+        ' A database of its own: other tests add stages to the shared one.
+        m_fixture.CreateDatabase("QuoteDefaults", True)
+        m_strConnectionString = m_fixture.ConnectionStringFor("QuoteDefaults")
+        g_strConnectionString = m_strConnectionString
         Dim miLoadProgramDefaults As MethodInfo = GetType(frmLogin).Assembly.GetType("mdlStartUp").GetMethod("LoadProgramDefaults", BindingFlags.Static Or BindingFlags.NonPublic)
         miLoadProgramDefaults.Invoke(Nothing, Nothing)
         miLoadProgramDefaults.Invoke(Nothing, Nothing)

@@ -8,6 +8,9 @@ Imports System.Net.Sockets
 Imports System.Text.RegularExpressions
 Imports System.Threading
 
+' The tests share the program's globals (g_strConnectionString, the logged-in user), so they run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class SqlServerFixture
 
     Public Const DatabaseName As String = "QuoteTest"
