@@ -49,7 +49,7 @@ Public Class frmCountryEdit
                 txtCountryName.SelectAll()
                 blnSuccess = False
             Else
-                If clsDbxCountries.GetDataRow(clsDbxCountries.LikeParamCountryName(txtCountryName.Text)) IsNot Nothing Then
+                If clsDbxCountries.GetDataRow(clsDbxCountries.ParamCountryName(txtCountryName.Text)) IsNot Nothing Then
                     SetClearError(txtCountryName, "Country name already exists.")
                     txtCountryName.Focus()
                     txtCountryName.SelectAll()

@@ -36,7 +36,7 @@ Public Class frmLeadTimeAddEdit
             Else
                 Dim drLeadTime As clsDbqLeadTime.clsDrqLeadTime
                 drLeadTime = clsDbqLeadTime.GetDataRow( _
-                                New SqlClient.SqlParameter() {clsDbqLeadTime.LikeParamLeadTimeDescription(Me.txtLeadTimeDescription.Text)})
+                                New SqlClient.SqlParameter() {clsDbqLeadTime.ParamLeadTimeDescription(Me.txtLeadTimeDescription.Text)})
                 ' A match with this form's own ID is the row being edited, not a duplicate.
                 If drLeadTime IsNot Nothing AndAlso drLeadTime.LeadTimeID <> m_lngLeadTimeID Then
                     SetClearError(Me.txtLeadTimeDescription, "Description already exists.")

@@ -827,11 +827,9 @@ Partial Class frmQuoteContactEdit
         UltraTab2.Key = "Attachments"
         UltraTab2.TabPage = Me.UltraTabPageControl2
         UltraTab2.Text = "Attachments"
-        UltraTab2.Visible = False
         UltraTab3.Key = "Picture"
         UltraTab3.TabPage = Me.UltraTabPageControl4
         UltraTab3.Text = "Picture"
-        UltraTab3.Visible = False
         Me.UltraTabControl1.Tabs.AddRange(New Infragistics.Win.UltraWinTabControl.UltraTab() {UltraTab1, UltraTab2, UltraTab3})
         '
         'uspAttachments

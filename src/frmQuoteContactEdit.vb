@@ -31,6 +31,7 @@ Public Class frmQuoteContactEdit
     End Sub
     Private Sub frmQuoteContactEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         chkIsActive.Checked = True
+        g_abytContactPicture = Nothing
 
         Call PoplulateSalutation()
         Call PoplulateDepartment()
@@ -235,7 +236,7 @@ Public Class frmQuoteContactEdit
     Private Sub doUserName()
         Dim drValue As clsDbqUserContact.clsDrqUserContact
 
-        drValue = clsDbqUserContact.GetDataRow(New SqlClient.SqlParameter() {clsDbqUserContact.ParamContactID(m_lngContactID), clsDbqUserContact.ParamUserID(CLng(cboUsername.Value))})
+        drValue = clsDbqUserContact.GetDataRow(New SqlClient.SqlParameter() {clsDbqUserContact.ParamContactID(m_lngContactID)})
         If drValue IsNot Nothing Then
             clsDbqUserContact.Update(drValue.UserContactID, New SqlClient.SqlParameter() {clsDbqUserContact.ParamUserID(CLng(cboUsername.Value))})
         Else
