@@ -217,7 +217,7 @@ Partial Public Class frmQuoteAddEdit
                                            clsDbqQuote.ParamQuoteCurrencyVariation(txtCurrencyVariation.Text), _
                                            clsDbqQuote.ParamPaymentID(CLng(cboPayment.Value)), _
                                            clsDbqQuote.ParamStageID(CLng(cboStage.Value)), _
-                                           clsDbqQuote.ParamQuoteGST(txtGST.Value), _
+                                           clsDbqQuote.ParamQuoteGST(ObjectToDataNullable(Of Decimal)(txtGST.Value)), _
                                            clsDbqQuote.ParamReferralID(CLng(cboReferral.Value)), _
                                            clsDbqQuote.ParamQuoteLostTo(txtLostTo.Text), _
                                            clsDbqQuote.ParamQuoteIsVerbal(chkQuoteIsVerbal.Checked), _

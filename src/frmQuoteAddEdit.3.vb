@@ -201,6 +201,7 @@ Partial Public Class frmQuoteAddEdit
                 ' reload.
                 If m_lngQuoteID <> -1 Then
                     PopulateItemsDisplay()
+                    RecalculateSectionTotal()
                     DisplayQuoteTotal()
                 End If
             Else

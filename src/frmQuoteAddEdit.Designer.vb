@@ -1547,7 +1547,6 @@ Partial Class frmQuoteAddEdit
         UltraTab4.Key = "Revision"
         UltraTab4.TabPage = Me.UltraTabPageControl4
         UltraTab4.Text = "Revision"
-        UltraTab4.Visible = False
         Me.tabQuote.Tabs.AddRange(New Infragistics.Win.UltraWinTabControl.UltraTab() {UltraTab1, UltraTab2, UltraTab3, UltraTab4})
         '
         'UltraTabSharedControlsPage1
@@ -2086,7 +2085,6 @@ Partial Class frmQuoteAddEdit
         Appearance140.Image = Global.My.Resources.Resources.IconInsert
         UltraExplorerBarItem4.Settings.AppearancesLarge.Appearance = Appearance140
         UltraExplorerBarItem4.Text = "Add Revision"
-        UltraExplorerBarItem4.Visible = False
         UltraExplorerBarItem5.Key = "Close"
         Appearance141.Image = Global.My.Resources.Resources.IconClose
         UltraExplorerBarItem5.Settings.AppearancesLarge.Appearance = Appearance141
