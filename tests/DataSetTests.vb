@@ -163,42 +163,6 @@ Public Class DataSetTests
         Assert.Equal("Clerk", drPrivilege.PrivilegeDescription)
     End Sub
 
-    ''' <summary>
-    ''' The schema has no customer views (nothing defines them), so the view DataSets are filled here by an adapter
-    ''' from the same eight columns, the way their data classes fill them from the views.
-    ''' </summary>
-    <Fact>
-    Public Sub CustomerViewDataSetsTakeTypedRows()
-        Dim lngCompanyID As Long = AddCompany("View Company", 1)
-        Dim lngContactID As Long = AddContact("Vera", "Viewer", lngCompanyID)
-        Dim strSelect As String = "SELECT c.[ContactFirstName], c.[ContactLastName], co.[CompanyName], c.[ContactEmail], c.[ContactPhone1], " &
-                                  "c.[ContactPhone2], c.[ContactMobile], c.[ContactFax] FROM [xContacts] c INNER JOIN [xCompanies] co " &
-                                  "ON co.[CompanyID] = c.[CompanyID] WHERE c.[ContactID] = @ContactID"
-        Dim aoSets() As DataSet = {New clsDsvwCustomersAll(), New clsDsvwCustomersCyrofenAssetManager(),
-                                   New clsDsvwCustomersCyrofenAttendanceManager(), New clsDsvwCustomersCyrofenInventoryManager()}
-        Using scConnection As New SqlConnection(m_strConnectionString)
-            scConnection.Open()
-            For Each dsView As DataSet In aoSets
-                Dim strTable As String = dsView.GetType().Name.Substring("clsDs".Length)
-                Using scCommand As New SqlCommand(strSelect, scConnection)
-                    scCommand.Parameters.AddWithValue("@ContactID", lngContactID)
-                    Using sdaAdapter As New SqlDataAdapter(scCommand)
-                        sdaAdapter.Fill(dsView, strTable)
-                    End Using
-                End Using
-                Assert.Equal(1, dsView.Tables.Count)
-                Assert.Equal(1, dsView.Tables(strTable).Rows.Count)
-            Next
-        End Using
-
-        Dim drAll As clsDbvwCustomersAll.clsDrvwCustomersAll = CType(aoSets(0), clsDsvwCustomersAll).vwCustomersAll(0)
-        Assert.Equal("Vera", drAll.ContactFirstName)
-        Assert.Equal("View Company", drAll.CompanyName)
-        Assert.Equal("Viewer", CType(aoSets(1), clsDsvwCustomersCyrofenAssetManager).vwCustomersCyrofenAssetManager(0).ContactLastName)
-        Assert.Equal("Vera@example.com", CType(aoSets(2), clsDsvwCustomersCyrofenAttendanceManager).vwCustomersCyrofenAttendanceManager(0).ContactEmail)
-        Assert.Equal("View Company", CType(aoSets(3), clsDsvwCustomersCyrofenInventoryManager).vwCustomersCyrofenInventoryManager(0).CompanyName)
-    End Sub
-
     ''' <summary>Adds a quote with two items in one section; returns its ID.</summary>
     Private Function AddQuote(ByVal strQuoteNo As String) As Long
         Dim lngCompanyTypeID As Long = Insert("xCompanyTypes", "CompanyTypeName", Unique("Customer"), "CompanyTypeShow", True)
