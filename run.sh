@@ -19,6 +19,9 @@ dotnet "$server" --data "$data" --port 1433 --parent-pid $$ &
 trap 'kill $! 2>/dev/null || true' EXIT
 
 cd src/bin/Debug/net48
+# The program saves attachments to C:\ (g_strSavePath); under Mono that path is the folder C: here,
+# the stand-in of the drive.
+mkdir -p C:
 status=0
 if [ -n "${DISPLAY:-}" ]; then
   MONO_IOMAP=all mono App.exe "$@" || status=$?

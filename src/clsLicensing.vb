@@ -341,9 +341,9 @@ Public Class clsLicensing
             GetMacAddresses = False
             strMACAddresses = ex.Message
         Finally
-            objMOS?.Dispose()
+            objMOS.Dispose()
             objMOS = Nothing
-            objMO?.Dispose()
+            objMO.Dispose()
             objMO = Nothing
         End Try
     End Function

@@ -230,6 +230,7 @@ Partial Class frmDefaultView
         '
         'uspGrid
         '
+        Me.uspGrid.GridControl = Me.dg
         Me.uspGrid.IDColumnName = Nothing
         '
         'frmDefaultView

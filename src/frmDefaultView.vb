@@ -14,11 +14,11 @@ Public Class frmDefaultView
     End Sub
     Private Sub dg_InitializeLayout(sender As Object, e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles dg.InitializeLayout
         dg.DisplayLayout.BorderStyle = Infragistics.Win.UIElementBorderStyle.Rounded1Etched
-        ' Columns are addressed by position, so the dataset must return key, value, then the
-        ' hidden third column in that order.
-        dg.DisplayLayout.Bands(0).Columns(2).Hidden = True
-        dg.DisplayLayout.Bands(0).Columns(0).Header.Caption = "Key"
-        dg.DisplayLayout.Bands(0).Columns(1).Header.Caption = "Value"
+        ' Columns are addressed by position, so the dataset must return the hidden ID, key,
+        ' then value in that order.
+        dg.DisplayLayout.Bands(0).Columns(0).Hidden = True
+        dg.DisplayLayout.Bands(0).Columns(1).Header.Caption = "Key"
+        dg.DisplayLayout.Bands(0).Columns(2).Header.Caption = "Value"
     End Sub
     Private Sub btnSearch_Click(sender As Object, e As System.EventArgs) Handles btnSearch.Click
         PopulateDG(txtDefault.Text)
@@ -51,7 +51,7 @@ Public Class frmDefaultView
                 ' The dialog gets only key and value; the row's ID travels through this shared
                 ' variable.
                 g_lngDefaultID = uspGrid.SelectedID
-                fEdit = New frmDefaultEdit(dg.ActiveRow.Cells(0).Value, dg.ActiveRow.Cells(1).Value)
+                fEdit = New frmDefaultEdit(dg.ActiveRow.Cells(1).Value, dg.ActiveRow.Cells(2).Value)
                 Using fEdit
                     dr = fEdit.ShowDialog()
                 End Using

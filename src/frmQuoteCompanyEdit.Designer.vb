@@ -105,6 +105,8 @@ Partial Class frmQuoteCompanyEdit
         Dim Appearance51 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim UltraExplorerBarItem13 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem()
         Dim Appearance52 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim UltraExplorerBarItem11 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem()
+        Dim Appearance54 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim UltraExplorerBarItem14 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem()
         Dim Appearance53 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmQuoteCompanyEdit))
@@ -698,10 +700,13 @@ Partial Class frmQuoteCompanyEdit
         Appearance52.Image = Global.My.Resources.Resources.IconEdit
         UltraExplorerBarItem13.Settings.AppearancesLarge.Appearance = Appearance52
         UltraExplorerBarItem13.Text = "Edit"
+        Appearance54.Image = Global.My.Resources.Resources.IconDelete
+        UltraExplorerBarItem11.Settings.AppearancesLarge.Appearance = Appearance54
+        UltraExplorerBarItem11.Text = "Delete"
         Appearance53.Image = Global.My.Resources.Resources.IconClose
         UltraExplorerBarItem14.Settings.AppearancesLarge.Appearance = Appearance53
         UltraExplorerBarItem14.Text = "Close"
-        UltraExplorerBarGroup4.Items.AddRange(New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem() {UltraExplorerBarItem12, UltraExplorerBarItem13, UltraExplorerBarItem14})
+        UltraExplorerBarGroup4.Items.AddRange(New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarItem() {UltraExplorerBarItem12, UltraExplorerBarItem13, UltraExplorerBarItem11, UltraExplorerBarItem14})
         UltraExplorerBarGroup4.Key = "Contacts"
         UltraExplorerBarGroup4.Text = "Contacts"
         Me.UltraExplorerBar1.Groups.AddRange(New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup() {UltraExplorerBarGroup1, UltraExplorerBarGroup2, UltraExplorerBarGroup3, UltraExplorerBarGroup4})
