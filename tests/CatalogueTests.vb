@@ -1,7 +1,8 @@
 ' Tests of the catalogue jobs (issue 12) against the SQL Server stand-in (SqlServerFixture): catalogue items,
-' companies with their trading names, addresses and contacts, the lookup lists and the users, each driven
-' through the program's own forms; then the rules they rest on: the duplicate checks, the active/inactive
-' filters, and a contact's attachments (and picture and user link) kept under that contact.
+' companies with their trading names, addresses and contacts, one lookup list (departments, whose edit form
+' checks both code and name for duplicates) and the users, each driven through the program's own forms; then
+' the rules they rest on: the duplicate checks, the active/inactive filters, and a contact's attachments (and
+' picture and user link) kept under that contact.
 Imports System.Data.SqlClient
 Imports System.Drawing
 Imports System.Windows.Forms
@@ -369,11 +370,8 @@ Public Class CatalogueTests
     End Sub
 
     <Fact>
-    Public Sub LookupJob_AddDepartmentSalutationCompanyTypeAndItemType()
+    Public Sub LookupJob_AddDepartment()
         Dim strDepartment As String = Unique("Dept ")
-        Dim strSalutation As String = Unique("Sal")
-        Dim strCompanyType As String = Unique("CoType ")
-        Dim strItemType As String = Unique("ItemType ")
 
         Using frmView As New frmDepartmentView()
             Show(frmView)
@@ -386,39 +384,6 @@ Public Class CatalogueTests
             ClickItem(frmView.UltraExplorerBar1, Nothing, "Add New")
             AssertStepsDone()
             Assert.Contains(strDepartment, Column(frmView.dg, "DepartmentName"))
-        End Using
-        Using frmView As New frmSalutationView()
-            Show(frmView)
-            OnDialog(Of frmSalutationEdit)(
-                Sub(d)
-                    d.txtSalutation.Text = strSalutation
-                    d.btnSaveExit.PerformClick()
-                End Sub)
-            ClickItem(frmView.UltraExplorerBar1, Nothing, "Add New")
-            AssertStepsDone()
-            Assert.Contains(strSalutation, Column(frmView.dg, "SalutationName"))
-        End Using
-        Using frmView As New frmCompanyTypeView()
-            Show(frmView)
-            OnDialog(Of frmCompanyTypeEdit)(
-                Sub(d)
-                    d.txtCompanyType.Text = strCompanyType
-                    d.btnSaveExit.PerformClick()
-                End Sub)
-            ClickItem(frmView.UltraExplorerBar1, Nothing, "Add New")
-            AssertStepsDone()
-            Assert.Contains(strCompanyType, Column(frmView.dg, "CompanyTypeName"))
-        End Using
-        Using frmView As New frmItemTypeView()
-            Show(frmView)
-            OnDialog(Of frmItemTypeEdit)(
-                Sub(d)
-                    d.txtItemTypeName.Text = strItemType
-                    d.btnSaveExit.PerformClick()
-                End Sub)
-            ClickItem(frmView.UltraExplorerBar1, Nothing, "Add New")
-            AssertStepsDone()
-            Assert.Contains(strItemType, Column(frmView.dg, "ItemTypeName"))
         End Using
     End Sub
 

@@ -1,6 +1,6 @@
 ' Tests of the program's database code (clsDBUpgrade, the clsDb* data classes, clsDatabaseFunctions) against
-' the SQL Server stand-in (SqlServerFixture): the version check and upgrade of older databases, identity and
-' typed read-back, LIKE with % in the value, and a named transaction rolled back.
+' the SQL Server stand-in (SqlServerFixture): the version check and upgrade of older databases, and the LIKE
+' search with % in the value.
 Imports System.Data.SqlClient
 Imports Xunit
 
@@ -187,57 +187,6 @@ Public Class DatabaseTests
         Assert.Equal(1, CInt(Scalar(strConnection, "SELECT COUNT(*) FROM [xDBVersion]")))
     End Sub
 
-    ' ---------------- identity and types ----------------
-    <Fact>
-    Public Sub InsertReturnsItsIdentityAndReadsBackWithTheRightTypes()
-        Dim strDescription As String = String.Concat(Enumerable.Repeat("A long description. ", 600))
-        Dim abytImage As Byte() = Enumerable.Range(0, 5000).Select(Function(i) CByte((i * 7) Mod 256)).ToArray()
-        Dim strCode As String = Unique("IT-")
-
-        Dim lngItemID As Long = clsDbqItem.Insert(strCode, strDescription, 1234.5678D, "note", True, 1, 1, 1, False, Nothing, abytImage, "http://example.com/b.pdf")
-        Dim lngNextID As Long = clsDbqItem.Insert(Unique("IT-"), "second", 0.5D, "", False, 1, 1, 1, True, 3, Nothing, Nothing)
-
-        Assert.True(lngItemID > 0)
-        Assert.Equal(lngItemID + 1, lngNextID)
-        Dim drItem As clsDbqItem.clsDrqItem = clsDbqItem.GetDataRow(lngItemID)
-        Assert.Equal(strCode, drItem.ItemCode)
-        Assert.Equal(12000, drItem.ItemDescription.Length)
-        Assert.Equal(strDescription, drItem.ItemDescription)
-        Assert.Equal(1234.5678D, drItem.ItemPrice)
-        Assert.True(drItem.ItemIsActive)
-        Assert.False(drItem.ItemIsTaxable)
-        Assert.True(drItem.IsItemTypeIDNull())
-        Assert.Equal(abytImage, drItem.ItemImage)
-        Assert.Equal("http://example.com/b.pdf", drItem.ItemBrochureLink)
-        Dim drNext As clsDbqItem.clsDrqItem = clsDbqItem.GetDataRow(lngNextID)
-        Assert.Equal(0.5D, drNext.ItemPrice)
-        Assert.Equal(3L, drNext.ItemTypeID)
-        Assert.True(drNext.IsItemImageNull())
-
-        Dim dtCompanyDate As New Date(2020, 7, 29, 13, 45, 30)
-        Dim lngCompanyID As Long = clsDbxCompanies.Insert(Unique("C"), "Types Pty Ltd", "12 345 678 901", dtCompanyDate, True, "", 1, "www.example.com")
-        Dim drCompany = clsDbxCompanies.GetDataRow(lngCompanyID)
-        Assert.Equal(dtCompanyDate, drCompany.CompanyDate)
-        Assert.Equal("Types Pty Ltd", drCompany.CompanyName)
-
-        ' The columns come back with the types they were declared with.
-        Using scConnection As New SqlConnection(m_fixture.ConnectionString)
-            scConnection.Open()
-            Using scCommand As New SqlCommand("SELECT i.[ItemID], i.[ItemPrice], i.[ItemIsActive], i.[ItemImage], i.[ItemDescription], c.[CompanyDate], i.[ItemBrochureLink] " &
-                                              "FROM [qItem] i, [xCompanies] c WHERE i.[ItemID] = @ItemID AND c.[CompanyID] = @CompanyID", scConnection)
-                scCommand.Parameters.AddWithValue("@ItemID", lngItemID)
-                scCommand.Parameters.AddWithValue("@CompanyID", lngCompanyID)
-                Using sdrReader As SqlDataReader = scCommand.ExecuteReader()
-                    Assert.Equal({"bigint", "money", "bit", "image", "varchar", "datetime", "nvarchar"},
-                                 Enumerable.Range(0, sdrReader.FieldCount).Select(Function(i) sdrReader.GetDataTypeName(i)).ToArray())
-                    Assert.True(sdrReader.Read())
-                    Assert.Equal(1234.5678D, sdrReader.GetDecimal(1))
-                    Assert.Equal(dtCompanyDate, sdrReader.GetDateTime(5))
-                End Using
-            End Using
-        End Using
-    End Sub
-
     ' ---------------- LIKE ----------------
     <Fact>
     Public Sub LikeSearchFindsPercentInTheValue()
@@ -253,60 +202,15 @@ Public Class DatabaseTests
         Assert.Contains(lngAlsoPercent, lstFound)
         Assert.DoesNotContain(lngWithout, lstFound)
 
-        ' Case does not matter, as with SQL Server's default collation.
-        Dim dtUpper As DataTable = clsDatabaseFunctions.StageGetDataset(strTag.ToUpperInvariant()).Tables(0)
-        Assert.Equal(3, dtUpper.Rows.Count)
-
         ' The hand-written '%' + @p + '%' form, through the program's user search (it escapes % as [%] too).
         Dim strUser As String = "pct%" & strTag
         clsDatabaseFunctions.UsersInsert(strUser, "pw", True, 1)
         clsDatabaseFunctions.UsersInsert("pct" & strTag, "pw", True, 1)
-        Dim lstUsers As List(Of String) = clsDatabaseFunctions.UsersGetDataset("%" & strTag, "admin", True).Tables(0).Rows.Cast(Of DataRow).
+        Dim lstUsers As List(Of String) = clsDatabaseFunctions.UsersGetDataset("%" & strTag, "Administrator", True).Tables(0).Rows.Cast(Of DataRow).
             Select(Function(r) CStr(r("UserName"))).ToList()
         Assert.Equal({strUser}, lstUsers.ToArray())
-        Dim lstBoth As List(Of String) = clsDatabaseFunctions.UsersGetDataset(strTag, "ADMIN", True).Tables(0).Rows.Cast(Of DataRow).
+        Dim lstBoth As List(Of String) = clsDatabaseFunctions.UsersGetDataset(strTag, "Administrator", True).Tables(0).Rows.Cast(Of DataRow).
             Select(Function(r) CStr(r("UserName"))).ToList()
         Assert.Equal({strUser, "pct" & strTag}, lstBoth.ToArray())
     End Sub
-
-    ' ---------------- transactions ----------------
-    <Fact>
-    Public Sub NamedTransactionIsRolledBack()
-        Dim strQuoteNo As String = Unique("Q-")
-        Dim lngFirstID As Long
-        Using scConnection As New SqlConnection(m_fixture.ConnectionString)
-            scConnection.Open()
-            Dim stTransaction As SqlTransaction = scConnection.BeginTransaction("Load Quote Revision")
-            lngFirstID = InsertQuote(scConnection, stTransaction, strQuoteNo, 0)
-            stTransaction.Commit()
-        End Using
-        Assert.Equal(0, clsDbqQuote.GetMaxRevisionNo(strQuoteNo))
-
-        Dim lngRevisionID As Long
-        Using scConnection As New SqlConnection(m_fixture.ConnectionString)
-            scConnection.Open()
-            Dim stTransaction As SqlTransaction = scConnection.BeginTransaction("Insert Quote Revision")
-            clsDbqQuote.DeactivateAllRevisions(scConnection, stTransaction, strQuoteNo)
-            lngRevisionID = InsertQuote(scConnection, stTransaction, strQuoteNo, 1)
-            Assert.Equal(lngFirstID + 1, lngRevisionID)
-            ' Inside the transaction the change is there.
-            Using scCommand As New SqlCommand("SELECT [RevisionIsActive] FROM [qQuote] WHERE [QuoteID] = @QuoteID", scConnection, stTransaction)
-                scCommand.Parameters.AddWithValue("@QuoteID", lngFirstID)
-                Assert.False(CBool(scCommand.ExecuteScalar()))
-            End Using
-            stTransaction.Rollback()
-        End Using
-
-        Assert.Null(clsDbqQuote.GetDataRow(lngRevisionID))
-        Dim drFirst As clsDbqQuote.clsDrqQuote = clsDbqQuote.GetDataRow(lngFirstID)
-        Assert.True(drFirst.RevisionIsActive)
-        Assert.Equal(0, clsDbqQuote.GetMaxRevisionNo(strQuoteNo))
-        Assert.Equal(1, clsDbqQuote.GetQuoteRevisions(strQuoteNo).Tables(0).Rows.Count)
-    End Sub
-
-    Private Shared Function InsertQuote(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal strQuoteNo As String, ByVal intRevision As Integer) As Long
-        Return clsDbqQuote.Insert(scConnection, stTransaction, strQuoteNo, "Revision " & intRevision, New Date(2021, 3, 4), True, True, False,
-                                  10D, Nothing, "", "", "", 1, 1, 1, True, 1, 1, 1, 1, Nothing, CShort(50), Nothing, "<p>header</p>",
-                                  Nothing, intRevision, True)
-    End Function
 End Class

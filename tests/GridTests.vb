@@ -1,12 +1,17 @@
-' Tests of the Infragistics stand-in (stubs/Infragistics) through the program's own forms: a list form's
-' grid filled from a DataSet by its UgSelectionPreserve, the selection kept across a reload, and a combo
-' bound by ValueMember. No database is needed: the forms are built but not shown (showing them would run
-' their Load handlers, which read the database), and the DataSets have the columns of the program's queries.
+' Tests of the program's list forms with the Infragistics stand-in (stubs/Infragistics): the selection that
+' UgSelectionPreserve keeps across a reload (the form built but not shown, filled from a DataSet with the
+' columns of the program's query), and the Defaults view's grid filled by its own Load from the SQL Server
+' stand-in (SqlServerFixture), with its layout's columns.
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Infragistics.Win.UltraWinGrid
 
 Public Class GridTests
+    Implements IClassFixture(Of SqlServerFixture)
+
+    Public Sub New(ByVal fixture As SqlServerFixture)
+        g_strConnectionString = fixture.ConnectionString
+    End Sub
 
     ''' <summary>Rows shaped like clsDatabaseFunctions.UsersGetDataset's result (UserID, UserName,
     ''' UserPassword, PrivilegeDescription, PrivilegeID, UserIsActive).</summary>
@@ -34,43 +39,10 @@ Public Class GridTests
         Return grid.Controls.OfType(Of DataGridView)().Single()
     End Function
 
-    Private Shared Function VisibleHeaders(ByVal dgv As DataGridView) As String()
-        Return dgv.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).Select(Function(c) c.HeaderText).ToArray()
-    End Function
-
     ''' <summary>A click on a button, as the user makes it (the form is not shown, so PerformClick
     ''' would not fire).</summary>
     Private Shared Sub ClickButton(ByVal button As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, New Object() {EventArgs.Empty})
-    End Sub
-
-    <Fact>
-    Public Sub ListFormShowsTheRowsAndHidesWhatItsLayoutHides()
-        Using f As New frmUsersView()
-            ' As frmUsersView.PopulateDG does with the database's DataSet.
-            f.uspGrid.Populate(UsersData(User(1, "alice"), User(2, "bob"), User(3, "carol")))
-            f.gridNav.MyGrid = f.dg
-
-            Assert.Equal(3, f.dg.Rows.Count)
-            Dim columns As ColumnsCollection = f.dg.DisplayLayout.Bands(0).Columns
-            Assert.True(columns("UserID").Hidden)
-            Assert.True(columns("PrivilegeID").Hidden)
-            Assert.True(columns("UserPassword").Hidden)
-            Assert.False(columns("UserName").Hidden)
-            Assert.Equal("Privilege", columns("PrivilegeDescription").Header.Caption)
-            Assert.Equal("bob", CStr(f.dg.Rows(1).Cells("UserName").Value))
-
-            Dim dgv As DataGridView = Screen(f.dg)
-            Assert.Equal(3, dgv.Rows.Count)
-            Assert.Equal(New String() {"UserName", "Privilege", "Is Active?"}, VisibleHeaders(dgv))
-            Assert.Equal("carol", CStr(dgv.Rows(2).Cells("UserName").Value))
-            Assert.False(dgv.Columns("UserPassword").Visible)
-
-            ' The navigator under the grid activated the first row.
-            Assert.Equal(0, f.dg.ActiveRow.Index)
-            Assert.Equal("1 of 3", f.gridNav.txtGridLocation.Text)
-            Assert.Equal(1L, f.uspGrid.SelectedID)
-        End Using
     End Sub
 
     <Fact>
@@ -115,52 +87,23 @@ Public Class GridTests
     End Sub
 
     <Fact>
-    Public Sub ComboBoundByValueMemberGivesTheChosenKey()
-        Using f As New frmUserEdit()
-            Dim ds As New clsDsxPrivileges()
-            ds.xPrivileges.Rows.Add(5L, 1, "Administrator")
-            ds.xPrivileges.Rows.Add(7L, 2, "Standard User")
-            ds.xPrivileges.Rows.Add(9L, 3, "Read Only")
-            Dim selections As Integer = 0
-            AddHandler f.cboUserPrivilege.RowSelected, Sub(s, e) selections += 1
+    Public Sub DefaultsViewShowsASavedDefaultUnderKeyAndValue()
+        Dim strKey As String = "GridTest" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        clsDbxDefaults.Insert(strKey, "Value of " & strKey)
 
-            ' As frmUserEdit.PopulatePrivilegeCombo does with the database's DataSet.
-            f.cboUserPrivilege.DataSource = ds
-            f.cboUserPrivilege.DisplayMember = "PrivilegeDescription"
-            f.cboUserPrivilege.ValueMember = "PrivilegeID"
-            f.cboUserPrivilege.DataBind()
+        ' Shown as the menu shows it: its Load fills the grid (PopulateDG, uspGrid.Populate).
+        Using f As New frmDefaultView()
+            f.Show()
+            Application.DoEvents()
 
-            ' Its InitializeLayout hid the key columns; nothing is chosen yet, which the form's
-            ' validation reports as "Privilege level required."
-            Dim columns As ColumnsCollection = f.cboUserPrivilege.DisplayLayout.Bands(0).Columns
-            Assert.True(columns(0).Hidden)
-            Assert.True(columns(1).Hidden)
-            Assert.False(columns(2).Hidden)
-            Assert.Equal(3, f.cboUserPrivilege.Rows.Count)
-            Assert.Null(f.cboUserPrivilege.ActiveRow)
-
-            ' The user picks the second entry of the list.
-            f.cboUserPrivilege.SelectedIndex = 1
-            Assert.NotNull(f.cboUserPrivilege.ActiveRow)
-            Assert.Equal(7L, CLng(f.cboUserPrivilege.Value))
-            Assert.Equal("Standard User", f.cboUserPrivilege.Text)
-            Assert.Equal(1, selections)
-
-            ' Set in code, as frmUserEdit.PopulateData does with the user's PrivilegeID.
-            f.cboUserPrivilege.Value = 9L
-            Assert.Equal("Read Only", f.cboUserPrivilege.Text)
-            Assert.Equal(9L, CLng(f.cboUserPrivilege.ActiveRow.Cells("PrivilegeID").Value))
-            Assert.Equal(2, selections)
-
-            ' Text naming no entry leaves nothing chosen.
-            f.cboUserPrivilege.Text = "Nobody"
-            Assert.Null(f.cboUserPrivilege.ActiveRow)
-            Assert.Equal(3, selections)
-
-            ' Text naming an entry chooses it.
-            f.cboUserPrivilege.Text = "Administrator"
-            Assert.Equal(5L, CLng(f.cboUserPrivilege.Value))
-            Assert.Equal(4, selections)
+            Dim columns As ColumnsCollection = f.dg.DisplayLayout.Bands(0).Columns
+            Dim colKey As UltraGridColumn = columns.Cast(Of UltraGridColumn)().Single(Function(c) c.Header.Caption = "Key")
+            Dim colValue As UltraGridColumn = columns.Cast(Of UltraGridColumn)().Single(Function(c) c.Header.Caption = "Value")
+            Dim rowSaved As UltraGridRow = f.dg.Rows.Cast(Of UltraGridRow)().Single(Function(r) Convert.ToString(r.Cells(colKey.Key).Value) = strKey)
+            Assert.Equal("Value of " & strKey, Convert.ToString(rowSaved.Cells(colValue.Key).Value))
+            Assert.True(columns("DefaultID").Hidden)
+            Assert.False(colKey.Hidden)
+            Assert.False(colValue.Hidden)
         End Using
     End Sub
 

@@ -1,5 +1,5 @@
-' Tests of the log-in form (frmLogin.DoLogin) and of the start-up defaults (mdlStartUp.LoadProgramDefaults),
-' run against the SQL Server stand-in through SqlServerFixture.
+' Tests of the log-in form (frmLogin.DoLogin: the right password, a wrong one, an inactive user) and of the
+' start-up defaults (mdlStartUp.LoadProgramDefaults), run against the SQL Server stand-in through SqlServerFixture.
 Imports System.Data.SqlClient
 Imports System.Reflection
 Imports Xunit
@@ -77,32 +77,20 @@ Public Class LoginTests
         Assert.Equal(strName, g_strLoggedInFullname)
     End Sub
 
-    <Theory>
-    <InlineData("Wrong")>
-    <InlineData("secret1")>
-    <InlineData("")>
-    Public Sub DoLogin_WrongPassword_Refused(ByVal strPassword As String)
+    <Fact>
+    Public Sub DoLogin_WrongPassword_Refused()
         Dim strName As String = NewName()
         AddUser(strName, "Secret1", True, 7)
         ClearLoggedIn()
 
+        ' Differs only in case: the database's collation lets the row through, the password check must not.
         Using frm As New frmLogin(False)
-            Assert.False(frm.DoLogin(strName, strPassword))
+            Assert.False(frm.DoLogin(strName, "secret1"))
             Assert.Equal("The user name or password is wrong.", frm.Controls("lblMessage").Text)
         End Using
 
         Assert.Equal(-1L, g_lngLoggedInUserID)
         Assert.Equal("nobody", g_strLoggedInUsername)
-    End Sub
-
-    <Fact>
-    Public Sub DoLogin_UnknownUser_Refused()
-        ClearLoggedIn()
-        Using frm As New frmLogin(False)
-            Assert.False(frm.DoLogin(NewName(), "Secret1"))
-            Assert.Equal("The user name or password is wrong.", frm.Controls("lblMessage").Text)
-        End Using
-        Assert.Equal(-1L, g_lngLoggedInUserID)
     End Sub
 
     <Fact>

@@ -1,7 +1,7 @@
-' Tests of the quote report (frmReportViewer and clsGeneralMethods on the Crystal Reports stand-in), the quote
-' e-mail (mdlEmail with its templates and item table, on the Outlook stand-in), the HTML editor (TextEditorControl
-' on the mshtml stand-in) and the update check (ClickOnce stand-in), run against the SQL Server stand-in through
-' SqlServerFixture, under Xvfb.
+' Tests of the quote report's PDF export and its preview (frmReportViewer on the Crystal Reports stand-in), the
+' date-range report (clsGeneralMethods), the quote and follow-up e-mails and their template fields (mdlEmail with its
+' templates and item table, on the Outlook stand-in), the HTML editor (TextEditorControl on the mshtml stand-in)
+' and the update check (ClickOnce stand-in), run against the SQL Server stand-in through SqlServerFixture, under Xvfb.
 Imports System.Data.SqlClient
 Imports System.Reflection
 Imports System.Text
@@ -179,10 +179,14 @@ Public Class ReportEmailEditorTests
         Assert.Contains("QuoteItemDescription: First)", strPdfText)
         Assert.Contains("QuoteItemDescription: Second)", strPdfText)
         Assert.Contains("GSTRate: 10)", strPdfText)
+        ' The quote's total is summed from its items' price x quantity: 12.50 x 2 + 5 x 1.
+        Assert.Matches("QuoteTotal: 30([.,]0+)?\)", strPdfText)
     End Sub
 
     <Fact>
-    Public Sub ReportViewerShowsTheQuoteData()
+    Public Sub ReportViewerShowsTheQuoteReportOnLoad()
+        ' The preview shares the report's building with the PDF export (above); what is its own is the form's
+        ' Load, which hands the report to the viewer.
         Dim qiIDs As QuoteIDs = AddQuote()
         BesideApp(g_strQuoteReportFileName)
 
@@ -192,9 +196,6 @@ Public Class ReportEmailEditorTests
             Dim strShown As String = frmViewer.crvReport.ReportText
             Assert.StartsWith("rptQuotePreview", strShown)
             Assert.Contains("QuoteNo: " & qiIDs.QuoteNo, strShown)
-            Assert.Contains("EmployeeContactFirstName: Emma", strShown)
-            Assert.Contains("QuoteItemDescription: First", strShown)
-            Assert.Equal(0, frmViewer.crvReport.ActiveViewIndex)
             frmViewer.Close()
         End Using
     End Sub

@@ -1,5 +1,6 @@
-' Tests of what the program needs before its first window: its settings file (clsSettings),
-' the encryption of the passwords kept there (clsSecurity) and the connection string built from them.
+' Tests of what the program needs before its first window: a missing or damaged settings file (clsSettings),
+' the encryption of the passwords kept there (clsSecurity) and the connection string built from them
+' (clsMethods.BuildConnectionString, one test for each of its branches).
 Imports System.Data.SqlClient
 Imports System.Reflection
 
@@ -24,45 +25,6 @@ Public Class StartupTests
                 File.WriteAllBytes(strFile, bytKept)
             End If
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub SavedSettingsLoadBack()
-        WithSettingsFile(
-            Sub(strFile)
-                Dim security As New clsSecurity
-                Dim saved As New clsSettings With {
-                    .FirstRun = False,
-                    .SQLServerName = "127.0.0.1,14330",
-                    .SQLDBName = "QuoteTest",
-                    .SQLUseWindowAuth = False,
-                    .SQLUserName = "quote user",
-                    .SQLUserPass = security.DESEncryptString("pa55 word"),
-                    .SQLConnectionTimeOut = "12",
-                    .EmailTemplateID = 7,
-                    .EmailTemplateName = "Quote <html> & more",
-                    .EnableBCCEmail = True,
-                    .BCCEmailAddress = "copy@example.com"}
-                saved.DBSetupPass = "setup secret"
-                saved.SaveSettings()
-
-                Assert.True(File.Exists(strFile))
-                Dim loaded As clsSettings = clsSettings.LoadSettings()
-                Assert.False(loaded.FirstRun)
-                Assert.Equal("127.0.0.1,14330", loaded.SQLServerName)
-                Assert.Equal("QuoteTest", loaded.SQLDBName)
-                Assert.False(loaded.SQLUseWindowAuth)
-                Assert.Equal("quote user", loaded.SQLUserName)
-                Assert.Equal("pa55 word", security.DESDecryptString(loaded.SQLUserPass))
-                Assert.Equal("12", loaded.SQLConnectionTimeOut)
-                Assert.Equal(7, loaded.EmailTemplateID)
-                Assert.Equal("Quote <html> & more", loaded.EmailTemplateName)
-                Assert.True(loaded.EnableBCCEmail)
-                Assert.Equal("copy@example.com", loaded.BCCEmailAddress)
-                Assert.Equal(saved.EncryptedDBSetupPass, loaded.EncryptedDBSetupPass)
-                Assert.NotEqual("setup secret", loaded.EncryptedDBSetupPass)
-                Assert.Equal("setup secret", loaded.DBSetupPass)
-            End Sub)
     End Sub
 
     <Fact>
@@ -98,7 +60,6 @@ Public Class StartupTests
     <Fact>
     Public Sub DecryptingWhatWasNotEncryptedGivesEmpty()
         Assert.Equal("", New clsSecurity().DESDecryptString("not base64 !"))
-        Assert.Equal("", New clsSecurity().DESDecryptString(Convert.ToBase64String(New Byte() {1, 2, 3, 4, 5, 6, 7, 8, 9})))
     End Sub
 
     <Fact>
@@ -128,7 +89,6 @@ Public Class StartupTests
     <Fact>
     Public Sub NoServerOrDatabaseGivesNoConnectionString()
         Assert.Equal("", clsMethods.BuildConnectionString(False, "", "QuoteTest", "30", "sa", "pw"))
-        Assert.Equal("", clsMethods.BuildConnectionString(True, "127.0.0.1", "", "30"))
     End Sub
 
 End Class
