@@ -10,6 +10,7 @@ Public Class frmDefaultView
         Dim dstTemp As DataSet
         dstTemp = clsDbxDefaults.GetDataSetLike(clsDbxDefaults.LikeParamDefaultKey(strKey))
         uspGrid.Populate(dstTemp)
+        gridNav.MyGrid = dg
         dg.Focus()
     End Sub
     Private Sub dg_InitializeLayout(sender As Object, e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles dg.InitializeLayout
