@@ -417,6 +417,9 @@ Namespace Infragistics.Win.UltraWinExplorerBar
             m_rebuildQueued = False
             SuspendLayout()
             Try
+                ' Disposing the focused button would pass the focus on to the form's next control; the bar
+                ' takes it instead, as the real bar, one control, holds the focus itself.
+                If Contains(GetContainerControl()?.ActiveControl) Then Me.Select()
                 For i As Integer = Controls.Count - 1 To 0 Step -1
                     Dim c As Control = Controls(i)
                     Controls.RemoveAt(i)
