@@ -26,10 +26,6 @@ Public Class CatalogueTests
 
     ' ---------------- data helpers ----------------
 
-    Private Shared Function Unique(ByVal strPrefix As String) As String
-        Return strPrefix & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
     Private Shared Function Scalar(ByVal strSql As String, ByVal ParamArray aobjValues() As Object) As Object
         Using scConnection As New SqlConnection(g_strConnectionString)
             scConnection.Open()
@@ -135,15 +131,6 @@ Public Class CatalogueTests
         Assert.Empty(m_lstErrors)
         Assert.Empty(m_lstSteps.Select(Function(s) s.What))
     End Sub
-
-    Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
-        For Each child As Control In parent.Controls
-            Yield child
-            For Each grandChild In AllControls(child)
-                Yield grandChild
-            Next
-        Next
-    End Function
 
     Private Shared Function FindButton(ByVal frm As Form, ByVal strText As String) As Button
         Return AllControls(frm).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = strText)

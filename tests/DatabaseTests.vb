@@ -21,20 +21,6 @@ Public Class DatabaseTests
     End Sub
 
     ' ---------------- helpers ----------------
-    Private Shared Function Unique(ByVal strPrefix As String) As String
-        Return strPrefix & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
-    Private Shared Function Scalar(ByVal strConnection As String, ByVal strSql As String, ByVal ParamArray aspParams() As SqlParameter) As Object
-        Using scConnection As New SqlConnection(strConnection)
-            scConnection.Open()
-            Using scCommand As New SqlCommand(strSql, scConnection)
-                scCommand.Parameters.AddRange(aspParams)
-                Return scCommand.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     Private Shared Sub Execute(ByVal strConnection As String, ByVal strSql As String, ByVal ParamArray aspParams() As SqlParameter)
         Using scConnection As New SqlConnection(strConnection)
             scConnection.Open()

@@ -88,7 +88,7 @@ Public Class GridTests
 
     <Fact>
     Public Sub DefaultsViewShowsASavedDefaultUnderKeyAndValue()
-        Dim strKey As String = "GridTest" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim strKey As String = Unique("GridTest")
         clsDbxDefaults.Insert(strKey, "Value of " & strKey)
 
         ' Shown as the menu shows it: its Load fills the grid (PopulateDG, uspGrid.Populate).

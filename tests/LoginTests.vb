@@ -16,16 +16,6 @@ Public Class LoginTests
         g_strConnectionString = m_strConnectionString
     End Sub
 
-    Private Function Scalar(ByVal strSql As String, ByVal ParamArray aspParams() As SqlParameter) As Object
-        Using scConnection As New SqlConnection(m_strConnectionString)
-            scConnection.Open()
-            Using scCommand As New SqlCommand(strSql, scConnection)
-                scCommand.Parameters.AddRange(aspParams)
-                Return scCommand.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     Private Function InsertReturningID(ByVal strSql As String, ByVal ParamArray aspParams() As SqlParameter) As Long
         Using scConnection As New SqlConnection(m_strConnectionString)
             scConnection.Open()
@@ -130,13 +120,13 @@ Public Class LoginTests
             New String() {"xCountries", "CountryName", "Australia"}}
         For Each astrCheck As String() In aChecks
             For intValue As Integer = 2 To astrCheck.Length - 1
-                Dim intCount As Integer = CInt(Scalar("SELECT COUNT(*) FROM [" & astrCheck(0) & "] WHERE [" & astrCheck(1) & "] = @Value",
+                Dim intCount As Integer = CInt(Scalar(m_strConnectionString, "SELECT COUNT(*) FROM [" & astrCheck(0) & "] WHERE [" & astrCheck(1) & "] = @Value",
                                                       New SqlParameter("@Value", astrCheck(intValue))))
                 Assert.True(intCount = 1, astrCheck(0) & " has " & intCount & " rows of " & astrCheck(intValue))
             Next
         Next
 
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM [xPrivileges] WHERE [PrivilegeLevel] = @Level AND [PrivilegeDescription] = @Description",
+        Assert.Equal(1, CInt(Scalar(m_strConnectionString, "SELECT COUNT(*) FROM [xPrivileges] WHERE [PrivilegeLevel] = @Level AND [PrivilegeDescription] = @Description",
                                     New SqlParameter("@Level", 1), New SqlParameter("@Description", "Administrator"))))
     End Sub
 

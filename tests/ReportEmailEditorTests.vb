@@ -47,25 +47,11 @@ Public Class ReportEmailEditorTests
         End Using
     End Function
 
-    Private Function Scalar(ByVal strSql As String, ByVal ParamArray aspParams() As SqlParameter) As Object
-        Using scConnection As New SqlConnection(m_strConnectionString)
-            scConnection.Open()
-            Using scCommand As New SqlCommand(strSql, scConnection)
-                scCommand.Parameters.AddRange(aspParams)
-                Return scCommand.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     Private Sub SetConfiguration(ByVal strKey As String, ByVal strValue As String)
-        Scalar("DELETE FROM [xConfigurations] WHERE [ConfigurationKey] = @Key AND [ConfigurationPC] = @PC",
+        Scalar(m_strConnectionString, "DELETE FROM [xConfigurations] WHERE [ConfigurationKey] = @Key AND [ConfigurationPC] = @PC",
                New SqlParameter("@Key", strKey), New SqlParameter("@PC", Environment.MachineName))
         Insert("xConfigurations", "ConfigurationKey", strKey, "ConfigurationPC", Environment.MachineName, "ConfigurationValue", strValue)
     End Sub
-
-    Private Shared Function Unique(ByVal strPrefix As String) As String
-        Return strPrefix & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
 
     ''' <summary>The IDs of a quote added by AddQuote.</summary>
     Private Class QuoteIDs
@@ -334,7 +320,7 @@ Public Class ReportEmailEditorTests
         Assert.True(File.Exists(Path.Combine(strPdfFolder, strSubject & ".pdf")))
 
         ' Sending is logged against the quote.
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM [qQuoteFollowup] WHERE [QuoteID] = @QuoteID AND [QuoteFollowupNote] = @Note",
+        Assert.Equal(1, CInt(Scalar(m_strConnectionString, "SELECT COUNT(*) FROM [qQuoteFollowup] WHERE [QuoteID] = @QuoteID AND [QuoteFollowupNote] = @Note",
                                      New SqlParameter("@QuoteID", qiIDs.QuoteID), New SqlParameter("@Note", "Quote Email was sent"))))
 
         mdlEmail.SendFollowupEmail(qiIDs.QuoteID)
@@ -344,7 +330,7 @@ Public Class ReportEmailEditorTests
         Assert.Contains("following up on our quote No " & qiIDs.QuoteNo, strFollowupHtml)
         Assert.Contains("Second", strFollowupHtml)
         Assert.DoesNotMatch("\{[A-Za-z]+(\.[A-Za-z0-9]+)?\}", strFollowupHtml)
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM [qQuoteFollowup] WHERE [QuoteID] = @QuoteID AND [QuoteFollowupNote] = @Note",
+        Assert.Equal(1, CInt(Scalar(m_strConnectionString, "SELECT COUNT(*) FROM [qQuoteFollowup] WHERE [QuoteID] = @QuoteID AND [QuoteFollowupNote] = @Note",
                                      New SqlParameter("@QuoteID", qiIDs.QuoteID), New SqlParameter("@Note", "Email Followup was sent"))))
     End Sub
 

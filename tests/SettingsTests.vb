@@ -26,10 +26,6 @@ Public Class SettingsTests
 
     ' ---------------- helpers ----------------
 
-    Private Shared Function SettingsFilePath() As String
-        Return CStr(GetType(clsSettings).GetProperty("SettingsFile", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing, Nothing))
-    End Function
-
     ''' <summary>Runs a test with fresh settings, then puts back the settings file and g_AppSettings as they were.</summary>
     Private Shared Sub WithFreshSettings(ByVal test As Action)
         Dim strFile As String = SettingsFilePath()
@@ -48,15 +44,6 @@ Public Class SettingsTests
             End If
         End Try
     End Sub
-
-    Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
-        For Each child As Control In parent.Controls
-            Yield child
-            For Each grandChild In AllControls(child)
-                Yield grandChild
-            Next
-        Next
-    End Function
 
     ''' <summary>Clicks a toolbar tool of a shown form, as the user does.</summary>
     Private Shared Sub ClickTool(ByVal frm As Form, ByVal strCaption As String)
@@ -89,16 +76,6 @@ Public Class SettingsTests
             End Sub
         tmrAnswer.Start()
         Return tmrAnswer
-    End Function
-
-    Private Shared Function Scalar(ByVal strConnection As String, ByVal strSql As String, ByVal ParamArray aspParams() As SqlParameter) As Object
-        Using scConnection As New SqlConnection(strConnection)
-            scConnection.Open()
-            Using scCommand As New SqlCommand(strSql, scConnection)
-                scCommand.Parameters.AddRange(aspParams)
-                Return scCommand.ExecuteScalar()
-            End Using
-        End Using
     End Function
 
     ''' <summary>The start's LoadConfigurations (mdlStartUp), which reads g_AppSettings into the globals.</summary>

@@ -2,15 +2,9 @@
 ' the encryption of the passwords kept there (clsSecurity) and the connection string built from them
 ' (clsMethods.BuildConnectionString, one test for each of its branches).
 Imports System.Data.SqlClient
-Imports System.Reflection
 
 <Collection("Settings file")>
 Public Class StartupTests
-
-    ''' <summary>The settings file the program uses, asked of clsSettings itself.</summary>
-    Private Shared Function SettingsFilePath() As String
-        Return CStr(GetType(clsSettings).GetProperty("SettingsFile", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing, Nothing))
-    End Function
 
     ''' <summary>Runs a test on the settings file and puts back whatever was there before.</summary>
     Private Shared Sub WithSettingsFile(ByVal test As Action(Of String))
