@@ -40,7 +40,9 @@ Public Class UgSelectionPreserve
                 RemoveGrid(m_ugGrid)
             End If
             m_ugGrid = Value
-            SetGrid(Value)
+            If Not Value Is Nothing Then
+                SetGrid(Value)
+            End If
         End Set
     End Property
 
@@ -125,6 +127,7 @@ Public Class UgSelectionPreserve
             End If
         Catch ex As Exception
             m_lngSelectedID = 0
+            m_blnPopulating = False
         End Try
     End Sub
 
@@ -141,6 +144,7 @@ Public Class UgSelectionPreserve
             End If
         Catch ex As Exception
             m_lngSelectedID = 0
+            m_blnPopulating = False
         End Try
     End Sub
 
