@@ -65,8 +65,8 @@ Public Class clsDatabaseFunctions
     End Function
     ''' <summary>
     ''' Always writes the row for this machine and never the global row. A global default can be
-    ''' overridden per PC here but not changed. Errors are swallowed, so callers cannot tell whether
-    ''' the value was saved.
+    ''' overridden per PC here but not changed. Errors are raised to the caller, so a failed save is
+    ''' not taken for a saved value.
     ''' </summary>
     Public Shared Sub ConfigurationSetValue(ByVal strKey As String, ByVal strValue As String)
         Try
@@ -111,6 +111,7 @@ Public Class clsDatabaseFunctions
                 End Using
             End Using
         Catch Ex As Exception
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -483,8 +484,8 @@ Public Class clsDatabaseFunctions
 
     Public Shared Function QuoteGetDataset(ByVal strQuoteNo As String, ByVal strCustomer As String, ByVal strCustomerFirstName As String, ByVal strCustomerLastName As String, ByVal strStage As String, ByVal dtFrom As Date, ByVal dtTo As Date, ByVal strItemCode As String, ByVal strItemDesc As String) As DataSet
         ' Each search text is wrapped in '%' as given, so a blank field becomes '%%'. That matches
-        ' every non-NULL value and filters nothing else. Only the date parts of dtFrom and dtTo
-        ' are sent. If the query throws, ds stays Nothing and callers must check for it.
+        ' every non-NULL value and filters nothing else. Only the date part of dtFrom is sent, and
+        ' dtTo covers its whole day. If the query throws, ds stays Nothing and callers must check for it.
         Dim ds As System.Data.DataSet = Nothing
         Try
             ' The inner query joins every quote line so that item code and description can filter
@@ -505,7 +506,7 @@ Public Class clsDatabaseFunctions
                                               "dbo.xContacts ON dbo.qQuote.qCustomerContactContactID = dbo.xContacts.ContactID INNER JOIN dbo.xCompanies ON dbo.qQuote.qQuoteCustomerCompanyCompanyID = dbo.xCompanies.CompanyID INNER JOIN " & _
                                               "dbo.qStage ON dbo.qQuote.StageID = dbo.qStage.StageID " & _
                                               "WHERE      (dbo.qQuote.QuoteNo LIKE @QuoteNo) AND (dbo.qQuote.QuoteDateTime >= @QuoteDateTimeFrom) AND (dbo.xContacts.ContactFirstName LIKE @ContactFirstName) AND (dbo.xContacts.ContactLastName LIKE @ContactLastName) AND (dbo.qItem.ItemCode LIKE @ItemCode) AND " & _
-                                              "(dbo.xCompanies.CompanyName LIKE @CompanyName) AND (dbo.qItem.ItemDescription LIKE @ItemDescription) AND (dbo.qQuote.QuoteDateTime <= @QuoteDateTimeTo) AND (dbo.qStage.StageDescription LIKE @StageDescription) AND " & _
+                                              "(dbo.xCompanies.CompanyName LIKE @CompanyName) AND (dbo.qItem.ItemDescription LIKE @ItemDescription) AND (dbo.qQuote.QuoteDateTime < @QuoteDateTimeTo) AND (dbo.qStage.StageDescription LIKE @StageDescription) AND " & _
                                               "(dbo.qQuote.QuoteIsActive = 1) AND (dbo.qQuote.RevisionIsActive = 1)) AS MyQuotes INNER JOIN " & _
                                               "dbo.qQuote AS qQuote_1 ON MyQuotes.QuoteID = qQuote_1.QuoteID INNER JOIN " & _
                                               "dbo.xCompanies AS xCompanies_1 ON qQuote_1.qQuoteCustomerCompanyCompanyID = xCompanies_1.CompanyID INNER JOIN " & _
@@ -516,7 +517,7 @@ Public Class clsDatabaseFunctions
                                               "ORDER BY MyQuotes.QuoteID DESC", _
                                                    New SqlClient.SqlParameter("@QuoteNo", "%" & strQuoteNo & "%"), _
                                                    New SqlClient.SqlParameter("@QuoteDateTimeFrom", dtFrom.Date), _
-                                                   New SqlClient.SqlParameter("@QuoteDateTimeTo", dtTo.Date), _
+                                                   New SqlClient.SqlParameter("@QuoteDateTimeTo", dtTo.Date.AddDays(1)), _
                                                    New SqlClient.SqlParameter("@ContactFirstName", "%" & strCustomerFirstName & "%"), _
                                                    New SqlClient.SqlParameter("@ContactLastName", "%" & strCustomerLastName & "%"), _
                                                    New SqlClient.SqlParameter("@ItemCode", "%" & strItemCode & "%"), _
@@ -826,8 +827,9 @@ Public Class clsDatabaseFunctions
             ds = SQLHelper.ExecuteDataSet("SELECT dbo.qQuoteSection.QuoteSectionSubTotal AS SectionSubTotal, dbo.qQuoteSection.QuoteSectionDesc AS SectionDesc, " & _
                                 "dbo.qQuoteSection.QuoteSectionCode AS SectionCode, dbo.qQuoteSection.QuoteSectionID AS SectionID, dbo.qQuote.QuoteID " & _
                                 "FROM dbo.qQuoteSection LEFT OUTER JOIN " & _
-                                    "dbo.qQuoteItem ON dbo.qQuoteSection.QuoteSectionID <> dbo.qQuoteItem.QuoteSectionID LEFT OUTER JOIN " & _
-                                        "dbo.qQuote ON dbo.qQuoteItem.QuoteID = dbo.qQuote.QuoteID " & _
+                                    "dbo.qQuoteItem ON dbo.qQuoteSection.QuoteSectionID = dbo.qQuoteItem.QuoteSectionID LEFT OUTER JOIN " & _
+                                        "dbo.qQuote ON dbo.qQuoteSection.QuoteID = dbo.qQuote.QuoteID " & _
+                                        "WHERE dbo.qQuoteItem.QuoteItemID IS NULL " & _
                                         "GROUP BY dbo.qQuoteSection.QuoteSectionSubTotal, dbo.qQuoteSection.QuoteSectionDesc, " & _
                                                 "dbo.qQuoteSection.QuoteSectionCode, dbo.qQuoteSection.QuoteSectionID, dbo.qQuote.QuoteID")
         Catch ex As Exception
