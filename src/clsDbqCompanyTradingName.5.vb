@@ -453,7 +453,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
                     " [CompanyTradingNameID]" & _
                     ", [CompanyID]" & _
                     ", [TradingNameID]" & _
-                " FROM [qCompanyTradingName] ORDER BY " & strOrderBy
+                " FROM [qCompanyTradingName]" & If(strOrderBy Is Nothing OrElse strOrderBy.Trim() = "", "", " ORDER BY " & strOrderBy)
 
             Using scCmd As New SqlCommand(strSql, scConnection, stTransaction)
 
@@ -826,15 +826,17 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     End Function
 
     ''' <summary>
-    ''' Returns True only when every character is a letter, digit, underscore, whitespace, comma,
-    ''' square bracket or dot; \w also accepts non-English letters and digits. Nothing is treated as
+    ''' Returns True only when the text is a comma-separated list of column names, plain or in
+    ''' square brackets and optionally dotted, each optionally followed by ASC or DESC; \w also
+    ''' accepts non-English letters and digits. Nothing is treated as
     ''' an empty string, and the pattern accepts an empty string. Example: "[CompanyID] DESC,
     ''' TradingNameID" passes, while any text with a quote, semicolon, parenthesis or hyphen fails.
     ''' </summary>
     Private Shared Function IsSafeOrderBy5(ByVal strOrderBy As String) As Boolean
 
-        ' Column names, brackets, dots, commas and spaces only (covers ASC/DESC lists)
-        Return Regex.IsMatch(If(strOrderBy, ""), "^[\w\s,\[\]\.]*$")
+        ' Comma-separated column names, each optionally followed by ASC or DESC
+        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        Return Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase)
 
     End Function
 
