@@ -960,7 +960,7 @@ Partial Friend Class clsDbqItem
     ' ********************************************************************************
     ' Create a SqlParameter for the ItemCode column
     ' ********************************************************************************
-		Return New SqlParameter With {.ParameterName = "@ItemCode", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strItemCode.Replace("%", "[%]") & "%"}
+		Return New SqlParameter With {.ParameterName = "@ItemCode", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strItemCode.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 
 	End Function
 
@@ -978,7 +978,7 @@ Partial Friend Class clsDbqItem
     ' ********************************************************************************
     ' Create a SqlParameter for the ItemDescription column
     ' ********************************************************************************
-		Return New SqlParameter With {.ParameterName = "@ItemDescription", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strItemDescription.Replace("%", "[%]") & "%"}
+		Return New SqlParameter With {.ParameterName = "@ItemDescription", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strItemDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 
 	End Function
 
