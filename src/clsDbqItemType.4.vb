@@ -849,8 +849,10 @@ Partial Friend NotInheritable Class clsDbqItemType
 	Private Shared Function SafeOrderBy(ByVal strOrderBy As String) As String
 		' \w admits letters, digits and underscores, so "[ItemTypeName] DESC, ItemTypeID" passes.
 		' Any quote, semicolon, parenthesis or hyphen makes the whole condition throw. Nothing or
-		' an empty string skips the check and is returned unchanged.
-		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+		' a blank string returns "(SELECT NULL)", which keeps the ORDER BY clause valid without
+		' choosing a column.
+		If String.IsNullOrEmpty(strOrderBy) OrElse strOrderBy.Trim().Length = 0 Then Return "(SELECT NULL)"
+		If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
 			Throw New ApplicationException("Invalid sort condition: " & strOrderBy)
 		End If
 		Return strOrderBy
