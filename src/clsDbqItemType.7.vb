@@ -638,9 +638,9 @@ Partial Friend NotInheritable Class clsDbqItemType
 	''- End App Parameter Creation'ItemType' ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
 	Friend Shared Function LikeParamItemTypeName(ByVal strItemTypeName As String) As SqlClient.SqlParameter
-		' Wraps the text for a contains match and brackets each literal percent sign. For example,
-		' "50%" becomes "%50[%]%".
-		Return New SqlClient.SqlParameter() With {.ParameterName = "@ItemTypeName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strItemTypeName.Replace("%", "[%]") & "%"}
+		' Wraps the text for a contains match and brackets each literal percent sign, underscore
+		' and opening bracket. For example, "50%" becomes "%50[%]%".
+		Return New SqlClient.SqlParameter() With {.ParameterName = "@ItemTypeName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strItemTypeName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 
