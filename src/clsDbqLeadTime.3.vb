@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbqLeadTime
 
@@ -719,9 +720,11 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
     ''' <summary>
     ''' Rejects any ORDER BY text containing a character other than a letter, digit, space, comma,
-    ''' period, underscore or square bracket. For example, "[LeadTimeDescription] DESC, LeadTimeID"
-    ''' passes and "LeadTimeID-1" throws. Char.IsLetterOrDigit accepts any Unicode letter or digit,
-    ''' not only ASCII ones. Nothing and an empty string both return without an exception.
+    ''' period, underscore or square bracket, and any comma-separated item that is not one column
+    ''' name optionally followed by ASC or DESC. For example, "[LeadTimeDescription] DESC, LeadTimeID"
+    ''' passes, while "LeadTimeID-1" and "LeadTimeID DESC DROP" throw. Char.IsLetterOrDigit accepts
+    ''' any Unicode letter or digit, not only ASCII ones. Nothing and an empty string both return
+    ''' without an exception.
     ''' </summary>
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
 
@@ -729,6 +732,13 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
         For Each chrChar As Char In strOrderBy
             If Not (Char.IsLetterOrDigit(chrChar) OrElse " ,._[]".IndexOf(chrChar) >= 0) Then
+                Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            End If
+        Next
+
+        ' Each comma-separated item must be one column name, optionally followed by ASC or DESC.
+        For Each strItem As String In strOrderBy.Split(","c)
+            If strOrderBy.Trim().Length > 0 AndAlso Not Regex.IsMatch(strItem, "^\s*(\[[^\[\]]+\]|\w+)(\.(\[[^\[\]]+\]|\w+))*(\s+(ASC|DESC))?\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
         Next
