@@ -813,8 +813,8 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 	''' Checks that a sort clause names only columns of this table, each optionally followed by ASC or DESC.
 	''' </summary>
 	Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
-		' A null, empty or blank value is handed back unchanged, with no check.
-		If String.IsNullOrWhiteSpace(strOrderBy) Then Return strOrderBy
+		' A null, empty or blank value gives a constant sort, so the rows come back unsorted.
+		If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
 		' Splitting on commas means every piece is checked on its own. A comma inside an item
 		' splits it into pieces that must each match.
 		For Each strItem As String In strOrderBy.Split(","c)
