@@ -857,11 +857,14 @@ Partial Friend NotInheritable Class clsDbqMessageType
   Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
     ' The order text is pasted into the SQL rather than bound as a parameter, so this character
-    ' check is what limits it. Word characters, brackets, whitespace, commas and dots pass, so
+    ' check is what limits it. Only a comma-separated list of column names, each plain or
+    ' bracketed, optionally dotted and followed by ASC or DESC, passes, so
     ' "[Name] DESC, MessageTypeID" is accepted, while text containing a semicolon, quote, dash or
     ' parenthesis is rejected. An empty string also matches, and Nothing skips the check. Either
     ' way the statement ends in a bare "ORDER BY ", which SQL Server rejects when Fill runs.
-    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+    Dim strItem As String = "(\[[\w\s\.]+\]|\w+)(\.(\[[\w\s\.]+\]|\w+))*(\s+(ASC|DESC))?"
+    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, _
+      "^\s*(" & strItem & "(\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
       Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
     End If
     Return strOrderBy
