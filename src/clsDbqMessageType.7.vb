@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 
     Friend Shared Function LikeParamName(ByVal strName As String) As SqlParameter
         Return New SqlParameter With _
-                {.ParameterName = "@Name", .SqlDbType = SqlDbType.NVarChar, .Value = "%" & strName.Replace("%", "[%]") & "%"}
+                {.ParameterName = "@Name", .SqlDbType = SqlDbType.NVarChar, .Value = "%" & strName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
     Partial Friend Class clsDtqMessageType
