@@ -103,7 +103,7 @@ Partial Friend NotInheritable Class clsDbqPayment
         Dim dp As New SqlClient.SqlParameter
         dp.ParameterName = "@PaymentDescription"
         dp.SqlDbType = SqlDbType.VarChar
-        dp.Value = "%" & strPaymentDescription.Replace("%", "[%]") & "%"
+        dp.Value = "%" & strPaymentDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
 
         Return dp
     End Function
