@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbqQuote
         ' The value is wrapped in % for a contains match, and a literal % is bracketed so LIKE
         ' treats it as a character. For example, "Q-10%" becomes "%Q-10[%]%". An empty string
         ' gives "%%", which matches every non-NULL value.
-        spReturn.Value = "%" & strQuoteNo.Replace("%", "[%]") & "%"
+        spReturn.Value = "%" & strQuoteNo.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return spReturn
 
     End Function
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class clsDbqQuote
         spReturn.SqlDbType = SqlDbType.VarChar
         ' There is no Nothing check here, so a Nothing argument raises a NullReferenceException at
         ' Replace. The plain Param function maps Nothing to DBNull instead.
-        spReturn.Value = "%" & strQuoteDescription.Replace("%", "[%]") & "%"
+        spReturn.Value = "%" & strQuoteDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return spReturn
 
     End Function
