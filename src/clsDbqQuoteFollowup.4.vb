@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 ' example, "@QuoteID" produces "[QuoteID] = @QuoteID". The name is only bracketed,
                 ' not checked against the column list, so a name that is not a column fails when
                 ' the server runs the query, and that failure is wrapped below.
-                alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                If spParam.Value IsNot Nothing AndAlso Not Convert.IsDBNull(spParam.Value) Then alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' append WHERE clause if any criteria exist
@@ -164,8 +164,9 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                     ' Each caller-supplied SqlParameter object is attached to this command's
                     ' collection. An object that already belongs to another command's parameter
                     ' collection is rejected by ADO.NET, so callers must pass fresh parameter
-                    ' objects on every call.
-                    scCommand.Parameters.AddRange(aspParams)
+                    ' objects on every call. One whose Value is Nothing is left off, as the server
+                    ' would refuse it as not supplied.
+                    scCommand.Parameters.AddRange(Array.FindAll(aspParams, Function(p) p.Value IsNot Nothing))
                     ' populate and return typed dataset
                     Using daDataAdapter As New Data.SqlClient.SqlDataAdapter(scCommand)
                         GetRecord = New clsDsqQuoteFollowup
@@ -530,7 +531,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 If spParam.ParameterName.StartsWith("@") = False Then
                     Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                If spParam.Value IsNot Nothing AndAlso Not Convert.IsDBNull(spParam.Value) Then alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' append WHERE clause if any criteria exist
@@ -539,9 +540,9 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
             ' create SqlCommand object and assign parameters
             Using cmQuoteFollowup As New Data.SqlClient.SqlCommand(strSQL, scConnection)
                 cmQuoteFollowup.CommandTimeout = 30
-                ' The caller's parameter objects are attached to this command and must not already
-                ' belong to another command's collection.
-                cmQuoteFollowup.Parameters.AddRange(aspParams)
+                ' The caller's parameter objects that have a Value are attached to this command and
+                ' must not already belong to another command's collection.
+                cmQuoteFollowup.Parameters.AddRange(Array.FindAll(aspParams, Function(p) p.Value IsNot Nothing))
                 ' instantiate DataAdapter
                 Using daQuoteFollowup As New Data.SqlClient.SqlDataAdapter(cmQuoteFollowup)
                     ' populate and return typed datatable
