@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' The ORDER BY clause is appended after the WHERE clause because SQL requires it to
             ' come last. The validated text is inserted verbatim, so an index refers to the SELECT
             ' list above. For example, "4 DESC" sorts by QuoteSectionSubTotal, highest first.
-            strSEL += " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing Then strSEL += " ORDER BY " & strOrderBy
 
             ' Open connection and create a command:
             '
@@ -307,7 +307,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             strSEL += " WHERE [QuoteSectionID] = @QuoteSectionID"
             ' The clause follows the key filter, and an index here means a position in the SELECT
             ' list above.
-            strSEL += " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing Then strSEL += " ORDER BY " & strOrderBy
 
             ' Open connection and create a command:
             '
@@ -910,7 +910,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             strSEL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]"
             ' An index refers to the SELECT list above. For example, "2, 3" sorts by QuoteID, then
             ' QuoteSectionDesc.
-            strSEL += " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing Then strSEL += " ORDER BY " & strOrderBy
 
             ' Open data adapter and create a data set:
             '
@@ -1060,7 +1060,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             End If
             ' The validated text is inserted verbatim. For example, "[QuoteSectionCode] DESC, 1"
             ' sorts by code descending, then by QuoteSectionID.
-            strSEL += " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing Then strSEL += " ORDER BY " & strOrderBy
 
             ' Open data adapter and create a data set:
             '
