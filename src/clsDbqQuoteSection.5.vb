@@ -4,13 +4,14 @@ Imports System.Text.RegularExpressions
 Partial Friend NotInheritable Class clsDbqQuoteSection
 
     ''' <summary>
-    ''' An ORDER BY text passes only if it holds nothing but word characters, whitespace, square
-    ''' brackets, commas and dots. So "[QuoteID] DESC, QuoteSectionCode" passes, but anything with
-    ''' quotes, parentheses, semicolons or dashes fails. Nothing passes too, and so does an empty
-    ''' string, since the pattern allows zero characters.
+    ''' An ORDER BY text passes only if it is a comma-separated list of column names (plain,
+    ''' bracketed or dotted), each optionally followed by ASC or DESC. So "[QuoteID] DESC,
+    ''' QuoteSectionCode" passes, but anything with quotes, parentheses, semicolons, dashes or
+    ''' other words fails. Nothing passes too, and so does an empty or blank string.
     ''' </summary>
     Private Shared Function IsSafeOrderByClause(ByVal strOrderBy As String) As Boolean
-        Return strOrderBy Is Nothing OrElse Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$")
+        Dim strItem As String = "(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        Return strOrderBy Is Nothing OrElse Regex.IsMatch(strOrderBy, "^\s*$|^\s*" & strItem & "(?:\s*,\s*" & strItem & ")*\s*$", RegexOptions.IgnoreCase)
     End Function
 
     Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
