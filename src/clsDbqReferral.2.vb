@@ -8,14 +8,15 @@ Partial Friend NotInheritable Class clsDbqReferral
 
    ''' <summary>
    ''' Every sorted query concatenates the ORDER BY text directly into the SQL, so it must pass this
-   ''' check first. The pattern accepts only letters, digits, underscores, whitespace, square
-   ''' brackets, commas and periods. For example, "[ReferralDescription] DESC, ReferralID" passes,
-   ''' while text with a semicolon, quote, hyphen or parenthesis is rejected.
+   ''' check first. The pattern accepts only a comma-separated list of column names, plain or in
+   ''' square brackets and optionally dotted, each optionally followed by ASC or DESC. For example,
+   ''' "[ReferralDescription] DESC, ReferralID" passes, while other words or text with a semicolon,
+   ''' quote, hyphen or parenthesis are rejected.
    ''' </summary>
    Private Shared Sub ValidateReferralOrderBy(ByVal strOrderBy As String)
 
       ' Allow only column names, brackets, commas, periods and sort keywords in the ORDER BY clause
-      If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]+$") Then
+      If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^\s*(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
          ' Nothing and the empty string both end up here, because the pattern needs at least one
          ' character. Concatenating Nothing into the message leaves an empty tail.
          Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
