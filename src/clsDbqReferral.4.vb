@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class clsDbqReferral
             End If
 
             ' Add ORDER BY clause
-            strCommand += " ORDER BY " + strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCommand += " ORDER BY " + strOrderBy
 
             Using scCommand As New SqlCommand(strCommand, scConnection)
                 ' The timeout is in seconds. A query that runs longer throws, and the error is
@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class clsDbqReferral
             End If
 
             ' Add ORDER BY clause
-            strCommand += " ORDER BY " + strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCommand += " ORDER BY " + strOrderBy
 
             Using scCommand As New SqlCommand(strCommand, scConnection)
                 scCommand.CommandTimeout = 30
@@ -257,7 +257,7 @@ Partial Friend NotInheritable Class clsDbqReferral
             ValidateOrderByClause(strOrderBy)
 
             ' Form SQL statement from column names and parameters.
-            strCommand = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] WHERE [ReferralID] = @ReferralID ORDER BY " + strOrderBy
+            strCommand = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] WHERE [ReferralID] = @ReferralID" + If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " + strOrderBy)
 
             ' The ORDER BY text was checked above and is joined verbatim after the WHERE clause.
             Using scCommand As New SqlCommand(strCommand, scConnection)
@@ -338,7 +338,7 @@ Partial Friend NotInheritable Class clsDbqReferral
             ValidateOrderByClause(strOrderBy)
 
             ' Form SQL statement from column names and parameters.
-            strCommand = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] ORDER BY " + strOrderBy
+            strCommand = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral]" + If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " + strOrderBy)
 
             ' The sort text passed the check above and is joined after the column list with no
             ' WHERE clause.
@@ -444,7 +444,7 @@ Partial Friend NotInheritable Class clsDbqReferral
             End If
 
             ' Add ORDER BY clause
-            strCommand += " ORDER BY " + strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCommand += " ORDER BY " + strOrderBy
 
             Using scCommand As New SqlCommand(strCommand, scConnection)
                 scCommand.CommandTimeout = 30
@@ -557,7 +557,7 @@ Partial Friend NotInheritable Class clsDbqReferral
             End If
 
             ' Add ORDER BY clause
-            strCommand += " ORDER BY " + strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCommand += " ORDER BY " + strOrderBy
 
             Using scCommand As New SqlCommand(strCommand, scConnection)
                 scCommand.CommandTimeout = 30
@@ -634,7 +634,7 @@ Partial Friend NotInheritable Class clsDbqReferral
             ValidateOrderByClause(strOrderBy)
 
             ' Form SQL statement from column names and parameters.
-            strCommand = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] WHERE [ReferralID] = @ReferralID ORDER BY " + strOrderBy
+            strCommand = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] WHERE [ReferralID] = @ReferralID" + If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " + strOrderBy)
 
             ' Sorting a single-id result only changes the order when several rows share that id.
             Using scCommand As New SqlCommand(strCommand, scConnection)
@@ -876,7 +876,8 @@ Partial Friend NotInheritable Class clsDbqReferral
     ''' Accepts only a list of column names, each optionally followed by ASC or DESC.
     ''' </summary>
     Private Shared Sub ValidateOrderByClause(ByVal strOrderBy As String)
-        ' A null or empty string returns here without any check.
+        ' A null or empty string returns here without any check, and the callers then leave out
+        ' ORDER BY.
         If String.IsNullOrEmpty(strOrderBy) Then
             Return
         End If
