@@ -82,11 +82,11 @@ Partial Friend NotInheritable Class clsDbqReferral
   End Function
 
   Friend Shared Function LikeParamReferralDescription(ByVal strReferralDescription As String) As SqlParameter
-    ' The value is wrapped in % so any description containing the text matches, and a literal % is
-    ' escaped as [%] for LIKE: "50%" becomes "%50[%]%". The parameter name is the same as in
+    ' The value is wrapped in % so any description containing the text matches, and a literal [, %
+    ' or _ is escaped as [[], [%] or [_] for LIKE: "50%" becomes "%50[%]%". The parameter name is the same as in
     ' ParamReferralDescription, so the query text alone decides between = and LIKE. A Nothing
     ' argument throws.
-    Return New SqlParameter With {.ParameterName = "@ReferralDescription", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strReferralDescription.Replace("%", "[%]") & "%"}
+    Return New SqlParameter With {.ParameterName = "@ReferralDescription", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strReferralDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
   End Function
   
   Friend Shared Function ParamReferralIsActive(ByVal blnReferralIsActive As Boolean) As SqlParameter
