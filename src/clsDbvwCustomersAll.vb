@@ -3249,10 +3249,10 @@ Friend NotInheritable Class clsDbvwCustomersAll
                strFilter.Add(param.ParameterName.Substring(1) & " = '" & CStr(param.Value).Replace("'", "''") & "'")
 
             ElseIf TypeOf param.Value Is Boolean Then
-               strFilter.Add(param.ParameterName.Substring(1) & " = '" & CStr(CBool(param.Value)))
+               strFilter.Add(param.ParameterName.Substring(1) & " = '" & CStr(CBool(param.Value)) & "'")
 
             ElseIf TypeOf param.Value Is Date Then
-               strFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, param.ParameterName.Substring(1) & " = {0}", param.Value))
+               strFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, param.ParameterName.Substring(1) & " = #{0}#", param.Value))
 
             ElseIf IsNumeric(param.Value) Then
                ' Invariant formatting keeps the decimal separator a period whatever the user's
@@ -3310,10 +3310,10 @@ Friend NotInheritable Class clsDbvwCustomersAll
                strFilter.Add(param.ParameterName.Substring(1) & " = '" & CStr(param.Value).Replace("'", "''") & "'")
 
             ElseIf TypeOf param.Value Is Boolean Then
-               strFilter.Add(param.ParameterName.Substring(1) & " = '" & CStr(CBool(param.Value)))
+               strFilter.Add(param.ParameterName.Substring(1) & " = '" & CStr(CBool(param.Value)) & "'")
 
             ElseIf TypeOf param.Value Is Date Then
-               strFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, param.ParameterName.Substring(1) & " = {0}", param.Value))
+               strFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, param.ParameterName.Substring(1) & " = #{0}#", param.Value))
 
             ElseIf IsNumeric(param.Value) Then
                strFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, param.ParameterName.Substring(1) & " = {0}", param.Value))
