@@ -2049,11 +2049,11 @@ NotInheritable Friend Class clsDbvwCustomersCyrofenInventoryManager
 					' becomes 'O''Brien'.
 					strWhere.Add(scParameter.ParameterName.Substring(1) & " = '" & CType(scParameter.Value, String).Replace("'", "''") & "'")
 				ElseIf TypeOf scParameter.Value Is Boolean Then
-					strWhere.Add(scParameter.ParameterName.Substring(1) & " = '" & CBool(scParameter.Value))
+					strWhere.Add(scParameter.ParameterName.Substring(1) & " = '" & CBool(scParameter.Value) & "'")
 				ElseIf TypeOf scParameter.Value Is Date Then
 					' The invariant culture keeps the formatted text the same whatever the user's
 					' regional settings are.
-					strWhere.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, scParameter.ParameterName.Substring(1) & " = {0}", scParameter.Value))
+					strWhere.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, scParameter.ParameterName.Substring(1) & " = #{0}#", scParameter.Value))
 				ElseIf IsNumeric(scParameter.Value) Then
 					' Invariant number formatting writes 1234.5 with a point, never with the comma
 					' some cultures use, and the filter expression parser reads a point as the
@@ -2094,9 +2094,9 @@ NotInheritable Friend Class clsDbvwCustomersCyrofenInventoryManager
 				If TypeOf scParameter.Value Is String Then
 					strWhere.Add(scParameter.ParameterName.Substring(1) & " = '" & CType(scParameter.Value, String).Replace("'", "''") & "'")
 				ElseIf TypeOf scParameter.Value Is Boolean Then
-					strWhere.Add(scParameter.ParameterName.Substring(1) & " = '" & CBool(scParameter.Value))
+					strWhere.Add(scParameter.ParameterName.Substring(1) & " = '" & CBool(scParameter.Value) & "'")
 				ElseIf TypeOf scParameter.Value Is Date Then
-					strWhere.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, scParameter.ParameterName.Substring(1) & " = {0}", scParameter.Value))
+					strWhere.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, scParameter.ParameterName.Substring(1) & " = #{0}#", scParameter.Value))
 				ElseIf IsNumeric(scParameter.Value) Then
 					strWhere.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, scParameter.ParameterName.Substring(1) & " = {0}", scParameter.Value))
 				Else
