@@ -3489,7 +3489,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
                     ' quote cannot end the literal early.
                     arlWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
                 ElseIf TypeOf spParam.Value Is Boolean Then
-                    arlWhere.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CBool(spParam.Value))
+                    arlWhere.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CBool(spParam.Value) & "'")
                 ElseIf TypeOf spParam.Value Is Date Then
                     arlWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
                         spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
@@ -3562,7 +3562,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
                 If TypeOf spParam.Value Is String Then
                     arlWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
                 ElseIf TypeOf spParam.Value Is Boolean Then
-                    arlWhere.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CBool(spParam.Value))
+                    arlWhere.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CBool(spParam.Value) & "'")
                 ElseIf TypeOf spParam.Value Is Date Then
                     arlWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
                         spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
