@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 			' There is no WHERE here, so the order text follows the table name directly. A clause
 			' that fails the character check throws inside the Try and arrives wrapped in an
 			' ApplicationException.
-			strSQL = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses] ORDER BY " & SafeOrderBy(strOrderBy)
+			strSQL = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & SafeOrderBy(strOrderBy))
 
 			Using cmCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -410,7 +410,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 			End If
 			' ORDER BY has to come after WHERE, so it is appended only once the filter text is
 			' complete. A rejected clause throws before any command is built.
-			strSQL &= " ORDER BY " & SafeOrderBy(strOrderBy)
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & SafeOrderBy(strOrderBy)
 
 			Using cmCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -535,7 +535,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 			End If
 			' The order text is appended after the LIKE and equality filters and passes the same
 			' character check as the other sort methods.
-			strSQL &= " ORDER BY " & SafeOrderBy(strOrderBy)
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & SafeOrderBy(strOrderBy)
 
 			Using cmCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -632,7 +632,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 
 			' The key filter is fixed, but the order text still goes through the character check
 			' before the command runs.
-			Dim strSQL As String = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses] WHERE [AddressID] = @AddressID ORDER BY " & SafeOrderBy(strOrderBy)
+			Dim strSQL As String = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses] WHERE [AddressID] = @AddressID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & SafeOrderBy(strOrderBy))
 
 			Using cmCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -722,7 +722,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 		Try
 
 			Dim strSQL As String
-			strSQL = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses] ORDER BY " & SafeOrderBy(strOrderBy)
+			strSQL = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & SafeOrderBy(strOrderBy))
 
 			Using cmCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -838,7 +838,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 			If aslstWhereClause.Count > 0 Then
 				strSQL += " WHERE " + Join(aslstWhereClause.ToArray, " AND ")
 			End If
-			strSQL &= " ORDER BY " & SafeOrderBy(strOrderBy)
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & SafeOrderBy(strOrderBy)
 
 			Using cmCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
