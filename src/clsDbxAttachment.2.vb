@@ -586,7 +586,10 @@ Partial Friend NotInheritable Class clsDbxAttachment
             End If
 
             Dim strSQL As String
-            strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment] ORDER BY " & strOrderBy
+            strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
+            If (strOrderBy IsNot Nothing) AndAlso (strOrderBy.Trim.Length > 0) Then
+                strSQL &= " ORDER BY " & strOrderBy
+            End If
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -709,7 +712,9 @@ Partial Friend NotInheritable Class clsDbxAttachment
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             ' ORDER BY is appended after the WHERE clause, as SQL requires that order.
-            strSQL &= " ORDER BY " & strOrderBy
+            If (strOrderBy IsNot Nothing) AndAlso (strOrderBy.Trim.Length > 0) Then
+                strSQL &= " ORDER BY " & strOrderBy
+            End If
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -842,7 +847,9 @@ Partial Friend NotInheritable Class clsDbxAttachment
             If (strOrderBy IsNot Nothing) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
-            strSQL &= " ORDER BY " & strOrderBy
+            If (strOrderBy IsNot Nothing) AndAlso (strOrderBy.Trim.Length > 0) Then
+                strSQL &= " ORDER BY " & strOrderBy
+            End If
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
