@@ -426,7 +426,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Return New SqlParameter With {
 			.ParameterName = "@AttachmentFileName",
 			.SqlDbType = SqlDbType.VarChar,
-			.Value = "%" & strAttachmentFileName.Replace("%", "[%]") & "%"
+			.Value = "%" & strAttachmentFileName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
 		}
 	End Function
 
