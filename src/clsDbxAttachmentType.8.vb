@@ -85,9 +85,9 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     End Function
 
     Friend Shared Function LikeParamAttachmentTypeDescription(ByVal strAttachmentTypeDescription As String) As SqlParameter
-        ' Wraps the text in % for a partial match and escapes its own % as [%] so it is matched
-        ' literally, e.g. "50%" becomes "%50[%]%".
-        Return New SqlParameter With {.ParameterName = "@AttachmentTypeDescription", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = "%" & strAttachmentTypeDescription.Replace("%", "[%]") & "%"}
+        ' Wraps the text in % for a partial match and escapes its own [, % and _ as [[], [%] and [_]
+        ' so they are matched literally, e.g. "50%" becomes "%50[%]%".
+        Return New SqlParameter With {.ParameterName = "@AttachmentTypeDescription", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = "%" & strAttachmentTypeDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
     '''<summary>
