@@ -473,7 +473,11 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
             End If
 
             'Construct SQL statement.
-            Dim strSQL As String = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] FROM [xCompanyTypes] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] FROM [xCompanyTypes]"
+
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then
+                strSQL = strSQL & " ORDER BY " & strOrderBy
+            End If
 
             'Create connection.
             Using scConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -596,7 +600,9 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then
+                strSQL = strSQL & " ORDER BY " & strOrderBy
+            End If
 
             'Create connection.
             Using scConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -730,7 +736,9 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then
+                strSQL = strSQL & " ORDER BY " & strOrderBy
+            End If
 
             'Create connection.
             Using scConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
