@@ -627,17 +627,18 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 #Region "Helper Functions"
 
   ''' <summary>
-  ''' Only letters, digits, underscores, whitespace, square brackets, dots and commas pass.
-  ''' "[CompanyTypeName] DESC, CompanyTypeID" is accepted, while a quote, semicolon, dash or
-  ''' parenthesis makes it throw. Null or empty comes back unchanged, so sort callers must pass a
-  ''' non-empty column list to get a complete ORDER BY.
+  ''' Only a comma-separated list of column names passes, each optionally dotted or bracketed and
+  ''' optionally followed by ASC or DESC. "[CompanyTypeName] DESC, CompanyTypeID" is accepted,
+  ''' while a quote, semicolon, dash, parenthesis or further word makes it throw. Null or empty
+  ''' comes back unchanged, so sort callers must pass a non-empty column list to get a complete
+  ''' ORDER BY.
   ''' </summary>
   Private Shared Function CheckOrderBy( _
                                        ByVal strOrderBy As String _
                                        ) As String
     ' IsNullOrEmpty is tested first, so a null value never reaches Regex.IsMatch, which would
     ' throw on it.
-    If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\]\.,]+$") Then
+    If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
       Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
     End If
     Return strOrderBy
