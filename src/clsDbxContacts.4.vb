@@ -61,11 +61,14 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' Checks that an ORDER BY clause holds only column names, brackets, commas, dots and sort keywords
     ''' </summary>
     Private Shared Function IsSafeOrderByClause(ByVal strOrderBy As String) As Boolean
-        ' The pattern allows only letters, digits, underscore, whitespace, square brackets, commas
-        ' and dots. For example, "[ContactLastName] DESC, ContactFirstName" passes, while
-        ' "ContactID-1" or "LEN(ContactCode)" fails on the '-' or the parentheses. Nothing is
+        ' The pattern allows only a comma-separated list of column names, each optionally
+        ' bracketed or dotted and optionally followed by ASC or DESC. For example,
+        ' "[ContactLastName] DESC, ContactFirstName" passes, while "ContactID-1",
+        ' "LEN(ContactCode)" or "ContactID DELETE xContacts" fails. Nothing is
         ' treated as an empty string, and the empty string matches.
-        Return Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$")
+        Dim strName As String = "(?:\[[\w\s]+\]|\w+)"
+        Dim strItem As String = strName & "(?:\." & strName & ")*(?:\s+(?:ASC|DESC))?"
+        Return Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase)
     End Function
 
 
