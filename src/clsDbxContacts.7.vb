@@ -476,7 +476,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 
     ''' <summary>
     ''' strOrderBy is spliced into the SQL as plain text, because ORDER BY cannot take a parameter.
-    ''' It is checked against a character pattern before the concatenation, and any new use of it
+    ''' It is checked against a column-list pattern before the concatenation, and any new use of it
     ''' must keep that order.
     ''' </summary>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
@@ -485,10 +485,11 @@ Partial Friend NotInheritable Class clsDbxContacts
         ' Create Instance of Connection and Command Object
         Try
             ' Allow only column names, brackets, commas and sort directions in ORDER BY.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^(\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
                 ' This check runs inside the Try, so callers receive it wrapped by the handler
-                ' below, with the method prefix in front of this text. The pattern admits letters,
-                ' digits, underscores, whitespace, square brackets, commas and periods, so
+                ' below, with the method prefix in front of this text. The pattern admits a
+                ' comma-separated list of column names, each plain, bracketed or dotted and
+                ' optionally followed by ASC or DESC, so
                 ' "[ContactLastName] DESC, [ContactFirstName]" passes. Any text holding a
                 ' semicolon, quote, hyphen or parenthesis is refused before it reaches the
                 ' statement.
@@ -624,8 +625,8 @@ Partial Friend NotInheritable Class clsDbxContacts
             End If
 
             ' Allow only column names, brackets, commas and sort directions in ORDER BY.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
-                ' Same character rule as the unfiltered sort. The check has to stay ahead of the
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^(\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+                ' Same rule as the unfiltered sort. The check has to stay ahead of the
                 ' ORDER BY concatenation that follows.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
@@ -771,8 +772,8 @@ Partial Friend NotInheritable Class clsDbxContacts
             End If
 
             ' Allow only column names, brackets, commas and sort directions in ORDER BY.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
-                ' Same character rule as the other sort methods. It is applied after the WHERE
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^(\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+                ' Same rule as the other sort methods. It is applied after the WHERE
                 ' clause is built but before any caller text is appended.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
