@@ -7,8 +7,9 @@ Partial Friend NotInheritable Class clsDbxCountries
     ''' and every Sort method calls this first. Accepted: "CountryName DESC, [CountryCode]".
     ''' Rejected: "LEN(CountryName)", because of the parentheses; quotes, semicolons, hyphens and
     ''' other punctuation are rejected the same way. Char.IsLetterOrDigit also accepts non-ASCII
-    ''' letters and digits. Column names and keywords are not checked, so a misspelled column passes
-    ''' here and fails later in SQL Server.
+    ''' letters and digits. Each comma-separated item must be one name, optionally followed by ASC or
+    ''' DESC. Column names are not checked, so a misspelled column passes here and fails later in
+    ''' SQL Server.
     ''' </summary>
     Private Shared Function IsSafeOrderBy(ByVal strOrderBy As String) As Boolean
 
@@ -25,7 +26,10 @@ Partial Friend NotInheritable Class clsDbxCountries
                 Return False
             End If
         Next
-        ' An empty string also ends up here, because the loop has no characters to test.
+        ' Each comma-separated item must be one name, optionally dotted and followed by ASC or DESC.
+        If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Return False
+        ' An empty string also ends up here, because the loop has no characters to test and the
+        ' pattern allows an empty list.
         Return True
 
     End Function
