@@ -8,15 +8,17 @@ Partial Friend NotInheritable Class clsDbxCountries
 
     ''' <summary>
     ''' Returns the sort text unchanged after validation and throws ArgumentException for any other
-    ''' character. Callers wrap that exception in their ApplicationException.
+    ''' text. Callers wrap that exception in their ApplicationException.
     ''' </summary>
     Private Shared Function CheckedOrderBy(ByVal strOrderBy As String) As String
 
-        ' The pattern accepts only letters, digits, underscore, whitespace, square brackets,
-        ' commas and periods. For example, "[CountryName] DESC, CountryCode" passes, while quotes,
+        ' The pattern accepts only a comma-separated list of column names, plain or in square
+        ' brackets and optionally dotted, each optionally followed by ASC or DESC. For example,
+        ' "[CountryName] DESC, CountryCode" passes, while quotes,
         ' parentheses, semicolons and dashes fail. The text is pasted into the SQL as is, so every
         ' sort path goes through this check.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+        Dim strItem As String = "(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
             Throw New ArgumentException("Invalid sort expression.")
         End If
 
