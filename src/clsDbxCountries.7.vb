@@ -463,7 +463,7 @@ Partial Friend NotInheritable Class clsDbxCountries
     ''' literal % is escaped as [%]. For example "5%" becomes "%5[%]%".
     ''' </summary>
     Friend Shared Function LikeParamCountryName(ByVal strCountryName As String) As SqlParameter
-        Return New SqlParameter() With {.ParameterName = "@CountryName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strCountryName.Replace("%", "[%]") & "%"}
+        Return New SqlParameter() With {.ParameterName = "@CountryName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strCountryName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
     Friend Shared Function ParamCountryCode(ByVal strCountryCode As String) As SqlParameter
@@ -471,7 +471,7 @@ Partial Friend NotInheritable Class clsDbxCountries
     End Function
 
     Friend Shared Function LikeParamCountryCode(ByVal strCountryCode As String) As SqlParameter
-        Return New SqlParameter() With {.ParameterName = "@CountryCode", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strCountryCode.Replace("%", "[%]") & "%"}
+        Return New SqlParameter() With {.ParameterName = "@CountryCode", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strCountryCode.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
     ''' <summary>
