@@ -622,10 +622,13 @@ Partial Friend NotInheritable Class clsDbxDefaults
     ''' overload passes it through this check before building the statement.
     ''' </summary>
     Private Shared Function CheckOrderByClause(ByVal strOrderBy As String) As String
-        ' Only letters, digits, underscores, square brackets, dots, whitespace and commas pass.
-        ' "[DefaultKey] DESC, DefaultID" is accepted, while text with a quote, semicolon, hyphen
-        ' or parenthesis throws. Nothing skips the check and is returned as is.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]*$") Then
+        ' Only a comma-separated list of column names passes, each name optionally dotted or
+        ' bracketed and optionally followed by COLLATE and ASC or DESC.
+        ' "[DefaultKey] DESC, DefaultID" is accepted, while text with a quote, semicolon, hyphen,
+        ' parenthesis or any other word after a column throws. Nothing skips the check and is
+        ' returned as is.
+        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+COLLATE\s+\w+)?(?:\s+(?:ASC|DESC))?"
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
         Return strOrderBy
