@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
             If (lstParamNames.Count > 0) Then strSQL = strSQL & " WHERE " & Join(lstParamNames.ToArray, " AND ")
             ' ORDER BY must follow WHERE, so it is appended last. For example, "DefaultKey DESC"
             ' gives "... WHERE ... ORDER BY DefaultKey DESC".
-            strSQL = strSQL & " ORDER BY " & ValidateOrderByClause(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & ValidateOrderByClause(strOrderBy)
 
             Using cnData As New SqlConnection(g_strConnectionString)
                 cnData.Open()
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
             If (lstParamNames.Count > 0) Then strSQL = strSQL & " WHERE " & Join(lstParamNames.ToArray, " AND ")
             ' The sort clause is appended after the WHERE clause, with the same check as
             ' GetDataSetSort.
-            strSQL = strSQL & " ORDER BY " & ValidateOrderByClause(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & ValidateOrderByClause(strOrderBy)
 
             Using cnData As New SqlConnection(g_strConnectionString)
                 cnData.Open()
@@ -279,7 +279,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
             Dim strSQL As String
             ' Even with a filter on a single DefaultID, the sort clause goes through the same
             ' check as every other caller-supplied clause.
-            strSQL = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] WHERE [DefaultID] = @DefaultID ORDER BY " & ValidateOrderByClause(strOrderBy)
+            strSQL = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] WHERE [DefaultID] = @DefaultID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderByClause(strOrderBy))
             Using cnData As New SqlConnection(g_strConnectionString)
                 cnData.Open()
                 Using cmSQL As New SqlCommand(strSQL, cnData)
@@ -673,7 +673,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
         ' The whole table is returned, sorted by the checked clause, on the caller's connection.
         Try
             Dim strSQL As String
-            strSQL = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] ORDER BY " & ValidateOrderByClause(strOrderBy)
+            strSQL = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderByClause(strOrderBy))
             Using cmSQL As New SqlCommand(strSQL, scConnection)
                 cmSQL.CommandTimeout = 30
 
