@@ -154,7 +154,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
     Friend Shared Function LikeParamLogDescription(ByVal strLogDescription As String) As SqlParameter
         ' For example, "disk 50%" becomes "%disk 50[%]%", which under LIKE matches any text
         ' containing disk 50%. A Nothing argument throws on Replace.
-        Return New SqlParameter() With {.ParameterName = "@LogDescription", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strLogDescription.Replace("%", "[%]") & "%"}
+        Return New SqlParameter() With {.ParameterName = "@LogDescription", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strLogDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
     Friend Shared Function ParamLogDate(ByVal dtLogDate As Date) As SqlParameter
         Return New SqlParameter() With {.ParameterName = "@LogDate", .SqlDbType = SqlDbType.DateTime, .Value = dtLogDate}
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
         Return New SqlParameter() With {.ParameterName = "@LogUser", .SqlDbType = SqlDbType.VarChar, .Value = strLogUser}
     End Function
     Friend Shared Function LikeParamLogUser(ByVal strLogUser As String) As SqlParameter
-        Return New SqlParameter() With {.ParameterName = "@LogUser", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strLogUser.Replace("%", "[%]") & "%"}
+        Return New SqlParameter() With {.ParameterName = "@LogUser", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strLogUser.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
     '****************************************************************************
