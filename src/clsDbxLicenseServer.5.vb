@@ -61,7 +61,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
             ' any command is created.
             strSelect = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] " & _
                      "FROM [xLicenseServer] " & _
-                     "ORDER BY " & ValidOrderBy(strOrderBy)
+                     If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & ValidOrderBy(strOrderBy))
             Using scCommand As New SqlClient.SqlCommand(strSelect, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30 'seconds
                 Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
@@ -154,7 +154,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
                 strSelect &= " WHERE " & Join(astrWhere.ToArray, " AND ")
             End If
             ' ORDER BY is appended only after the WHERE clause, because SQL requires that order.
-            strSelect &= " ORDER BY " & ValidOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & ValidOrderBy(strOrderBy)
             Using scCommand As New SqlClient.SqlCommand(strSelect, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30 'seconds
                 ' Each parameter may belong to only one command, so callers must pass fresh
@@ -250,7 +250,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
             End If
             ' ORDER BY goes after the WHERE clause. A rejected expression throws before the
             ' command exists.
-            strSelect &= " ORDER BY " & ValidOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & ValidOrderBy(strOrderBy)
             Using scCommand As New SqlClient.SqlCommand(strSelect, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30 'seconds
                 scCommand.Parameters.AddRange(aspParams)
@@ -313,7 +313,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
             strSelect = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] " & _
                      "FROM [xLicenseServer] " & _
                      "WHERE [LicenseServerKey] = @LicenseServerKey " & _
-                     "ORDER BY " & ValidOrderBy(strOrderBy)
+                     If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & ValidOrderBy(strOrderBy))
             Using scCommand As New SqlClient.SqlCommand(strSelect, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30 'seconds
                 ' A Nothing key fails at execution, and an unknown key returns an empty table.
@@ -373,7 +373,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
             Dim strSelect As String
             strSelect = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] " & _
                      "FROM [xLicenseServer] " & _
-                     "ORDER BY " & ValidOrderBy(strOrderBy)
+                     If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & ValidOrderBy(strOrderBy))
             Using scCommand As New SqlClient.SqlCommand(strSelect, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30 'seconds
                 Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
@@ -456,7 +456,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
                 strSelect &= " WHERE " & Join(astrWhere.ToArray, " AND ")
             End If
             ' The ORDER BY text is checked by ValidOrderBy and placed after WHERE.
-            strSelect &= " ORDER BY " & ValidOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & ValidOrderBy(strOrderBy)
             Using scCommand As New SqlClient.SqlCommand(strSelect, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30 'seconds
                 scCommand.Parameters.AddRange(aspParams)
@@ -546,7 +546,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
             End If
             ' ORDER BY follows the WHERE clause. A rejected sort throws inside the Try and is
             ' wrapped.
-            strSelect &= " ORDER BY " & ValidOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & ValidOrderBy(strOrderBy)
             Using scCommand As New SqlClient.SqlCommand(strSelect, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30 'seconds
                 scCommand.Parameters.AddRange(aspParams)
