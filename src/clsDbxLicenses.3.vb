@@ -605,9 +605,10 @@ Partial Friend NotInheritable Class clsDbxLicenses
     Private Shared Function ValidateOrderByClause(ByVal strOrderBy As String) As String
         ' Allowed characters are letters, digits, underscore, whitespace, commas, dots and square
         ' brackets. "[LicenseDate] DESC, [LicenseKey]" passes, but any quote, semicolon, dash or
-        ' parenthesis is rejected. The check covers characters only, not whether the names are
-        ' real columns. A null or empty clause skips the check and is returned as it is.
-        If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s,\.\[\]]*$") Then
+        ' parenthesis is rejected. Each comma-separated item must be a column name, optionally
+        ' followed by ASC or DESC; whether the names are real columns is not checked.
+        ' A null or empty clause skips the check and is returned as it is.
+        If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*$", RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
         Return strOrderBy
