@@ -42,8 +42,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
 		End Function
 
 		''' <summary>
-		''' A null or empty strOrderBy passes CheckOrderByClause unchanged and is still appended
-		''' after "ORDER BY ".
+		''' A null or empty strOrderBy adds no ORDER BY, so the rows come back unsorted.
 		''' </summary>
 		Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsxPrivileges
 			Dim dsxDataSet As clsDsxPrivileges = Nothing
@@ -51,7 +50,8 @@ Partial Friend NotInheritable Class clsDbxPrivileges
 			Try
 				' The sort clause is checked while the SQL is being built, before any connection
 				' opens. A rejected clause is rewrapped by the catch below.
-				Dim strSQL As String = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] ORDER BY " & CheckOrderByClause(strOrderBy)
+				Dim strSQL As String = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges]"
+				If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
 				Using scConnection As New SqlConnection(g_strConnectionString)
 					scConnection.Open()
 					Using scCommand As New SqlCommand(strSQL, scConnection)
