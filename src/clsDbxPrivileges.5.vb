@@ -271,7 +271,9 @@ Partial Friend NotInheritable Class clsDbxPrivileges
              Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             ' The sort text is inserted into the SQL directly, because ORDER BY cannot take a
             ' parameter. The check above is what limits its characters.
-            strCommand = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] ORDER BY " & strOrderBy
+            strCommand = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges]"
+            If (Not String.IsNullOrWhiteSpace(strOrderBy)) Then _
+             strCommand &= " ORDER BY " & strOrderBy
             Using sccComm As New SqlCommand(strCommand, scConnection, stTransaction)
                 sccComm.CommandTimeout = 30
                 Using sdaAdapter As New SqlDataAdapter(sccComm)
@@ -350,7 +352,8 @@ Partial Friend NotInheritable Class clsDbxPrivileges
             ' because ORDER BY has to come last in the statement.
             If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$")) Then _
              Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            strCommand &= " ORDER BY " & strOrderBy
+            If (Not String.IsNullOrWhiteSpace(strOrderBy)) Then _
+             strCommand &= " ORDER BY " & strOrderBy
             Using sccComm As New SqlCommand(strCommand, scConnection, stTransaction)
                 sccComm.CommandTimeout = 30
                 sccComm.Parameters.AddRange(aspParams)
@@ -439,7 +442,8 @@ Partial Friend NotInheritable Class clsDbxPrivileges
             End If
             If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$")) Then _
              Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            strCommand &= " ORDER BY " & strOrderBy
+            If (Not String.IsNullOrWhiteSpace(strOrderBy)) Then _
+             strCommand &= " ORDER BY " & strOrderBy
             Using sccComm As New SqlCommand(strCommand, scConnection, stTransaction)
                 sccComm.CommandTimeout = 30
                 sccComm.Parameters.AddRange(aspParams)
@@ -497,7 +501,9 @@ Partial Friend NotInheritable Class clsDbxPrivileges
 
             If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$")) Then _
              Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            strCommand = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] WHERE [PrivilegeID] = @PrivilegeID ORDER BY " & strOrderBy
+            strCommand = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] WHERE [PrivilegeID] = @PrivilegeID"
+            If (Not String.IsNullOrWhiteSpace(strOrderBy)) Then _
+             strCommand &= " ORDER BY " & strOrderBy
             Using sccComm As New SqlCommand(strCommand, scConnection, stTransaction)
                 sccComm.CommandTimeout = 30
                 sccComm.Parameters.AddWithValue("@PrivilegeID", lngPrivilegeID)
@@ -559,7 +565,9 @@ Partial Friend NotInheritable Class clsDbxPrivileges
 
             If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$")) Then _
              Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            strCommand = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] ORDER BY " & strOrderBy
+            strCommand = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges]"
+            If (Not String.IsNullOrWhiteSpace(strOrderBy)) Then _
+             strCommand &= " ORDER BY " & strOrderBy
             Using sccComm As New SqlCommand(strCommand, scConnection, stTransaction)
                 sccComm.CommandTimeout = 30
                 Using sdaAdapter As New SqlDataAdapter(sccComm)
