@@ -18,11 +18,14 @@ Partial Friend NotInheritable Class clsDbxSalutation
   '   brackets, dots, commas and white space.
   '---------------------------------------------------------------------------------------
   Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
-    ' The pattern allows only letters, digits, underscore, white space, square brackets, dots and
-    ' commas. For example, "[SalutationName] DESC, [SalutationID]" passes, but
+    ' The pattern allows only a comma-separated list of column names, each optionally dotted or
+    ' bracketed and optionally followed by ASC or DESC. For example,
+    ' "[SalutationName] DESC, [SalutationID]" passes, but
     ' "LEN(SalutationName)" fails on the parentheses. Nothing skips the check because of AndAlso,
     ' and so does an empty string.
-    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\].,]*$") Then
+    Dim strPart As String = "(?:\[[\w\s]+\]|\w+)"
+    Dim strItem As String = strPart & "(?:\." & strPart & ")*(?:\s+(?:ASC|DESC))?"
+    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
       Throw New ApplicationException("Invalid sort order.")
     End If
   End Sub
