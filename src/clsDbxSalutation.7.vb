@@ -129,15 +129,15 @@ Partial Friend NotInheritable Class clsDbxSalutation
 	End Sub
 
 	''' <summary>
-	''' The sort text is concatenated into the SQL, so it is checked first. Only word characters,
-	''' brackets, spaces, commas and dots may pass, so "SalutationName DESC" is allowed but a quote
-	''' or semicolon is rejected.
+	''' The sort text is concatenated into the SQL, so it is checked first. Only comma-separated
+	''' column names, each optionally followed by ASC or DESC, may pass, so "SalutationName DESC" is
+	''' allowed but a quote, semicolon or further words are rejected.
 	''' </summary>
 	Friend Shared Sub FillSort(dsDataSet As DataSet, strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction)
 		Try
 
 			' *** Reject sort clauses that could carry SQL.
-			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
 			' *** Build SQL SELECT statement.
 			Const cstrSQL As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation] ORDER BY "
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
 			End If
 
 			' *** Reject sort clauses that could carry SQL.
-			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
 			strSQL &= " ORDER BY " & strOrderBy
 
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
 			End If
 
 			' *** Reject sort clauses that could carry SQL.
-			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
 			strSQL &= " ORDER BY " & strOrderBy
 
