@@ -40,21 +40,26 @@ Partial Friend NotInheritable Class clsDbxStates
                 Using cmd As New SqlClient.SqlCommand(strSQL, cnx)
                     ' Each query gets 30 seconds. The caller's SqlParameter objects are added to
                     ' this command's collection below. A parameter object can belong to only one
-                    ' command's collection at a time, so one object must not be shared between
-                    ' concurrent calls.
+                    ' command's collection at a time, so the collection is cleared after the query
+                    ' and the same objects can be passed to a later call; one object must still not
+                    ' be shared between concurrent calls.
                     cmd.CommandTimeout = 30
                     ' Add parameters.
                     cmd.Parameters.AddRange(aspParams)
-                    ' Open adapter.
-                    Using adp As New SqlClient.SqlDataAdapter(cmd)
-                        ' Create table.
-                        Using dtx As New clsDtxStates
-                            ' Fill table.
-                            adp.Fill(dtx)
-                            ' Retrieve data.
-                            If dtx.Rows.Count > 0 Then drx = DirectCast(dtx.Rows(0), clsDrxStates)
+                    Try
+                        ' Open adapter.
+                        Using adp As New SqlClient.SqlDataAdapter(cmd)
+                            ' Create table.
+                            Using dtx As New clsDtxStates
+                                ' Fill table.
+                                adp.Fill(dtx)
+                                ' Retrieve data.
+                                If dtx.Rows.Count > 0 Then drx = DirectCast(dtx.Rows(0), clsDrxStates)
+                            End Using
                         End Using
-                    End Using
+                    Finally
+                        cmd.Parameters.Clear()
+                    End Try
                 End Using
                 ' Should be closed, but let's be sure.
                 cnx.Close()
@@ -784,6 +789,11 @@ Partial Friend NotInheritable Class clsDbxStates
             ' "[StateName] DESC, StateID" passes and "StateName;" throws. Char.IsLetterOrDigit
             ' accepts any Unicode letter or digit, not only ASCII.
             If Not (Char.IsLetterOrDigit(chrCurrent) OrElse "_[], .".IndexOf(chrCurrent) >= 0) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+        Next
+        ' Each comma-separated item must be one column name, optionally qualified with periods,
+        ' followed at most by ASC or DESC.
+        For Each strItem As String In If(strOrderBy, String.Empty).Split(","c)
+            If strItem.Trim().Length > 0 AndAlso Not Text.RegularExpressions.Regex.IsMatch(strItem.Trim(), "^(\[[\w .]+\]|\w+)(\.(\[[\w .]+\]|\w+))*( +(ASC|DESC))?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
         Next
         ' The input is returned unchanged so callers can check and append it in one expression.
         Return strOrderBy
