@@ -565,12 +565,13 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' Checks that a sort expression holds only column names, brackets, commas, dots and spaces.
     ''' </summary>
     Private Shared Function IsSafeOrderBy(ByVal strOrderBy As String) As Boolean
-        ' Accepts letters, digits, underscores, brackets, whitespace, commas and dots. "StateName
+        ' Accepts a comma-separated list of plain or bracketed column names, optionally
+        ' dot-qualified and each optionally followed by ASC or DESC. "StateName
         ' DESC" and "[StateName], [StateID]" pass, while quotes, semicolons, parentheses and
-        ' hyphens fail. Nothing or an empty string returns False, because + needs at least one
-        ' character. Column names are not checked against the table, so an unknown name passes
+        ' hyphens fail. Nothing or an empty string returns False, because the pattern needs at
+        ' least one name. Column names are not checked against the table, so an unknown name passes
         ' here and fails only when the command runs.
-        Return strOrderBy IsNot Nothing AndAlso Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$")
+        Return strOrderBy IsNot Nothing AndAlso Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase)
     End Function
 
 #End Region
