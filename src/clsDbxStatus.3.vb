@@ -103,7 +103,7 @@ Partial Friend NotInheritable Class clsDbxStatus
 
 			' ORDER BY must follow WHERE in SQL, so this step stays after the filter clauses are
 			' appended.
-			strCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
 			Using scnConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scnConnection.Open()
@@ -180,7 +180,7 @@ Partial Friend NotInheritable Class clsDbxStatus
 			Dim strCommand As String
 
 			strCommand = "SELECT " & _
-			 "[StatusID], [StatusName] FROM [xStatus] WHERE [StatusID] = @StatusID ORDER BY " & CheckOrderBy(strOrderBy)
+			 "[StatusID], [StatusName] FROM [xStatus] WHERE [StatusID] = @StatusID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
 			Using scnConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scnConnection.Open()
@@ -531,7 +531,7 @@ Partial Friend NotInheritable Class clsDbxStatus
 
 		Try
 			strCommand = "SELECT " & _
-			 "[StatusID], [StatusName] FROM [xStatus] ORDER BY " & CheckOrderBy(strOrderBy)
+			 "[StatusID], [StatusName] FROM [xStatus]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 			Using scmCommand As New SqlClient.SqlCommand(strCommand, scConnection)
 				scmCommand.CommandTimeout = 30
 				Using sdaAdapter As New SqlClient.SqlDataAdapter(scmCommand)
@@ -605,7 +605,7 @@ Partial Friend NotInheritable Class clsDbxStatus
 			Next
 			If salParams.Count > 0 Then strCommand &= " WHERE " & Join(salParams.ToArray, " AND ")
 			' This stays after the WHERE clause because SQL requires ORDER BY to follow it.
-			strCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
 			Using scmCommand As New SqlClient.SqlCommand(strCommand, scConnection)
 				scmCommand.CommandTimeout = 30
@@ -672,14 +672,15 @@ Partial Friend NotInheritable Class clsDbxStatus
 
 	''' <summary>
 	''' Sort columns cannot be passed as SqlParameters, so the ORDER BY text is concatenated into
-	''' the SQL. This check allows only word characters, whitespace, square brackets, commas and
-	''' dots. For example, "[StatusName] DESC, [StatusID]" passes, and any text containing a
-	''' semicolon, quote, dash or parenthesis throws. A Nothing value is tested as an empty string
-	''' and passes.
+	''' the SQL. This check allows only a comma-separated list of column names, each optionally
+	''' followed by COLLATE and ASC or DESC. For example, "[StatusName] DESC, [StatusID]" passes,
+	''' and any text containing a semicolon, quote, dash, parenthesis or further word throws. The
+	''' callers leave out ORDER BY for a Nothing or blank value and do not call this check.
 	''' </summary>
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
-		If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+		Dim strItem As String = "\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+COLLATE\s+\w+)?(?:\s+(?:ASC|DESC))?\s*"
+		If Not Regex.IsMatch(If(strOrderBy, ""), "^" & strItem & "(?:," & strItem & ")*$", RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
 		Return strOrderBy
