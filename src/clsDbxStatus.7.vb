@@ -742,13 +742,13 @@ Partial Friend NotInheritable Class clsDbxStatus
 	''' </returns>
 	''' <remarks>
 	''' Processing is done via returning a populated System.Data.SqlClient.SqlParameter.
-	''' The parameter will use a SQL "LIKE" clause. The calling procedure has the option
-	''' of including a SQL wildcard character in the value.
+	''' The parameter will use a SQL "LIKE" clause. The value is matched as literal text
+	''' anywhere within the field.
 	''' </remarks>
 	Friend Shared Function LikeParamStatusName(ByVal strStatusName As String) As System.Data.SqlClient.SqlParameter
 
 		' *** Create and return parameter.
-		Return New System.Data.SqlClient.SqlParameter With {.ParameterName = "@StatusName", .SqlDbType = Data.SqlDbType.VarChar, .Value = "%" + strStatusName.Replace("%", "[%]") + "%"}
+		Return New System.Data.SqlClient.SqlParameter With {.ParameterName = "@StatusName", .SqlDbType = Data.SqlDbType.VarChar, .Value = "%" + strStatusName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") + "%"}
 	End Function
 #End Region
 
