@@ -98,6 +98,8 @@ Public Class clsEmail
 
         Catch ex As Exception
             l_Err_Code = Error_codes.Error_Sending_Email
+        Finally
+            Email.Dispose()
         End Try
 
         Return l_Err_Code
@@ -107,29 +109,35 @@ Public Class clsEmail
         Dim myServices() As ServiceProcess.ServiceController = ServiceProcess.ServiceController.GetServices()
         Dim myService As ServiceProcess.ServiceController = Nothing
         Dim blnFound As Boolean = False
-        ' Service names are compared case-insensitively against "smtpsvc".
-        For Each myService In myServices
-            If myService.ServiceName.ToLower = "smtpsvc" Then
-                blnFound = True
-                Exit For
+        Try
+            ' Service names are compared case-insensitively against "smtpsvc".
+            For Each myService In myServices
+                If myService.ServiceName.ToLower = "smtpsvc" Then
+                    blnFound = True
+                    Exit For
+                End If
+            Next
+
+            If Not blnFound Then
+                Return Error_codes.No_Service_Installed
             End If
-        Next
 
-        If Not blnFound Then
-            Return Error_codes.No_Service_Installed
-        End If
-
-        ' Start only requests the service to start and does not wait for it to run, so No_Error
-        ' here means the request was accepted. When the service is already running, the function
-        ' ends without a Return and yields the default value 0, which is No_Error.
-        If myService.Status <> ServiceProcess.ServiceControllerStatus.Running Then
-            Try
-                myService.Start()
-                Return Error_codes.No_Error
-            Catch
-                Return Error_codes.Cant_Start_Service
-            End Try
-        End If
+            ' Start only requests the service to start and does not wait for it to run, so No_Error
+            ' here means the request was accepted. When the service is already running, the function
+            ' ends without a Return and yields the default value 0, which is No_Error.
+            If myService.Status <> ServiceProcess.ServiceControllerStatus.Running Then
+                Try
+                    myService.Start()
+                    Return Error_codes.No_Error
+                Catch
+                    Return Error_codes.Cant_Start_Service
+                End Try
+            End If
+        Finally
+            For Each svc As ServiceProcess.ServiceController In myServices
+                svc.Dispose()
+            Next
+        End Try
 
     End Function
 
