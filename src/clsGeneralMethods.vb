@@ -57,7 +57,7 @@ Public Class clsGeneralMethods
         Catch ex As Exception
             ExceptionHandler(ex)
         Finally
-            If mStream IsNot Nothing Then
+            If img Is Nothing AndAlso mStream IsNot Nothing Then
                 mStream.Close()
                 mStream.Dispose()
             End If
@@ -77,22 +77,28 @@ Public Class clsGeneralMethods
 
         ' Old report files are removed before each new report is loaded.
         clsMethods.DeleteOldReportFiles()
-        rpt.Load(strReportFile)
-        fInfo = New FileInfo(strReportFile)
-        strReportFileName = fInfo.Name
+        Try
+            rpt.Load(strReportFile)
+            fInfo = New FileInfo(strReportFile)
+            strReportFileName = fInfo.Name
 
-        ' The data source is chosen by file name only, so the same report in another folder is
-        ' treated the same way. The date-range reports are filled without quote items.
-        Select Case strReportFileName
-            Case "rptQuotePreview.rpt"
-                rpt.SetDataSource(GetQuoteReportData(g_lngQuoteID))
-            Case "rptQuotePreview_SM.rpt"
-                rpt.SetDataSource(GetQuoteReportData(g_lngQuoteID))
-            Case "rptQuoteDetails.rpt", "rptTimeframeReport.rpt", "rptReferral.rpt", "rptQuoteByEmployee.rpt", "rptForecastByMonthPercentReport.rpt", "rptForecastByPercentMonthReport.rpt", "rptForecastByWeekPercentReport.rpt", "rptForecastByPercentWeekReport.rpt"
-                rpt.SetDataSource(GetQuoteReportData(g_dStartDate, g_dEndDate, False))
-            Case Else
-                Throw New Exception("Report """ & g_strReportFileName & """ is not supported.")
-        End Select
+            ' The data source is chosen by file name only, so the same report in another folder is
+            ' treated the same way. The date-range reports are filled without quote items.
+            Select Case strReportFileName
+                Case "rptQuotePreview.rpt"
+                    rpt.SetDataSource(GetQuoteReportData(g_lngQuoteID))
+                Case "rptQuotePreview_SM.rpt"
+                    rpt.SetDataSource(GetQuoteReportData(g_lngQuoteID))
+                Case "rptQuoteDetails.rpt", "rptTimeframeReport.rpt", "rptReferral.rpt", "rptQuoteByEmployee.rpt", "rptForecastByMonthPercentReport.rpt", "rptForecastByPercentMonthReport.rpt", "rptForecastByWeekPercentReport.rpt", "rptForecastByPercentWeekReport.rpt"
+                    rpt.SetDataSource(GetQuoteReportData(g_dStartDate, g_dEndDate, False))
+                Case Else
+                    Throw New Exception("Report """ & strReportFileName & """ is not supported.")
+            End Select
+        Catch
+            rpt.Close()
+            rpt.Dispose()
+            Throw
+        End Try
 
         Return rpt
     End Function
@@ -125,7 +131,7 @@ Public Class clsGeneralMethods
         Dim dsReport As New dsQuoteItemsReport
         Dim dsQuoteLists As DataSet
         'Get list of all the Quotes...
-        dsQuoteLists = SQLHelper.ExecuteDataSet("SELECT QuoteID FROM qQuote WHERE QuoteIsActive = 1 AND QuoteDateTime >= @PeriodFrom AND QuoteDateTime <= @PeriodTo", New SqlClient.SqlParameter("@PeriodFrom", dPeriodFrom.Date.ToString("yyyy-MM-dd")), New SqlClient.SqlParameter("@PeriodTo", dPeriodTo.Date.ToString("yyyy-MM-dd")))
+        dsQuoteLists = SQLHelper.ExecuteDataSet("SELECT QuoteID FROM qQuote WHERE QuoteIsActive = 1 AND QuoteDateTime >= @PeriodFrom AND QuoteDateTime < @PeriodTo", New SqlClient.SqlParameter("@PeriodFrom", dPeriodFrom.Date.ToString("yyyy-MM-dd")), New SqlClient.SqlParameter("@PeriodTo", dPeriodTo.Date.AddDays(1).ToString("yyyy-MM-dd")))
         'Fill header
         FillQuoteReportHeaderData(dsReport.dtHeader, 1)
 
