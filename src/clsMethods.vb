@@ -45,7 +45,7 @@ Public Class clsMethods
         If strServerName.Length > 0 And strDBName.Length > 0 Then
 
             If blnUseWindowAuth = True Then
-                strConnString = "Data Source=" + strServerName + "; Initial Catalog=" + strDBName + "; Integrated Security=true;"
+                strConnString = "Data Source=" + strServerName + "; Initial Catalog=" + strDBName + "; Integrated Security=true;Connection Timeout=" + strConnectionTimeout
             Else
 
                 ' Values go into the string exactly as given, with no quoting or escaping.
@@ -156,7 +156,7 @@ Public Class clsMethods
     ''' </summary>
     Public Shared Function ParseDecimal(strValue As Object, Optional intDecimalPlaces As Integer = -1) As Decimal
 
-        Dim output As Double = 0
+        Dim output As Decimal = 0
 
         Try
 

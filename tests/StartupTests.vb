@@ -74,7 +74,7 @@ Public Class StartupTests
     Public Sub WindowsLoginConnectionString()
         Dim strConn As String = clsMethods.BuildConnectionString(True, "(local)\SQLEXPRESS", "QuoteTest", "15", "ignored", "ignored")
 
-        Assert.Equal("Data Source=(local)\SQLEXPRESS; Initial Catalog=QuoteTest; Integrated Security=true;", strConn)
+        Assert.Equal("Data Source=(local)\SQLEXPRESS; Initial Catalog=QuoteTest; Integrated Security=true;Connection Timeout=15", strConn)
         Dim builder As New SqlConnectionStringBuilder(strConn)
         Assert.True(builder.IntegratedSecurity)
         Assert.Equal("", builder.UserID)
