@@ -69,7 +69,7 @@ Public Class clsSettings
 
         Try
             If file.Exists Then
-                Using writer As New FileStream(file.FullName, FileMode.Open)
+                Using writer As New FileStream(file.FullName, FileMode.Open, FileAccess.Read)
 
                     Dim serializer As New XmlSerializer(GetType(clsSettings))
                     Dim settings As clsSettings = DirectCast(serializer.Deserialize(writer), clsSettings)
