@@ -188,41 +188,41 @@ Public Class frmAddressEdit
 
             If String.IsNullOrEmpty(txtLine1.Text) Then
                 Call SetClearError(txtLine1, "Please enter an address line.")
+                If blnValid Then txtLine1.Focus()
                 blnValid = False
             Else
-                txtLine1.Focus()
                 Call SetClearError(txtLine1)
             End If
 
             If cboSuburbs.ActiveRow Is Nothing Then
                 Call SetClearError(cboSuburbs, "Please enter a valid suburb.")
+                If blnValid Then cboSuburbs.Focus()
                 blnValid = False
             Else
-                cboSuburbs.Focus()
                 Call SetClearError(cboSuburbs)
             End If
 
             If cboPostcode.ActiveRow Is Nothing Then
                 Call SetClearError(cboPostcode, "Please enter a valid postcode.")
+                If blnValid Then cboPostcode.Focus()
                 blnValid = False
             Else
-                cboPostcode.Focus()
                 Call SetClearError(cboPostcode)
             End If
 
             If cboStates.ActiveRow Is Nothing Then
                 Call SetClearError(cboStates, "Please enter a valid state.")
+                If blnValid Then cboStates.Focus()
                 blnValid = False
             Else
-                cboStates.Focus()
                 Call SetClearError(cboStates)
             End If
 
             If cboCountries.ActiveRow Is Nothing Then
                 Call SetClearError(cboCountries, "Please enter a valid country.")
+                If blnValid Then cboCountries.Focus()
                 blnValid = False
             Else
-                cboCountries.Focus()
                 Call SetClearError(cboCountries)
             End If
         Catch ex As Exception
