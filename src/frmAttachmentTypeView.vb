@@ -64,7 +64,7 @@ Public Class frmAttachmentTypeView
                         clsDbxAttachmentType.Delete(uspGrid.SelectedID)
                         PopulateDG(txtType.Text)
                     Catch ex As Exception
-
+                        ExceptionHandler(ex)
                     End Try
                 End If
         End Select
