@@ -63,6 +63,7 @@ Public Class frmAttachmentView
                             clsDbxAttachment.Delete(uspGrid.SelectedID)
                             PopulateDG(CInt(ApplicationVariables.g_lngAttachmentForiegnID))
                         Catch ex As Exception
+                            ExceptionHandler(ex)
                         End Try
                     End If
                 End If
