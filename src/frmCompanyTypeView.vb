@@ -70,7 +70,7 @@ Public Class frmCompanyTypeView
                     clsDbxCompanyTypes.Update(uspGrid.SelectedID, ParamCompanyTypeShow(False))
                     PopulateDG(txtType.Text, True)
                 Catch ex As Exception
-
+                    ExceptionHandler(ex)
                 End Try
 
         End Select
