@@ -158,6 +158,7 @@ Public Class frmCompanyView
                             'Refresh Grid
                             PopulateDG(txtCode.Text, txtName.Text, m_strCustomerType, chkIsActive.Checked)
                         Catch ex As Exception
+                            ExceptionHandler(ex)
                         End Try
                     End If
                 End If
