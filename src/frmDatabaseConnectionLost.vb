@@ -280,4 +280,12 @@ Public Class frmDatabaseConnectionLost
     Private Sub btnMinimize_Click(sender As System.Object, e As System.EventArgs) Handles btnMinimize.Click
         Me.WindowState = FormWindowState.Minimized
     End Sub
+
+    Private Sub frmDatabaseConnectionLost_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' View-only forms create no timer, so they leave the shared one alone.
+        If Not m_blnViewOnly AndAlso timerDatabaseLostAlert IsNot Nothing Then
+            timerDatabaseLostAlert.Stop()
+            timerDatabaseLostAlert.Dispose()
+        End If
+    End Sub
 End Class
