@@ -299,6 +299,8 @@ Public Class frmDatabaseEnterprise
                 ' error and leaves m_blnDatastoresValid False, so the next drop-down tries again.
                 sqlCommand.CommandTimeout = 1
 
+                cboDatastore.Items.Clear()
+
                 Dim sqlDataReader As SqlDataReader = sqlCommand.ExecuteReader()
 
                 While sqlDataReader.Read()
