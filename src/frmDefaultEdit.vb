@@ -65,6 +65,8 @@ Public Class frmDefaultEdit
                     Else
                         SetClearError(txtKey)
                     End If
+                Else
+                    SetClearError(txtKey)
                 End If
             End If
 
