@@ -70,7 +70,7 @@ Public Class frmDefaultView
                         clsDbxDefaults.Delete(uspGrid.SelectedID)
                         PopulateDG(txtDefault.Text)
                     Catch ex As Exception
-
+                        ExceptionHandler(ex)
                     End Try
 
                 End If
