@@ -34,6 +34,7 @@ Public Class frmDepartmentEdit
             Else
                 ' Check if department code already exists
                 Dim dtsDepartments As DataSet = clsDatabaseFunctions.DepartmentGetDataset(txtDepartmentCode.Text, "")
+                SetClearError(txtDepartmentCode)
                 For Each dr As DataRow In dtsDepartments.Tables(0).Rows
                     ' The department's own row is skipped, so saving an edit with an unchanged
                     ' code does not count as a duplicate. Once any row matches, bolValidate stays
@@ -45,8 +46,6 @@ Public Class frmDepartmentEdit
                         txtDepartmentCode.Focus()
                         txtDepartmentCode.SelectAll()
                         bolValidate = False
-                    Else
-                        SetClearError(txtDepartmentCode)
                     End If
                 Next
             End If
@@ -60,6 +59,7 @@ Public Class frmDepartmentEdit
             Else
                 ' Check if department name already exists
                 Dim dtsDepartments As DataSet = clsDatabaseFunctions.DepartmentGetDataset("", txtDepartmentName.Text)
+                SetClearError(txtDepartmentName)
                 For Each dr As DataRow In dtsDepartments.Tables(0).Rows
                     If dr.Item("DepartmentID") <> ApplicationVariables.g_lngDepartmentID AndAlso
                         dr.Item("DepartmentName") = txtDepartmentName.Text Then
@@ -68,8 +68,6 @@ Public Class frmDepartmentEdit
                         txtDepartmentName.Focus()
                         txtDepartmentName.SelectAll()
                         bolValidate = False
-                    Else
-                        SetClearError(txtDepartmentName)
                     End If
                 Next
             End If
