@@ -82,7 +82,7 @@ Public Class frmDepartmentView
                             clsDbxDepartment.Delete(uspGrid.SelectedID)
                             Call PopulateDG(txtDepartmentCode.Text, txtDepartmentName.Text)
                         Catch ex As Exception
-
+                            ExceptionHandler(ex)
                         End Try
 
                     End If
