@@ -86,11 +86,12 @@ Public Class frmItemTypeView
 
             Case "Delete"
                 If dg.ActiveRow Is Nothing Then Exit Sub
-                If MsgBox("Are you sure you want to delete this item type?", CType(vbYesNo + vbCritical + vbQuestion, MsgBoxStyle), "Delete Item Type") = MsgBoxResult.Yes Then
+                If MsgBox("Are you sure you want to delete this item type?", CType(vbYesNo + vbQuestion, MsgBoxStyle), "Delete Item Type") = MsgBoxResult.Yes Then
                     Try
                         clsDbqItemType.Delete(uspGrid.SelectedID)
                         PopulateDG()
                     Catch ex As Exception
+                        ExceptionHandler(ex)
 
                     End Try
 
