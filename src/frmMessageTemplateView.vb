@@ -124,7 +124,7 @@ Public Class frmMessageTemplateView
                         clsDbqMessageTemplate.Delete(uspGrid.SelectedID)
                         PopulateDG()
                     Catch exp As Exception
-
+                        ExceptionHandler(exp)
                     End Try
                 End If
             Case "Close"
