@@ -19,6 +19,7 @@ Public Class frmPaymentAddEdit
             Dim drPayment As clsDbqPayment.clsDrqPayment = clsDbqPayment.GetDataRow(lngPaymentID)
             With drPayment
                 txtPaymentDescription.Text = .PaymentDescription
+                chkPaymentActive.Checked = .PaymentIsActive
             End With
         End If
 
