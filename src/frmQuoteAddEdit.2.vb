@@ -23,7 +23,7 @@ Partial Public Class frmQuoteAddEdit
         ' Use the employee initials and the current date & time to generate a code that should be unique
         Dim strEmployeeFirstName As String = cboEmployeeFirstName.Text
         Dim strEmployeeLastName As String = txtEmployeeLastName.Text
-        Return (strEmployeeFirstName.Substring(0, 1) + strEmployeeLastName.Substring(0, 1)) + Now.ToString("yyyyMMddhhmmss")
+        Return (strEmployeeFirstName.Substring(0, 1) + strEmployeeLastName.Substring(0, 1)) + Now.ToString("yyyyMMddHHmmss")
     End Function
 
     Private Function GenerateQuoteNo() As String
@@ -422,6 +422,7 @@ Partial Public Class frmQuoteAddEdit
 
                 ' The chosen revision becomes the form's quote before the database changes. The
                 ' copy flags are cleared so the next save does not copy it.
+                Dim lngPreviousQuoteID As Long = m_lngQuoteID
                 m_lngQuoteID = uspRevision.SelectedID
 
                 m_blnCopyQuote = False
@@ -453,10 +454,13 @@ Partial Public Class frmQuoteAddEdit
                         Try
                             ' objTxn is still Nothing if Open or BeginTransaction threw, so
                             ' Rollback can throw too. The empty inner handler absorbs that, and
-                            ' neither error is reported.
+                            ' only the original error is reported.
                             objTxn.Rollback()
                         Catch exRollback As Exception
                         End Try
+                        m_lngQuoteID = lngPreviousQuoteID
+                        MessageBox.Show("Revision could not be loaded: " + ex.Message, "Error")
+                        Exit Sub
                     End Try
 
                 End Using
