@@ -290,7 +290,7 @@ Partial Public Class frmQuoteAddEdit
                 tbSuccessPercentage.Value = CInt(dtr("QuoteEstSuccessRate") / 25)
 
                 cboActConversionDate.Value = dtr("QuoteActConversionDate")
-                Me.txtFreight.Text = Math.Round(dtr("QuoteFreight"), 0)
+                Me.txtFreight.Text = Math.Round(dtr("QuoteFreight"), 2)
                 cboStage.Value = dtr("StageID")
                 cboPayment.Value = dtr("PaymentID")
                 cboReferral.Value = dtr("ReferralID")
@@ -371,9 +371,9 @@ Partial Public Class frmQuoteAddEdit
 
     ''' <summary>
     ''' If the form is being used to copy a previous quote then make changes to this quote
+    ''' Returns False when the new quote could not be saved; the form then stays on the source quote.
     ''' </summary>
-    Private Sub CopyThisQuoteToNewQuote(blnIncludeItems As Boolean)
-        Dim lngParentQuoteID As Long = m_lngParentQuoteID
+    Private Function CopyThisQuoteToNewQuote(blnIncludeItems As Boolean) As Boolean
         Dim intNewRevisionNo As Long
         Dim lngCurrentQuoteID As Long
         Dim arrSectionID As List(Of Long) = New List(Of Long)
@@ -384,8 +384,7 @@ Partial Public Class frmQuoteAddEdit
         intNewRevisionNo += 1
         ' revision numbers start at 0 
         lngCurrentQuoteID = m_lngQuoteID
-        ' A quote with no parent (-1) becomes the parent of its copies. The local lngParentQuoteID
-        ' above still holds the value read before this change.
+        ' A quote with no parent (-1) becomes the parent of its copies.
         If m_lngParentQuoteID = -1 Then
             m_lngParentQuoteID = m_lngQuoteID
         End If
@@ -426,7 +425,7 @@ Partial Public Class frmQuoteAddEdit
                             CShort(tbSuccessPercentage.Value * 25),
                             ObjectToDataNullable(Of Date)(cboActConversionDate.Value),
                             tecHeader.Html,
-                            lngParentQuoteID,
+                            m_lngParentQuoteID,
                             CInt(intNewRevisionNo),
                             True)
                 tra.Commit()
@@ -435,6 +434,8 @@ Partial Public Class frmQuoteAddEdit
                     tra.Rollback()
                 Catch exRollback As Exception
                 End Try
+                ExceptionHandler(exError)
+                Return False
             End Try
         End Using
         ' Copy the section IDs into a separate list before clearing, because
@@ -452,7 +453,8 @@ Partial Public Class frmQuoteAddEdit
         Else
             m_lstSectionIDList.Clear()
         End If
-    End Sub
+        Return True
+    End Function
 
 
     ''' <summary>
