@@ -237,7 +237,7 @@ Partial Public Class frmQuoteAddEdit
                         End If
 
                         If dgItems.Rows.Count <> 0 Then
-                            If dgItems.ActiveRow.Cells(0).Value Is Nothing Then
+                            If dgItems.ActiveRow Is Nothing OrElse dgItems.ActiveRow.Cells(0).Value Is Nothing Then
                                 sStatus.ShowError("Please select an item to edit.")
                             Else
                                 ' frmQuoteItemEdit in Edit mode gets -1 for the quote and section
@@ -308,7 +308,7 @@ Partial Public Class frmQuoteAddEdit
                 strItemName = e.Item.Text
                 Select Case strItemName
                     Case "By Phone"
-                        If m_blnCopyQuote Then
+                        If m_blnCopyQuote Or m_lngQuoteID = -1 Then
                             sStatus.ShowError("Please save quote before recording followups.")
                             Exit Sub
                         Else
@@ -339,7 +339,7 @@ Partial Public Class frmQuoteAddEdit
                             Exit Sub
                         Else
                             If dgFollowup.Rows.Count <> 0 Then
-                                If dgFollowup.ActiveRow.Cells(0).Value Is Nothing Then
+                                If dgFollowup.ActiveRow Is Nothing OrElse dgFollowup.ActiveRow.Cells(0).Value Is Nothing Then
                                     sStatus.ShowError("Please select a followup to edit.")
                                 Else
                                     ' The followup id is handed over through a global, because
@@ -365,7 +365,7 @@ Partial Public Class frmQuoteAddEdit
                             Exit Sub
                         Else
                             If dgFollowup.Rows.Count <> 0 Then
-                                If dgFollowup.ActiveRow.Cells(0).Value IsNot Nothing Then
+                                If dgFollowup.ActiveRow IsNot Nothing AndAlso dgFollowup.ActiveRow.Cells(0).Value IsNot Nothing Then
                                     Dim aff = MsgBox("Are you sure you want to delete this followup?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Followup")
                                     If aff = vbYes Then
                                         clsDatabaseFunctions.QuoteFollowupDelete(uspFollowup.SelectedID)
@@ -452,15 +452,15 @@ Partial Public Class frmQuoteAddEdit
     End Sub
 
     Private Sub btnDeleteSection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteSection.Click
-        ' Read before the Try block, so an empty section list throws here rather than reaching the
-        ' handler.
-        Dim iSectionID As Long = m_lstSectionIDList(m_intCurrentSectionIndex)
+        ' Read inside the Try block, once the quote is known to be saved.
+        Dim iSectionID As Long
         sStatus.Clear()
         Try
             If m_lngQuoteID = -1 Then
                 sStatus.ShowError("Please save quote before deleting sections.")
                 Exit Sub
             End If
+            iSectionID = m_lstSectionIDList(m_intCurrentSectionIndex)
             If MessageBox.Show("Are you sure you want to delete this session?", "Delete Session", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
 
                 'NEWSEC
