@@ -86,7 +86,7 @@ Public Class frmQuoteCompanyEdit
             uspTradingNames.Populate(dst)
             gridNavTrading.MyGrid = dgTradingNames
         Catch ex As Exception
-
+            MessageBox.Show("Error PopulateTradingNamesGrid " & ex.Message)
         End Try
 
     End Sub
@@ -388,6 +388,7 @@ Public Class frmQuoteCompanyEdit
                                             Call PopulateAddressGrid(m_lngCompanyID)
                                             sStatus.ShowSuccess("Company address deleted.")
                                         Catch ex As Exception
+                                            Throw
                                         End Try
                                     End If
                                 Else
