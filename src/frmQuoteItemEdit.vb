@@ -180,6 +180,14 @@ Public Class frmQuoteItemEdit
     ''' Save Button Click
     ''' </summary>
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+        Dim decPrice As Decimal
+        Dim intQty As Integer
+        If Not Decimal.TryParse(txtQuoteItemPrice.Text, decPrice) OrElse Not Integer.TryParse(txtQuoteItemQty.Text, intQty) Then
+            MsgBox("Please enter a valid price and quantity.", MsgBoxStyle.Exclamation, "Quote Item")
+            Me.DialogResult = DialogResult.None
+            Exit Sub
+        End If
+
         If m_intFormMode = mdlDeclarations.FormMode.Insert Then
             m_lngQuoteItemID = clsDbqQuoteItem.Insert(txtQuoteItemDescription.Text, System.Convert.ToDecimal(txtQuoteItemPrice.Text), _
                                                       System.Convert.ToInt32(txtQuoteItemQty.Text), m_lngItemID, m_lngQuoteID, m_lngSectionID, cboQuoteItemLeadTime.Value, txtNotes.Text)
@@ -216,12 +224,18 @@ Public Class frmQuoteItemEdit
     Private Sub btnQuoteItemLeadTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuoteItemLeadTime.Click
         ' The current selection is passed in so the sub-dialog starts on it; the list is reloaded
         ' whatever result it returns.
+        Dim objLeadTimeID As Object = cboQuoteItemLeadTime.Value
         Using ofrm As New frmLeadTimeAddEdit(cboQuoteItemLeadTime.Value)
             ofrm.ShowDialog()
         End Using
 
         ' Populate Lead Time List
         PopulateLeadTime()
+
+        ' Keep the current choice if it is still in the list
+        If objLeadTimeID IsNot Nothing AndAlso Not IsDBNull(objLeadTimeID) AndAlso CType(cboQuoteItemLeadTime.DataSource, DataSet).Tables(0).Select("LeadTimeID = " & CStr(objLeadTimeID)).Length > 0 Then
+            cboQuoteItemLeadTime.Value = objLeadTimeID
+        End If
 
     End Sub
 End Class
