@@ -13,6 +13,7 @@ Public Class frmReferralAddEdit
         If lngReferralID <> 0 Then
             drData = clsDbqReferral.GetDataRow(lngReferralID)
             txtReferralDescription.Text = drData.ReferralDescription
+            chkReferralInactive.Checked = drData.ReferralIsActive
         End If
     End Sub
 
