@@ -62,4 +62,11 @@ Public Class frmRestartScreen
         End If
         Me.Close()
     End Sub
+
+    Private Sub frmRestartScreen_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If trm IsNot Nothing Then
+            trm.Enabled = False
+            trm.Dispose()
+        End If
+    End Sub
 End Class
