@@ -28,7 +28,7 @@ Public Class frmSalutationEdit
         ValidateForm = True
         Try
 
-            If String.IsNullOrEmpty(txtSalutation.Text) Then
+            If String.IsNullOrEmpty(txtSalutation.Text.Trim) Then
 
                 SetClearError(txtSalutation, "Salutation required.")
 
@@ -39,7 +39,7 @@ Public Class frmSalutationEdit
 
             End If
 
-            Dim SalutationRow As clsDbxSalutation.clsDrxSalutation = clsDbxSalutation.GetDataRow(clsDbxSalutation.ParamSalutationName(txtSalutation.Text))
+            Dim SalutationRow As clsDbxSalutation.clsDrxSalutation = clsDbxSalutation.GetDataRow(clsDbxSalutation.ParamSalutationName(txtSalutation.Text.Trim))
             If SalutationRow IsNot Nothing Then
                 ' Only care if the record is different to the one being created or edited.
                 If SalutationRow.SalutationID <> g_lngSalutationID Then
@@ -74,7 +74,7 @@ Public Class frmSalutationEdit
                 ' The same global decides insert versus update, so it must not change while the
                 ' dialog is open.
                 If g_lngSalutationID = 0 Then
-                    clsDbxSalutation.Insert(txtSalutation.Text)
+                    clsDbxSalutation.Insert(txtSalutation.Text.Trim)
                 Else
                     clsDbxSalutation.Update(g_lngSalutationID, txtSalutation.Text.Trim)
                 End If
