@@ -59,6 +59,7 @@ Public Class frmSalutationView
                         clsDbxSalutation.Delete(uspGrid.SelectedID)
                         PopulateDG(txtSalutation.Text)
                     Catch ex As Exception
+                        ExceptionHandler(ex)
                     End Try
                 End If
         End Select
