@@ -11,6 +11,7 @@ Public Class frmStageAddEdit
         If lngStageID <> 0 Then
             With clsDbqStage.GetDataRow(lngStageID)
                 txtStageDescription.Text = .StageDescription
+                chkStageInactive.Checked = .StageIsActive
             End With
         End If
 
