@@ -123,6 +123,8 @@ Public Class frmUsersView
 
                     Catch ex As Exception
 
+                        ExceptionHandler(ex)
+
                     End Try
 
                 End If
