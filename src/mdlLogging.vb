@@ -75,13 +75,18 @@ Module mdlLogging
         Dim fi As New System.IO.FileInfo(System.Windows.Forms.Application.ExecutablePath)
         Dim strFilename As String = System.IO.Path.Combine(fi.DirectoryName, "errorlog.txt")
 
-        Using writer As New StreamWriter(strFilename, True)
-            writer.WriteLine("--------------------------------------------")
-            writer.WriteLine("Timestamp: " & Now())
-            writer.WriteLine("")
-            writer.WriteLine(strErrorText)
-            writer.Close()
-        End Using
+        Try
+            Using writer As New StreamWriter(strFilename, True)
+                writer.WriteLine("--------------------------------------------")
+                writer.WriteLine("Timestamp: " & Now())
+                writer.WriteLine("")
+                writer.WriteLine(strErrorText)
+                writer.Close()
+            End Using
+        Catch ex As Exception
+            'Eat the exception when logging to the file.
+            'The folder may not be writable.
+        End Try
 
     End Sub
 
