@@ -15,7 +15,8 @@ Public Module mdlUpgrade
             Dim vCurrentVersion As Version
             Try
                 vCurrentVersion = GetDatabaseVersion(scConnection, udDatabase)
-            Catch e As Exception
+            Catch e As SqlException When e.Number = 208
+                ' The version table does not exist yet, so the database is new.
                 vCurrentVersion = New Version(0, 0, 0, 0)
             End Try
             ' System.Version compares each part as a number, so "1.10" sorts after "1.9" and is
@@ -139,7 +140,7 @@ Public Module mdlUpgrade
         Dim strSql As String = "SELECT c.[name], c.[precision], c.[scale], isc.[CHARACTER_MAXIMUM_LENGTH] AS size, c.[is_nullable], c.[is_identity], ISNULL(i.[is_primary_key], 0) AS is_primary_key, isc.[DATA_TYPE] AS datatype, isc.[COLUMN_DEFAULT] AS [default] " & _
                                "FROM sys.columns c " & _
                                "INNER JOIN INFORMATION_SCHEMA.COLUMNS isc ON isc.[TABLE_NAME] = @TableName AND isc.[COLUMN_NAME] = c.[name] " & _
-                               "LEFT JOIN sys.indexes i ON i.[object_id] = c.[object_id] AND i.[index_id] = c.[column_id] " & _
+                               "LEFT JOIN (SELECT ic.[object_id], ic.[column_id], CAST(1 AS bit) AS is_primary_key FROM sys.index_columns ic INNER JOIN sys.indexes ix ON ix.[object_id] = ic.[object_id] AND ix.[index_id] = ic.[index_id] WHERE ix.[is_primary_key] = 1) i ON i.[object_id] = c.[object_id] AND i.[column_id] = c.[column_id] " & _
                                "WHERE c.[object_id] = OBJECT_ID(@TableName)"
         Using scCommand As New SqlCommand(strSql, scConnection)
             scCommand.Parameters.AddWithValue("@TableName", strTableName)
@@ -173,11 +174,27 @@ Public Module mdlUpgrade
         End Using
     End Sub
     Private Sub AlterTableField(ByVal scConnection As SqlConnection, ByVal strTable As String, ByVal ufField As UpgradeField)
-        Dim strSql As String = "ALTER TABLE [" & strTable & "] ALTER COLUMN " & ufField.GetAlterTableColumnDefinition
+        Dim strSql As String = "ALTER TABLE [" & strTable & "] ALTER COLUMN " & GetAlterColumnDefinition(ufField)
         Using scCommand As New SqlCommand(strSql, scConnection)
             scCommand.ExecuteNonQuery()
         End Using
     End Sub
+    Private Function GetAlterColumnDefinition(ByVal ufField As UpgradeField) As String
+        ' ALTER COLUMN takes only the type and nullability, so defaults, identity and keys are not
+        ' part of this text.
+        Dim strSql As String = "[" & ufField.FieldName & "] " & ufField.FieldType.ToString.ToUpper
+        If ufField.PrecisionSpecified And ufField.ScaleSpecified Then
+            strSql &= "(" & ufField.Precision & "," & ufField.Scale & ")"
+        ElseIf ufField.PrecisionSpecified Then
+            strSql &= "(" & ufField.Precision & ")"
+        End If
+        If ufField.DefaultValue Is Nothing OrElse ufField.IsNullable Then
+            strSql &= " NULL"
+        Else
+            strSql &= " NOT NULL"
+        End If
+        Return strSql
+    End Function
     Private Sub AlterTableValue(ByVal scConnection As SqlConnection, ByVal strTable As String, ByVal urRecord As UpgradeRecord)
         Dim strSql As String
         Dim iCount As Integer
@@ -315,7 +332,7 @@ Public Class UpgradeField
                     strSql &= " DEFAULT 0"
                 End If
             ElseIf TypeOf DefaultValue Is Byte OrElse TypeOf DefaultValue Is SByte OrElse TypeOf DefaultValue Is Int16 OrElse TypeOf DefaultValue Is UInt16 OrElse TypeOf DefaultValue Is Int32 OrElse TypeOf DefaultValue Is UInt32 OrElse TypeOf DefaultValue Is Int64 OrElse TypeOf DefaultValue Is UInt64 OrElse TypeOf DefaultValue Is Single OrElse TypeOf DefaultValue Is Double OrElse TypeOf DefaultValue Is Decimal Then
-                strSql &= " DEFAULT " & CStr(DefaultValue)
+                strSql &= " DEFAULT " & Convert.ToString(DefaultValue, System.Globalization.CultureInfo.InvariantCulture)
             Else
                 strSql &= " DEFAULT " & CStr(DefaultValue)
             End If
@@ -366,7 +383,7 @@ Public Class UpgradeField
                     strSql &= " DEFAULT 0"
                 End If
             ElseIf TypeOf DefaultValue Is Byte OrElse TypeOf DefaultValue Is SByte OrElse TypeOf DefaultValue Is Int16 OrElse TypeOf DefaultValue Is UInt16 OrElse TypeOf DefaultValue Is Int32 OrElse TypeOf DefaultValue Is UInt32 OrElse TypeOf DefaultValue Is Int64 OrElse TypeOf DefaultValue Is UInt64 OrElse TypeOf DefaultValue Is Single OrElse TypeOf DefaultValue Is Double OrElse TypeOf DefaultValue Is Decimal Then
-                strSql &= " DEFAULT " & CStr(DefaultValue)
+                strSql &= " DEFAULT " & Convert.ToString(DefaultValue, System.Globalization.CultureInfo.InvariantCulture)
             Else
                 strSql &= " DEFAULT " & CStr(DefaultValue)
             End If
@@ -384,7 +401,7 @@ Public Class UpgradeField
         'Compare the datatype
         If FieldType = SqlDbType.Variant And CType(drColDef("datatype"), String) <> "sql_variant" Then
             Return False
-        ElseIf CStr(drColDef("datatype")) <> FieldType.ToString.ToLower Then
+        ElseIf FieldType <> SqlDbType.Variant AndAlso CStr(drColDef("datatype")) <> FieldType.ToString.ToLower Then
             'So it's not sql_variant, compare the others field type description
             Return False
         Else
@@ -393,7 +410,7 @@ Public Class UpgradeField
                 Case SqlDbType.Time, SqlDbType.DateTime2, SqlDbType.DateTimeOffset
                     ' For these types Precision holds the fractional-second digits, which
                     ' sys.columns stores as scale. For example, DATETIME2(3) has scale 3.
-                    If CDbl(Precision) <> CInt(drColDef("scale")) Then Return False
+                    If PrecisionSpecified AndAlso CDbl(Precision) <> CInt(drColDef("scale")) Then Return False
                 Case SqlDbType.BigInt
                     'Nothing to compare
                 Case SqlDbType.Decimal
@@ -407,7 +424,7 @@ Public Class UpgradeField
             End Select
         End If
         'If it's not nullable, don't check is it is or not => End of test.
-        If drColDef("is_nullable").ToString.ToUpper = "NO" And IsNullable Then Return False
+        If Not CBool(drColDef("is_nullable")) And IsNullable Then Return False
         ' An identity or primary-key difference makes the column count as changed, which triggers
         ' ALTER COLUMN.
         If CBool(drColDef("is_identity")) <> IsIdentity Then Return False
