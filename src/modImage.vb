@@ -24,9 +24,9 @@ Module modImage
 
     Public Function ByteArrayToBitmap(ByVal abytData() As Byte) As Bitmap
 
-        Using mstream As New MemoryStream(abytData)
-            Return CType(Bitmap.FromStream(mstream), Bitmap)
-        End Using
+        ' The bitmap may read from this stream for as long as it lives, so the stream stays open.
+        Dim mstream As New MemoryStream(abytData)
+        Return CType(Bitmap.FromStream(mstream), Bitmap)
 
     End Function
 
