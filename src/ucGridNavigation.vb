@@ -38,7 +38,7 @@ Public Class ucGridNavigation
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        Me.grid = grid
+        Me.MyGrid = grid
     End Sub
 #End Region
 
