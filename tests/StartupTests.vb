@@ -39,6 +39,21 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub SettingsOpenForReadingElsewhereStillLoad()
+        WithSettingsFile(
+            Sub(strFile)
+                Dim saved As New clsSettings With {.FirstRun = False, .SQLServerName = "127.0.0.1,14330"}
+                saved.SaveSettings()
+                ' another copy of the program reading the settings at the same time
+                Using fsOther As New FileStream(strFile, FileMode.Open, FileAccess.Read, FileShare.Read)
+                    Dim loaded As clsSettings = clsSettings.LoadSettings()
+                    Assert.False(loaded.FirstRun)
+                    Assert.Equal("127.0.0.1,14330", loaded.SQLServerName)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PasswordEncryptionRoundTrips()
         Dim strPlain As String = "Sécret pass; with = signs"
         Dim strEncrypted As String = New clsSecurity().DESEncryptString(strPlain)
