@@ -345,4 +345,36 @@ Public Class SettingsTests
         Assert.Contains(strMarker, strLogged)
     End Sub
 
+    <Fact>
+    Public Sub HandledErrorIsShownWhenTheLogFileCannotBeWritten()
+        Dim strMarker As String = "settings-test-" & Guid.NewGuid().ToString("N")
+        Dim strLogFile As String = Path.Combine(New FileInfo(Application.ExecutablePath).DirectoryName, "errorlog.txt")
+        g_strLoggedInUsername = "admin"
+        Dim bytLogKept As Byte() = If(File.Exists(strLogFile), File.ReadAllBytes(strLogFile), Nothing)
+        Dim blnAnswered As Boolean
+        Try
+            ' another copy of the program holds the log file while it writes to it
+            Using fsOther As New FileStream(strLogFile, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+                Using tmrAnswer As Timer = AnswerMessageBox("Application Error!", "OK")
+                    Try
+                        Throw New InvalidOperationException("Handled error " & strMarker)
+                    Catch ex As Exception
+                        ExceptionHandler(ex)
+                    End Try
+                    blnAnswered = Not tmrAnswer.Enabled
+                End Using
+            End Using
+        Finally
+            If bytLogKept Is Nothing Then
+                If File.Exists(strLogFile) Then File.Delete(strLogFile)
+            Else
+                File.WriteAllBytes(strLogFile, bytLogKept)
+            End If
+        End Try
+
+        ' the user was told, and the error is in the table once
+        Assert.True(blnAnswered)
+        Assert.Equal(1, CInt(Scalar(m_fixture.ConnectionString, "SELECT COUNT(*) FROM [xErrorLogging] WHERE [LogDescription] LIKE @Marker", New SqlParameter("@Marker", "%" & strMarker & "%"))))
+    End Sub
+
 End Class
