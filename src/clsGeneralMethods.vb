@@ -20,7 +20,7 @@ Public Class clsGeneralMethods
 
             ' On any failure ExceptionHandler is called and Nothing is returned. Convert.ToInt32
             ' fails for files over 2 GB, and that failure ends up here too.
-            fsInput = New FileStream(strFileName, FileMode.Open)
+            fsInput = New FileStream(strFileName, FileMode.Open, FileAccess.Read)
 
             Dim fInfo As New FileInfo(strFileName)
             lngFileLength = Convert.ToInt32(fInfo.Length)
