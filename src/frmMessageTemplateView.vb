@@ -119,7 +119,7 @@ Public Class frmMessageTemplateView
                 End Using
             Case "Delete"
                 If Me.dg.ActiveRow Is Nothing Then Exit Sub
-                If MsgBox("Are you sure you want to delete this message template?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "Delete Template") = MsgBoxResult.Yes Then
+                If MsgBox("Are you sure you want to delete this message template?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Delete Template") = MsgBoxResult.Yes Then
                     Try
                         clsDbqMessageTemplate.Delete(uspGrid.SelectedID)
                         PopulateDG()
