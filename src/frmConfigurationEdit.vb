@@ -31,14 +31,13 @@ Public Class frmConfigurationEdit
                 ' computer name together.
                 Dim Ds As DataSet = clsDatabaseFunctions.ConfigurationGetDataset(txtKey.Text, "", txtPC.Text)
 
+                SetClearError(txtKey)
                 For Each drRows As DataRow In Ds.Tables(0).Rows
                     If drRows.Item("ConfigurationKey") = txtKey.Text Then
                         SetClearError(txtKey, "Duplicate key/PC.")
                         txtKey.Focus()
                         txtKey.SelectAll()
                         bReturn = False
-                    Else
-                        SetClearError(txtKey)
                     End If
 
                 Next
