@@ -46,6 +46,7 @@ Public Class frmAttachmentTypeEdit
                 '
             Else
                 '
+                Call SetClearError(txtAttachmentType)
                 If g_lngAttachmentTypeID = 0 Then
                     ' The duplicate check runs only when adding a new type (ID 0); renaming an
                     ' existing type skips it.
@@ -60,8 +61,6 @@ Public Class frmAttachmentTypeEdit
                             txtAttachmentType.SelectAll()
                             '
                             blnValid = False
-                        Else
-                            Call SetClearError(txtAttachmentType)
                         End If
                     Next
                 End If
