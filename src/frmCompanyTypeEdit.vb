@@ -54,6 +54,8 @@ Public Class frmCompanyTypeEdit
           Else
             SetClearError(txtCompanyType)
           End If
+        Else
+          SetClearError(txtCompanyType)
         End If
       End If
 
