@@ -23,6 +23,7 @@ Public Class frmLeadTimeAddEdit
         If lngLeadTimeID <> -1 Then
             drLeadTime = clsDbqLeadTime.GetDataRow(lngLeadTimeID)
             Me.txtLeadTimeDescription.Text = drLeadTime.LeadTimeDescription
+            Me.chkLeadTimeInactive.Checked = drLeadTime.LeadTimeIsActive
         End If
     End Sub
     Private Function ValidateForm() As Boolean
