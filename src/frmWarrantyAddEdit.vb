@@ -30,6 +30,7 @@ Public Class frmWarrantyAddEdit
         If m_lngWarrantyID = -1 Then Exit Sub
         dr = clsDbqWarranty.GetDataRow(lngWarrantyID)
         txtWarrantyDescription.Text = dr.WarrantyDescription
+        chkWarrantyInactive.Checked = dr.WarrantyIsActive
     End Sub
 
     Private Function ValidateForm() As Boolean
