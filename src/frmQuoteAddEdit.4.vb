@@ -277,7 +277,7 @@ Partial Public Class frmQuoteAddEdit
                                 If aff = vbYes Then
                                     ' Deletes by the preserved selection id, not by the active
                                     ' row's cell value, so both must refer to the same item.
-                                    clsDatabaseFunctions.QuoteItemDelete(uspItems.SelectedID)
+                                    If Not clsDatabaseFunctions.QuoteItemDelete(uspItems.SelectedID) Then sStatus.ShowError("Failed to delete item.")
                                     'Refresh Grid
                                     PopulateItemsDisplay()
                                     'Update subtotal
@@ -368,7 +368,7 @@ Partial Public Class frmQuoteAddEdit
                                 If dgFollowup.ActiveRow IsNot Nothing AndAlso dgFollowup.ActiveRow.Cells(0).Value IsNot Nothing Then
                                     Dim aff = MsgBox("Are you sure you want to delete this followup?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Followup")
                                     If aff = vbYes Then
-                                        clsDatabaseFunctions.QuoteFollowupDelete(uspFollowup.SelectedID)
+                                        If Not clsDatabaseFunctions.QuoteFollowupDelete(uspFollowup.SelectedID) Then sStatus.ShowError("Failed to delete followup.")
                                         'Refresh Grid
                                         PopulateFollowupGrid(m_lngQuoteID)
                                     End If
