@@ -1,7 +1,8 @@
 ' Tests of the program's list forms with the Infragistics stand-in (stubs/Infragistics): the selection that
 ' UgSelectionPreserve keeps across a reload (the form built but not shown, filled from a DataSet with the
 ' columns of the program's query), and the Defaults view's grid filled by its own Load from the SQL Server
-' stand-in (SqlServerFixture), with its layout's columns.
+' stand-in (SqlServerFixture), with its layout's columns; and the edit forms of the lookup lists, whose
+' "Active" box shows the row's own flag, so an untouched save keeps it.
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Infragistics.Win.UltraWinGrid
@@ -105,6 +106,49 @@ Public Class GridTests
             Assert.False(colKey.Hidden)
             Assert.False(colValue.Hidden)
         End Using
+    End Sub
+
+    ''' <summary>Shows an edit form, as its list does, and saves it untouched.</summary>
+    Private Shared Sub SaveUnchanged(ByVal frm As Form, ByVal btnSave As Control)
+        frm.Show()
+        Application.DoEvents()
+        ClickButton(btnSave)
+    End Sub
+
+    <Fact>
+    Public Sub LookupEditFormsSavedUntouchedKeepAnInactiveRowInactive()
+        Dim lngPaymentID As Long = clsDbqPayment.Insert(Unique("Payment"), False)
+        g_lngPaymentID = lngPaymentID
+        Using f As New frmPaymentAddEdit()
+            SaveUnchanged(f, f.btnSaveExit)
+        End Using
+        Assert.False(clsDbqPayment.GetDataRow(lngPaymentID).PaymentIsActive)
+
+        Dim lngReferralID As Long = clsDbqReferral.Insert(Unique("Referral"), False)
+        g_lngReferralID = lngReferralID
+        Using f As New frmReferralAddEdit()
+            SaveUnchanged(f, f.btnSaveExit)
+        End Using
+        Assert.False(clsDbqReferral.GetDataRow(lngReferralID).ReferralIsActive)
+
+        Dim lngStageID As Long = clsDbqStage.Insert(Unique("Stage"), False)
+        g_lngStageID = lngStageID
+        Using f As New frmStageAddEdit()
+            SaveUnchanged(f, f.btnSaveExit)
+        End Using
+        Assert.False(clsDbqStage.GetDataRow(lngStageID).StageIsActive)
+
+        Dim lngLeadTimeID As Long = clsDbqLeadTime.Insert(Unique("weeks "), False)
+        Using f As New frmLeadTimeAddEdit(lngLeadTimeID)
+            SaveUnchanged(f, f.btnSaveExit)
+        End Using
+        Assert.False(clsDbqLeadTime.GetDataRow(lngLeadTimeID).LeadTimeIsActive)
+
+        Dim lngWarrantyID As Long = clsDbqWarranty.Insert(Unique("Warranty"), False)
+        Using f As New frmWarrantyAddEdit(lngWarrantyID)
+            SaveUnchanged(f, f.btnSaveExit)
+        End Using
+        Assert.False(clsDbqWarranty.GetDataRow(lngWarrantyID).WarrantyIsActive)
     End Sub
 
 End Class
