@@ -163,13 +163,13 @@ Partial Public Class frmQuoteAddEdit
     ''' chkHideQuoteItemPrice_CheckedChanged will do updating while in main QA screen, but SaveQuote ensures that if user doesn't change the value, it is saved
     ''' </summary>
     Private Function SaveQuote() As Boolean
-        ' Returns True whenever validation passes. Database failures on the update path show only
-        ' as sStatus messages, not in the return value.
+        ' Returns True whenever validation passes and a copy is saved. Database failures on the
+        ' update path show only as sStatus messages, not in the return value.
         If ValidateForm() Then
             ' Copy flags are checked before the ID, so a loaded quote is copied instead of
             ' updated. They are cleared afterwards so the following save does not copy again.
             If m_blnCopyQuote Or m_blnCopyQuoteWithItems Then
-                CopyThisQuoteToNewQuote(m_blnCopyQuoteWithItems)
+                If Not CopyThisQuoteToNewQuote(m_blnCopyQuoteWithItems) Then Return False
                 DisplaySectionCount()
                 RecalculateSectionTotal()
                 PopulateItemsDisplay()
