@@ -129,7 +129,12 @@ Partial Public Class frmQuoteAddEdit
                         m_blnCopyQuote = True
                         m_blnCopyQuoteWithItems = True
                         m_blnCopyQuoteNewRevison = True
-                        CopyThisQuoteToNewQuote(m_blnCopyQuoteWithItems)
+                        If Not CopyThisQuoteToNewQuote(m_blnCopyQuoteWithItems) Then
+                            m_blnCopyQuote = False
+                            m_blnCopyQuoteWithItems = False
+                            m_blnCopyQuoteNewRevison = False
+                            Exit Sub
+                        End If
 
                         If Not m_blnCopyQuoteWithItems Then
                             m_lngQuoteSessionID = clsDbqQuoteSection.Insert(m_lngQuoteID, txtSectionDesc.Text, clsGeneralMethods.ConvertToDecimal(lblSubTotal.Text), txtSectionCode.Text, chkHideQuoteItemPrice.Checked)
