@@ -533,11 +533,11 @@ Public Class clsDatabaseFunctions
     End Function
     Public Shared Function QuoteActiveGetDataset(ByVal strQuoteNo As String, ByVal strCustomer As String, ByVal strCustomerFirstName As String, ByVal strCustomerLastName As String, ByVal strStage As String, ByVal dtFrom As Date, ByVal dtTo As Date) As DataSet
         ' The LEFT JOIN to the per-quote line totals keeps quotes that have no lines. Their
-        ' QuoteTotalValue is DBNull, not 0. Both date bounds are inclusive and keep their time of
-        ' day, so a dtTo of 00:00 leaves out quotes from later that day.
+        ' QuoteTotalValue is DBNull, not 0. dtFrom keeps its time of day, and dtTo covers its
+        ' whole day.
         Return SQLHelper.ExecuteDataSet("SELECT TM1.[QuoteID], TM1.[QuoteNo], TM1.[RevisionNo], TM1.[QuoteDateTime], TM1.[QuoteEstConversionDate], TM1.[QuoteEstSuccessRate], TM1.[QuoteActConversionDate], T7.[CompanyName] AS qQuoteCustomerCompanyCompanyName, T6.[ContactFirstName] AS qCustomerContactContactFirstName, T6.[ContactLastName] AS qCustomerContactContactLastName, TM1.[QuoteDescription], T2.[StageDescription], TM1.[QuoteColourLetterHead], TM1.[QuotePrintTermsConditions], TM1.[QuoteIsVerbal], TM1.[QuoteGST], TM1.[QuoteFreight], TM1.[QuoteProfIndemnity], TM1.[QuoteCurrencyVariation], T4.[PaymentDescription], T3.[ReferralDescription], TM1.[QuoteLostTo], TM1.[qQuoteCustomerCompanyCompanyID] AS qQuoteCustomerCompanyCompanyID, TM1.[qCustomerContactContactID] AS qCustomerContactContactID, TM1.[qEmployeeContactContactID], TM1.[QuoteIsActive], T5.[TradingNameDescription], TM1.[StageID], TM1.[ReferralID], TM1.[PaymentID], TM1.[TradingNameID], T8.[QuoteTotalValue], TM1.[QuoteHeader] " & _
                                               "FROM (((((([qQuote] TM1 INNER JOIN [qStage] T2 ON T2.[StageID] = TM1.[StageID]) INNER JOIN [qReferral] T3 ON T3.[ReferralID] = TM1.[ReferralID]) INNER JOIN [qPayment] T4 ON T4.[PaymentID] = TM1.[PaymentID]) INNER JOIN [qTradingNames] T5 ON T5.[TradingNameID] = TM1.[TradingNameID]) INNER JOIN [xContacts] T6 ON T6.[ContactID] = TM1.[qCustomerContactContactID]) INNER JOIN [xCompanies] T7 ON T7.[CompanyID] = TM1.[qQuoteCustomerCompanyCompanyID]) LEFT JOIN (SELECT [QuoteID], SUM([QuoteItemQty] * [QuoteItemPrice]) AS QuoteTotalValue FROM [qQuoteItem] GROUP BY [QuoteID]) T8 ON T8.[QuoteID] = TM1.[QuoteID] " & _
-                                              "WHERE (TM1.[QuoteNo] like '%' + @strQuoteNo + '%') AND (T7.[CompanyName] like '%' + @strCustomer + '%') AND (T6.[ContactFirstName] like '%' + @strCustomerFirstName + '%') AND (T6.[ContactLastName] like '%' + @strCustomerLastName + '%') AND (T2.[StageDescription] like '%' + @strStage + '%') AND (TM1.[QuoteIsActive] = 1) AND (TM1.[RevisionIsActive] = 1) AND (TM1.[QuoteDateTime] >= @dtFrom AND TM1.[QuoteDateTime] <= @dtTo) " & _
+                                              "WHERE (TM1.[QuoteNo] like '%' + @strQuoteNo + '%') AND (T7.[CompanyName] like '%' + @strCustomer + '%') AND (T6.[ContactFirstName] like '%' + @strCustomerFirstName + '%') AND (T6.[ContactLastName] like '%' + @strCustomerLastName + '%') AND (T2.[StageDescription] like '%' + @strStage + '%') AND (TM1.[QuoteIsActive] = 1) AND (TM1.[RevisionIsActive] = 1) AND (TM1.[QuoteDateTime] >= @dtFrom AND TM1.[QuoteDateTime] < @dtTo) " & _
                                               "ORDER BY TM1.[QuoteID] DESC", _
                                                    SQLHelper.CreateParam("@strQuoteNo", SqlDbType.VarChar, strQuoteNo), _
                                                    SQLHelper.CreateParam("@strCustomer", SqlDbType.VarChar, strCustomer), _
@@ -545,7 +545,7 @@ Public Class clsDatabaseFunctions
                                                   SQLHelper.CreateParam("@strCustomerLastName", SqlDbType.VarChar, strCustomerLastName), _
                                                   SQLHelper.CreateParam("@strStage", SqlDbType.VarChar, strStage), _
                                                   SQLHelper.CreateParam("@dtFrom", SqlDbType.DateTime2, dtFrom), _
-                                                  SQLHelper.CreateParam("@dtTo", SqlDbType.DateTime2, dtTo))
+                                                  SQLHelper.CreateParam("@dtTo", SqlDbType.DateTime2, dtTo.Date.AddDays(1)))
     End Function
     ''' <summary>
     ''' Covers every quote in the range, including inactive quotes and revisions, unlike the two
