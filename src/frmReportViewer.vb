@@ -209,7 +209,12 @@ Public Class frmReportViewer
         Select Case New System.IO.FileInfo(strReportFile).Name
             Case "rptQuotePreview.rpt"
                 ' Only this exact file name gets the quote of m_lngQuoteID.
-                rdReportDocument.SetDataSource(GetQuoteReportData(m_lngQuoteID))
+                Try
+                    rdReportDocument.SetDataSource(GetQuoteReportData(m_lngQuoteID))
+                Catch
+                    rdReportDocument.Dispose()
+                    Throw
+                End Try
             Case Else
                 ' Any other report (the Reports pages set g_strReportFileName, g_dStartDate and
                 ' g_dEndDate) is loaded again and filled by clsGeneralMethods.
