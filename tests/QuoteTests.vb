@@ -349,4 +349,62 @@ Public Class QuoteTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SavingAStoredQuote_KeepsTheCentsOfItsFreight()
+        Dim lngQuoteID As Long = StoredQuote("FRT" & QuotesToday(), New Object() {s_data.ItemA, 1, 10D})
+        clsDbqQuote.Update(lngQuoteID, clsDbqQuote.ParamQuoteFreight(12.34D))
+        Using frm As frmQuoteAddEdit = ShowQuote(lngQuoteID)
+            ClickItem(frm.uebQuote, "Quote", "Save")
+        End Using
+        Assert.Equal(12.34D, CDec(Scalar("SELECT [QuoteFreight] FROM [qQuote] WHERE [QuoteID] = @p0", lngQuoteID)))
+    End Sub
+
+    <Fact>
+    Public Sub EditOrDeleteWithNoRowChosen_AsksForOne()
+        Dim lngQuoteID As Long = StoredQuote("SEL" & QuotesToday(), New Object() {s_data.ItemA, 1, 10D})
+        clsDatabaseFunctions.QuoteFollowupInsert(Date.Today.ToShortDateString, "10:00:00", "Phoned", "quoter", lngQuoteID)
+        Using frm As frmQuoteAddEdit = ShowQuote(lngQuoteID)
+            ShowTab(frm, "Items")
+            Assert.Equal(1, frm.dgItems.Rows.Count)
+            frm.dgItems.ActiveRow = Nothing
+            ClickItem(frm.uebQuote, "Items", "Edit")
+            Assert.Equal("Please select an item to edit.", frm.sStatus.lblMessage.Text)
+            ShowTab(frm, "Followup")
+            Assert.Equal(1, frm.dgFollowup.Rows.Count)
+            frm.dgFollowup.ActiveRow = Nothing
+            ClickItem(frm.uebQuote, "Followup", "Edit")
+            Assert.Equal("Please select a followup to edit.", frm.sStatus.lblMessage.Text)
+            frm.dgFollowup.ActiveRow = Nothing
+            ClickItem(frm.uebQuote, "Followup", "Delete")
+            Assert.Equal("Please select a followup to delete.", frm.sStatus.lblMessage.Text)
+        End Using
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM [qQuoteFollowup] WHERE [QuoteID] = @p0", lngQuoteID)))
+    End Sub
+
+    <Fact>
+    Public Sub QuoteItemWithoutAQuantity_IsAskedForAgain()
+        Dim lngQuoteID As Long = StoredQuote("QTY" & QuotesToday(), New Object() {s_data.ItemA, 1, 10D})
+        Using frm As frmQuoteAddEdit = ShowQuote(lngQuoteID)
+            ShowTab(frm, "Items")
+            OnDialog(Of frmItemView)(
+                Sub(d)
+                    d.uspGrid.SelectedID = s_data.ItemB
+                    ClickItem(d.uebItem, "Item", "Select")
+                End Sub)
+            OnDialog(Of frmQuoteItemEdit)(
+                Sub(d)
+                    d.txtQuoteItemQty.Text = ""
+                    d.btnSave.PerformClick()
+                    ' the message is answered below; the dialog stays open for a quantity
+                    Assert.True(d.Visible)
+                    d.txtQuoteItemQty.Text = "3"
+                    d.btnSave.PerformClick()
+                End Sub)
+            OnDialog(Of Form)(Sub(d) Buttons(d).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick())
+            ClickItem(frm.uebQuote, "Items", "Add Item")
+            AssertStepsDone()
+        End Using
+        Assert.Equal({1, 3}, Rows("SELECT [QuoteItemQty] FROM [qQuoteItem] WHERE [QuoteID] = @p0 ORDER BY [QuoteItemID]", lngQuoteID).Select(Function(r) CInt(r(0))))
+    End Sub
+
 End Class
