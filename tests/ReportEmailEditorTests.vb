@@ -205,6 +205,29 @@ Public Class ReportEmailEditorTests
         Assert.ThrowsAny(Of Exception)(Sub() clsGeneralMethods.LoadReportDocument(Path.Combine(NewTempFolder(), "rptReferral.rpt")))
     End Sub
 
+    <Fact>
+    Public Sub DateRangesHoldTheQuotesOfTheirLastDay()
+        Dim qiIDs As QuoteIDs = AddQuote()
+        Scalar(m_strConnectionString, "UPDATE [qQuote] SET [QuoteDateTime] = @When WHERE [QuoteID] = @QuoteID",
+               New SqlParameter("@When", New Date(2022, 5, 31, 15, 30, 0)), New SqlParameter("@QuoteID", qiIDs.QuoteID))
+        Dim strReport As String = BesideApp("rptReferral.rpt")
+        BesideApp("Company Logo.png")
+        ' As the report pages set the period: from the first second of the first day to the last second of the last.
+        g_dStartDate = New Date(2022, 5, 1)
+        g_dEndDate = New Date(2022, 5, 31, 23, 59, 59)
+
+        Using rdReport As CrystalDecisions.CrystalReports.Engine.ReportDocument = clsGeneralMethods.LoadReportDocument(strReport)
+            Assert.Contains("QuoteNo: " & qiIDs.QuoteNo, String.Join(vbLf, rdReport.RenderLines()))
+        End Using
+
+        ' The quote search, with and without an item filter, up to a last day picked in the morning.
+        Dim dtTo As New Date(2022, 5, 31, 9, 0, 0)
+        Dim dsFound As DataSet = clsDatabaseFunctions.QuoteGetDataset(qiIDs.QuoteNo, "", "", "", "", New Date(2022, 5, 1), dtTo, "", "Item A")
+        Assert.Single(dsFound.Tables(0).Rows.Cast(Of DataRow)().Where(Function(r) CStr(r("QuoteNo")) = qiIDs.QuoteNo))
+        dsFound = clsDatabaseFunctions.QuoteActiveGetDataset(qiIDs.QuoteNo, "", "", "", "", New Date(2022, 5, 1), dtTo)
+        Assert.Single(dsFound.Tables(0).Rows.Cast(Of DataRow)().Where(Function(r) CStr(r("QuoteNo")) = qiIDs.QuoteNo))
+    End Sub
+
 #End Region
 
 #Region " E-mail "
