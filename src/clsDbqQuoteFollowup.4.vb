@@ -206,11 +206,11 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 End If
                 ' String values become a LIKE test, so the caller supplies any wildcards in the
                 ' value. For example, "Smith%" for QuoteFollowupPerson matches every name that
-                ' begins with Smith. Every other value type, including Nothing and DBNull, becomes
-                ' an equality test.
+                ' begins with Smith. Nothing and DBNull are left out, and every other value type
+                ' becomes an equality test.
                 If TypeOf spParam.Value Is String Then
                     alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
-                Else
+                ElseIf spParam.Value IsNot Nothing AndAlso Not Convert.IsDBNull(spParam.Value) Then
                     alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                     scCommand.CommandTimeout = 30
                     ' As in GetRecord, the parameter objects become part of this command, so each
                     ' must be a fresh object on every call.
-                    scCommand.Parameters.AddRange(aspParams)
+                    scCommand.Parameters.AddRange(Array.FindAll(aspParams, Function(p) p.Value IsNot Nothing))
                     ' populate and return typed dataset
                     Using daDataAdapter As New Data.SqlClient.SqlDataAdapter(scCommand)
                         GetRecordLike = New clsDsqQuoteFollowup
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 If spParam.ParameterName.StartsWith("@") = False Then
                     Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                If spParam.Value IsNot Nothing AndAlso Not Convert.IsDBNull(spParam.Value) Then alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' append WHERE clause if any criteria are supplied
@@ -317,7 +317,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 cmQuoteFollowup.CommandTimeout = 30
                 ' The caller's parameter objects are attached to this command and must not already
                 ' belong to another command's collection.
-                cmQuoteFollowup.Parameters.AddRange(aspParams)
+                cmQuoteFollowup.Parameters.AddRange(Array.FindAll(aspParams, Function(p) p.Value IsNot Nothing))
                 ' instantiate DataAdapter
                 Using daQuoteFollowup As New Data.SqlClient.SqlDataAdapter(cmQuoteFollowup)
                     ' populate DataTable
@@ -366,7 +366,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 End If
                 If TypeOf spParam.Value Is String Then
                     alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
-                Else
+                ElseIf spParam.Value IsNot Nothing AndAlso Not Convert.IsDBNull(spParam.Value) Then
                     alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
@@ -379,7 +379,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 cmQuoteFollowup.CommandTimeout = 30
                 ' The caller's parameter objects are attached to this command and must not already
                 ' belong to another command's collection.
-                cmQuoteFollowup.Parameters.AddRange(aspParams)
+                cmQuoteFollowup.Parameters.AddRange(Array.FindAll(aspParams, Function(p) p.Value IsNot Nothing))
                 ' instantiate DataAdapter
                 Using daQuoteFollowup As New Data.SqlClient.SqlDataAdapter(cmQuoteFollowup)
                     ' populate DataTable
@@ -583,7 +583,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 If spParam.ParameterName.StartsWith("@") = False Then
                     Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                If spParam.Value IsNot Nothing AndAlso Not Convert.IsDBNull(spParam.Value) Then alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' append WHERE clause if any criteria exist
@@ -595,7 +595,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
             ' create SqlCommand object and assign parameters
             Using cmQuoteFollowup As New Data.SqlClient.SqlCommand(strSQL, scConnection)
                 cmQuoteFollowup.CommandTimeout = 30
-                cmQuoteFollowup.Parameters.AddRange(aspParams)
+                cmQuoteFollowup.Parameters.AddRange(Array.FindAll(aspParams, Function(p) p.Value IsNot Nothing))
                 ' instantiate DataAdapter
                 Using daQuoteFollowup As New Data.SqlClient.SqlDataAdapter(cmQuoteFollowup)
                     ' populate and return typed datatable
@@ -637,7 +637,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 End If
                 If TypeOf spParam.Value Is String Then
                     alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
-                Else
+                ElseIf spParam.Value IsNot Nothing AndAlso Not Convert.IsDBNull(spParam.Value) Then
                     alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
@@ -650,7 +650,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 cmQuoteFollowup.CommandTimeout = 30
                 ' The caller's parameter objects are attached to this command and must not already
                 ' belong to another command's collection.
-                cmQuoteFollowup.Parameters.AddRange(aspParams)
+                cmQuoteFollowup.Parameters.AddRange(Array.FindAll(aspParams, Function(p) p.Value IsNot Nothing))
                 ' instantiate DataAdapter
                 Using daQuoteFollowup As New Data.SqlClient.SqlDataAdapter(cmQuoteFollowup)
                     ' populate and return typed datatable
@@ -691,7 +691,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 End If
                 If TypeOf spParam.Value Is String Then
                     alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
-                Else
+                ElseIf spParam.Value IsNot Nothing AndAlso Not Convert.IsDBNull(spParam.Value) Then
                     alParams.Add("["c & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
@@ -705,7 +705,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
             ' create SqlCommand object and assign parameters
             Using cmQuoteFollowup As New Data.SqlClient.SqlCommand(strSQL, scConnection)
                 cmQuoteFollowup.CommandTimeout = 30
-                cmQuoteFollowup.Parameters.AddRange(aspParams)
+                cmQuoteFollowup.Parameters.AddRange(Array.FindAll(aspParams, Function(p) p.Value IsNot Nothing))
                 ' instantiate DataAdapter
                 Using daQuoteFollowup As New Data.SqlClient.SqlDataAdapter(cmQuoteFollowup)
                     ' populate and return typed datatable
