@@ -3492,7 +3492,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
                     arlWhere.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CBool(spParam.Value) & "'")
                 ElseIf TypeOf spParam.Value Is Date Then
                     arlWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                        spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                        spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' The invariant culture keeps '.' as the decimal separator whatever the
                     ' current culture, so 1.5 becomes "= 1.5" and not "= 1,5", which the filter
@@ -3565,7 +3565,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
                     arlWhere.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CBool(spParam.Value) & "'")
                 ElseIf TypeOf spParam.Value Is Date Then
                     arlWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                        spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                        spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     arlWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                         spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
