@@ -2860,7 +2860,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAttendanceManager
                 ElseIf TypeOf spParam.Value Is Boolean Then
                     strFilterCriteria.Add(spParam.ParameterName.Substring(1) + " = '" + CStr(CBool(spParam.Value)) + "'")
                 ElseIf TypeOf spParam.Value Is Date Then
-                    strFilterCriteria.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
+                    strFilterCriteria.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     strFilterCriteria.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
                 Else
@@ -2922,7 +2922,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAttendanceManager
                 ElseIf TypeOf spParam.Value Is Boolean Then
                     strFilterCriteria.Add(spParam.ParameterName.Substring(1) + " = '" + CStr(CBool(spParam.Value)) + "'")
                 ElseIf TypeOf spParam.Value Is Date Then
-                    strFilterCriteria.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
+                    strFilterCriteria.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     strFilterCriteria.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
                 Else
