@@ -3276,7 +3276,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 				ElseIf TypeOf (aspParam.Value) Is Date Then
 
-					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, aspParam.ParameterName.Substring(1) & " = {0}", aspParam.Value))
+					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, aspParam.ParameterName.Substring(1) & " = #{0}#", aspParam.Value))
 
 				ElseIf IsNumeric(aspParam.Value) Then
 
@@ -3350,7 +3350,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 				ElseIf TypeOf (aspParam.Value) Is Date Then
 
-					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, aspParam.ParameterName.Substring(1) & " = {0}", aspParam.Value))
+					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, aspParam.ParameterName.Substring(1) & " = #{0}#", aspParam.Value))
 
 				ElseIf IsNumeric(aspParam.Value) Then
 
