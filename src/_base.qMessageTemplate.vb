@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         Return New SqlParameter() With {
             .ParameterName = "@Name",
             .SqlDbType = SqlDbType.NVarChar,
-            .Value = "%" & strName.Replace("%", "[%]") & "%"}
+            .Value = "%" & strName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
     Friend Shared Function ParamMessage(strMessage As String) As SqlParameter
@@ -240,7 +240,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         Return New SqlParameter() With {
             .ParameterName = "@Message",
             .SqlDbType = SqlDbType.VarChar,
-            .Value = "%" & strMessage.Replace("%", "[%]") & "%"}
+            .Value = "%" & strMessage.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
     Friend Shared Function ParamMessageTypeID(intMessageTypeID As Integer) As SqlParameter
@@ -291,7 +291,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                     If strTemplateName.Length > 0 Then
                         ' Matches names that contain strTemplateName anywhere, e.g. "quote"
                         ' becomes "%quote%".
-                        cmd.Parameters.Add(New SqlParameter("@Name", "%" & strTemplateName & "%"))
+                        cmd.Parameters.Add(New SqlParameter("@Name", "%" & strTemplateName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"))
                     End If
                     Using dta As New SqlDataAdapter(cmd)
                         GetMessageTemplates = New DataSet()
