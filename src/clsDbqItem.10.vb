@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbqItem
         ' Wraps the text in % on both sides so the search matches it anywhere in the note. A
         ' literal % is bracketed so it is not read as a wildcard; for example, 50% becomes
         ' %50[%]%. strItemNote must not be Nothing, or Replace throws before the parameter exists.
-        Return New SqlParameter With {.ParameterName = "@ItemNote", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strItemNote.Replace("%", "[%]") & "%"}
+        Return New SqlParameter With {.ParameterName = "@ItemNote", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strItemNote.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
 #End Region ' String
@@ -92,7 +92,7 @@ Partial Friend NotInheritable Class clsDbqItem
         ' Same wrapping and % bracketing as LikeParamItemNote, but typed NVarChar. It shares the
         ' name @ItemBrochureLink with ParamItemBrochureLink, so only one of the two can be added
         ' to a command. strItemBrochureLink must not be Nothing.
-        Return New SqlParameter With {.ParameterName = "@ItemBrochureLink", .SqlDbType = SqlDbType.NVarChar, .Value = "%" & strItemBrochureLink.Replace("%", "[%]") & "%"}
+        Return New SqlParameter With {.ParameterName = "@ItemBrochureLink", .SqlDbType = SqlDbType.NVarChar, .Value = "%" & strItemBrochureLink.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
 #End Region ' Nullable String
