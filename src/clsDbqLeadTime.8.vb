@@ -160,7 +160,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 		' The value is wrapped for a contains match, and literal percent signs are bracketed:
 		' "50%" becomes "%50[%]%". A Nothing argument throws.
 		Return New SqlClient.SqlParameter With _
-			{.ParameterName = "@LeadTimeDescription", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strLeadTimeDescription.Replace("%", "[%]") & "%"}
+			{.ParameterName = "@LeadTimeDescription", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strLeadTimeDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	'''<summary>
