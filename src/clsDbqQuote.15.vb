@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbqQuote
         ' The value is wrapped in % for a contains match, and a literal % is bracketed so LIKE
         ' treats it as a character. For example, "Q-10%" becomes "%Q-10[%]%". An empty string
         ' gives "%%", which matches every non-NULL value.
-        spReturn.Value = "%" & strQuoteNo.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
+        spReturn.Value = "%" & strQuoteNo.Replace("[", "[[]").Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]").Replace("_", "[_]") & "%"
         Return spReturn
 
     End Function
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class clsDbqQuote
         spReturn.SqlDbType = SqlDbType.VarChar
         ' There is no Nothing check here, so a Nothing argument raises a NullReferenceException at
         ' Replace. The plain Param function maps Nothing to DBNull instead.
-        spReturn.Value = "%" & strQuoteDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
+        spReturn.Value = "%" & strQuoteDescription.Replace("[", "[[]").Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]").Replace("_", "[_]") & "%"
         Return spReturn
 
     End Function
@@ -308,7 +308,7 @@ Partial Friend NotInheritable Class clsDbqQuote
         spReturn = New SqlParameter()
         spReturn.ParameterName = "@QuoteProfIndemnity"
         spReturn.SqlDbType = SqlDbType.VarChar
-        spReturn.Value = "%" & strQuoteProfIndemnity.Replace("%", "[%]") & "%"
+        spReturn.Value = "%" & strQuoteProfIndemnity.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return spReturn
 
     End Function
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class clsDbqQuote
         spReturn = New SqlParameter()
         spReturn.ParameterName = "@QuoteCurrencyVariation"
         spReturn.SqlDbType = SqlDbType.VarChar
-        spReturn.Value = "%" & strQuoteCurrencyVariation.Replace("%", "[%]") & "%"
+        spReturn.Value = "%" & strQuoteCurrencyVariation.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return spReturn
 
     End Function
@@ -378,7 +378,7 @@ Partial Friend NotInheritable Class clsDbqQuote
         spReturn = New SqlParameter()
         spReturn.ParameterName = "@QuoteLostTo"
         spReturn.SqlDbType = SqlDbType.VarChar
-        spReturn.Value = "%" & strQuoteLostTo.Replace("%", "[%]") & "%"
+        spReturn.Value = "%" & strQuoteLostTo.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return spReturn
 
     End Function
@@ -575,7 +575,7 @@ Partial Friend NotInheritable Class clsDbqQuote
         spReturn = New SqlParameter()
         spReturn.ParameterName = "@QuoteHeader"
         spReturn.SqlDbType = SqlDbType.VarChar
-        spReturn.Value = "%" & strQuoteHeader.Replace("%", "[%]") & "%"
+        spReturn.Value = "%" & strQuoteHeader.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return spReturn
 
     End Function
