@@ -210,7 +210,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 		' matches itself: "10%" becomes "%10[%]%". The name matches the exact parameter, so the
 		' SQL must use LIKE on it. Given to the lookup methods, the wrapped text is compared
 		' literally with "=". The argument must not be Nothing, or Replace throws.
-		Return New SqlParameter With {.ParameterName = "@QuoteFollowupNote", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strQuoteFollowupNote.Replace("%", "[%]") & "%"}
+		Return New SqlParameter With {.ParameterName = "@QuoteFollowupNote", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strQuoteFollowupNote.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 	
 	Friend Shared Function ParamQuoteFollowupPerson(ByVal strQuoteFollowupPerson As String) As SqlParameter
@@ -218,7 +218,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 	End Function
 	
 	Friend Shared Function LikeParamQuoteFollowupPerson(ByVal strQuoteFollowupPerson As String) As SqlParameter
-		Return New SqlParameter With {.ParameterName = "@QuoteFollowupPerson", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strQuoteFollowupPerson.Replace("%", "[%]") & "%"}
+		Return New SqlParameter With {.ParameterName = "@QuoteFollowupPerson", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strQuoteFollowupPerson.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 	
 	Friend Shared Function ParamQuoteID(ByVal lngQuoteID As Long) As SqlParameter
@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 	End Function
 	
 	Friend Shared Function LikeParamQuoteFollowupDate(ByVal strQuoteFollowupDate As String) As SqlParameter
-		Return New SqlParameter With {.ParameterName = "@QuoteFollowupDate", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strQuoteFollowupDate.Replace("%", "[%]") & "%"}
+		Return New SqlParameter With {.ParameterName = "@QuoteFollowupDate", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strQuoteFollowupDate.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 	
 	Friend Shared Function ParamQuoteFollowupTime(ByVal strQuoteFollowupTime As String) As SqlParameter
@@ -240,7 +240,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 	End Function
 	
 	Friend Shared Function LikeParamQuoteFollowupTime(ByVal strQuoteFollowupTime As String) As SqlParameter
-		Return New SqlParameter With {.ParameterName = "@QuoteFollowupTime", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strQuoteFollowupTime.Replace("%", "[%]") & "%"}
+		Return New SqlParameter With {.ParameterName = "@QuoteFollowupTime", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strQuoteFollowupTime.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 #End Region
 	
