@@ -762,7 +762,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         spReturn.ParameterName = "@QuoteItemDescription"
         spReturn.SqlDbType = SqlDbType.VarChar
-        spReturn.Value = strWildcardCharacter + strQuoteItemDescription.Replace("%", "[%]") + strWildcardCharacter
+        spReturn.Value = strWildcardCharacter + strQuoteItemDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") + strWildcardCharacter
 
         Return spReturn
 
@@ -883,7 +883,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         spReturn.ParameterName = "@Notes"
         spReturn.SqlDbType = SqlDbType.VarChar
-        spReturn.Value = strWildcardCharacter + strNotes.Replace("%", "[%]") + strWildcardCharacter
+        spReturn.Value = strWildcardCharacter + strNotes.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") + strWildcardCharacter
 
         Return spReturn
 
