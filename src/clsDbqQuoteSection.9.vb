@@ -218,7 +218,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
         ' Wraps the text for a contains match, and a literal % is bracketed: "10%" becomes
         ' "%10[%]%". There is no Nothing check here, so the argument must not be Nothing. The name
         ' matches the equality parameter, so either one fills @QuoteSectionDesc.
-        spParam.Value = "%" & strQuoteSectionDesc.Replace("%", "[%]") & "%"
+        spParam.Value = "%" & strQuoteSectionDesc.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return spParam
     End Function
 
@@ -270,7 +270,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
         spParam.SqlDbType = SqlDbType.NChar
         ' Same wrapping as LikeParamQuoteSectionDesc: "A%1" becomes "%A[%]1%". Nothing is not
         ' accepted.
-        spParam.Value = "%" & strQuoteSectionCode.Replace("%", "[%]") & "%"
+        spParam.Value = "%" & strQuoteSectionCode.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return spParam
     End Function
 
