@@ -732,7 +732,7 @@ Partial Friend NotInheritable Class clsDbqStage
 
         spParam.ParameterName = "@StageDescription"
         spParam.SqlDbType = SqlDbType.VarChar
-        spParam.Value = "%" & strStageDescription.Replace("%", "[%]") & "%"
+        spParam.Value = "%" & strStageDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
 
         Return spParam
 
