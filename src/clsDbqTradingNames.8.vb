@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         pOutput.SqlDbType = SqlDbType.VarChar
         ' Wraps the value in % for a contains match and turns each literal % into [%], so "50%"
         ' becomes "%50[%]%".
-        pOutput.Value = "%" & strTradingNameDescription.Replace("%", "[%]") & "%"
+        pOutput.Value = "%" & strTradingNameDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return pOutput
     End Function
 
@@ -278,7 +278,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         pOutput.ParameterName = "@TradingNameCode"
         pOutput.SqlDbType = SqlDbType.VarChar
         ' Same escaping as LikeParamTradingNameDescription, for example "AB%" becomes "%AB[%]%".
-        pOutput.Value = "%" & strTradingNameCode.Replace("%", "[%]") & "%"
+        pOutput.Value = "%" & strTradingNameCode.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return pOutput
     End Function
 
