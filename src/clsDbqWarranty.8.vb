@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
 		' The value must not be Nothing, since Replace is called on it. For example, 50% becomes
 		' %50[%]%. Passed to LookupDataTableFromTable, this value is compared with = and only
 		' matches text containing those literal characters.
-		paramNew.Value = "%" & strWarrantyDescription.Replace("%", "[%]") & "%"
+		paramNew.Value = "%" & strWarrantyDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
 
 		LikeParamWarrantyDescription = paramNew
 	End Function
