@@ -139,9 +139,9 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
   End Function
 
   Friend Shared Function LikeParamAddressTypeName(ByVal strAddressTypeName As String) As System.Data.SqlClient.SqlParameter
-    ' This wraps the text in '%' for a contains match and escapes '%' as "[%]", so "50%" becomes
-    ' "%50[%]%". '_' and '[' are not escaped. A Nothing argument throws.
-    Return New System.Data.SqlClient.SqlParameter() With {.ParameterName = "@AddressTypeName", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = "%" & strAddressTypeName.Replace("%", "[%]") & "%"}
+    ' This wraps the text in '%' for a contains match and escapes '[', '%' and '_' as "[[]", "[%]"
+    ' and "[_]", so "50%" becomes "%50[%]%". A Nothing argument throws.
+    Return New System.Data.SqlClient.SqlParameter() With {.ParameterName = "@AddressTypeName", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = "%" & strAddressTypeName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
   End Function
 
   Friend Shared Function ParamAddressTypeShow(ByVal blnAddressTypeShow As Boolean) As System.Data.SqlClient.SqlParameter
