@@ -194,7 +194,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 
 		lparamReturn.ParameterName = "@AddressLine1"
 		lparamReturn.SqlDbType = System.Data.SqlDbType.VarChar
-		lparamReturn.Value = "%" & strAddressLine1.Replace("%", "[%]") & "%"
+		lparamReturn.Value = "%" & strAddressLine1.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
 		Return lparamReturn
 	End Function
 	''' -----------------------------------------------------------------------------
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 
 		lparamReturn.ParameterName = "@AddressLine2"
 		lparamReturn.SqlDbType = System.Data.SqlDbType.VarChar
-		lparamReturn.Value = "%" & strAddressLine2.Replace("%", "[%]") & "%"
+		lparamReturn.Value = "%" & strAddressLine2.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
 		Return lparamReturn
 	End Function
 	''' -----------------------------------------------------------------------------
