@@ -317,12 +317,11 @@ Partial Friend NotInheritable Class clsDbxCompanies
     ''' <returns>SqlParameter</returns>
     '''------------------------------------------------------------------------------
     Friend Shared Function LikeParamCompanyCode(ByVal strCompanyCode As String) As SqlParameter
-        ' The value is wrapped in % on both sides, and any literal % is escaped as [%], so "10%"
-        ' becomes "%10[%]%". Only % is escaped; any other LIKE pattern characters are passed
-        ' through as given. A Nothing argument makes Replace throw.
+        ' The value is wrapped in % on both sides, and any literal [, % or _ is escaped as [[], [%]
+        ' or [_], so "10%" becomes "%10[%]%". A Nothing argument makes Replace throw.
         Return New SqlParameter() _
             With {.ParameterName = "@CompanyCode", .SqlDbType = SqlDbType.VarChar, _
-            .Value = "%" & strCompanyCode.Replace("%", "[%]") & "%"}
+            .Value = "%" & strCompanyCode.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
     '''------------------------------------------------------------------------------
     ''' <summary>
@@ -346,7 +345,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
         ' becomes "%A[%]B%". A Nothing argument makes Replace throw.
         Return New SqlParameter() _
             With {.ParameterName = "@CompanyName", .SqlDbType = SqlDbType.VarChar, _
-            .Value = "%" & strCompanyName.Replace("%", "[%]") & "%"}
+            .Value = "%" & strCompanyName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
     '''------------------------------------------------------------------------------
     ''' <summary>
@@ -370,7 +369,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
         ' argument makes Replace throw.
         Return New SqlParameter() _
             With {.ParameterName = "@CompanyABN", .SqlDbType = SqlDbType.VarChar, _
-            .Value = "%" & strCompanyABN.Replace("%", "[%]") & "%"}
+            .Value = "%" & strCompanyABN.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
     '''------------------------------------------------------------------------------
     ''' <summary>
@@ -419,7 +418,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
         ' argument makes Replace throw.
         Return New SqlParameter() _
             With {.ParameterName = "@CompanyNote", .SqlDbType = SqlDbType.VarChar, _
-            .Value = "%" & strCompanyNote.Replace("%", "[%]") & "%"}
+            .Value = "%" & strCompanyNote.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
     '''------------------------------------------------------------------------------
     ''' <summary>
@@ -454,7 +453,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
         ' argument makes Replace throw.
         Return New SqlParameter() _
             With {.ParameterName = "@CompanyWebsite", .SqlDbType = SqlDbType.VarChar, _
-            .Value = "%" & strCompanyWebsite.Replace("%", "[%]") & "%"}
+            .Value = "%" & strCompanyWebsite.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 #End Region
 
