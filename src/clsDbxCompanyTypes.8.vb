@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
         ' Wraps the text for a contains-style LIKE match and escapes '%' as [%]; "50%" becomes
         ' "%50[%]%". The Delete methods always compare with =, so passed there the pattern is
         ' matched literally.
-        Return New SqlClient.SqlParameter With {.ParameterName = "@CompanyTypeName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strCompanyTypeName.Replace("%", "[%]") & "%"}
+        Return New SqlClient.SqlParameter With {.ParameterName = "@CompanyTypeName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strCompanyTypeName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 
     End Function
 
