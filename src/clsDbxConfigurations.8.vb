@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 
         ' Wraps the value in % for a contains match and writes a literal % as [%] for SQL Server
         ' LIKE, e.g. 50% becomes %50[%]%. A Nothing argument fails on Replace.
-        Return New SqlParameter With {.ParameterName = "@ConfigurationKey", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strConfigurationKey.Replace("%", "[%]") & "%"}
+        Return New SqlParameter With {.ParameterName = "@ConfigurationKey", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strConfigurationKey.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
     Friend Shared Function ParamConfigurationPC(ByVal strConfigurationPC As String) As SqlParameter
@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
     End Function
     Friend Shared Function LikeParamConfigurationPC(ByVal strConfigurationPC As String) As SqlParameter
 
-        Return New SqlParameter With {.ParameterName = "@ConfigurationPC", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strConfigurationPC.Replace("%", "[%]") & "%"}
+        Return New SqlParameter With {.ParameterName = "@ConfigurationPC", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strConfigurationPC.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
     Friend Shared Function ParamConfigurationValue(ByVal strConfigurationValue As String) As SqlParameter
@@ -115,7 +115,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
     End Function
     Friend Shared Function LikeParamConfigurationValue(ByVal strConfigurationValue As String) As SqlParameter
 
-        Return New SqlParameter With {.ParameterName = "@ConfigurationValue", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strConfigurationValue.Replace("%", "[%]") & "%"}
+        Return New SqlParameter With {.ParameterName = "@ConfigurationValue", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strConfigurationValue.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
     End Function
 
 
