@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	''' </summary>
 	Friend Shared Function LikeParamContactCode(ByVal strContactCode As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactCode", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactCode.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactCode", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactCode.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Friend Shared Function ParamContactPosition(ByVal strContactPosition As String) As SqlClient.SqlParameter
@@ -515,7 +515,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	''' </summary>
 	Friend Shared Function LikeParamContactPosition(ByVal strContactPosition As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactPosition", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactPosition.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactPosition", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactPosition.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Friend Shared Function ParamContactFirstName(ByVal strContactFirstName As String) As SqlClient.SqlParameter
@@ -524,7 +524,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	End Function
 	Friend Shared Function LikeParamContactFirstName(ByVal strContactFirstName As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactFirstName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactFirstName.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactFirstName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactFirstName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Friend Shared Function ParamContactLastName(ByVal strContactLastName As String) As SqlClient.SqlParameter
@@ -533,7 +533,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	End Function
 	Friend Shared Function LikeParamContactLastName(ByVal strContactLastName As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactLastName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactLastName.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactLastName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactLastName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Friend Shared Function ParamContactInitials(ByVal strContactInitials As String) As SqlClient.SqlParameter
@@ -542,7 +542,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	End Function
 	Friend Shared Function LikeParamContactInitials(ByVal strContactInitials As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactInitials", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactInitials.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactInitials", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactInitials.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Friend Shared Function ParamContactPhone1(ByVal strContactPhone1 As String) As SqlClient.SqlParameter
@@ -551,7 +551,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	End Function
 	Friend Shared Function LikeParamContactPhone1(ByVal strContactPhone1 As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactPhone1", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactPhone1.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactPhone1", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactPhone1.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Friend Shared Function ParamContactPhone2(ByVal strContactPhone2 As String) As SqlClient.SqlParameter
@@ -560,7 +560,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	End Function
 	Friend Shared Function LikeParamContactPhone2(ByVal strContactPhone2 As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactPhone2", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactPhone2.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactPhone2", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactPhone2.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Friend Shared Function ParamContactMobile(ByVal strContactMobile As String) As SqlClient.SqlParameter
@@ -569,7 +569,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	End Function
 	Friend Shared Function LikeParamContactMobile(ByVal strContactMobile As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactMobile", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactMobile.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactMobile", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactMobile.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Friend Shared Function ParamContactFax(ByVal strContactFax As String) As SqlClient.SqlParameter
@@ -578,7 +578,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	End Function
 	Friend Shared Function LikeParamContactFax(ByVal strContactFax As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactFax", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactFax.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactFax", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactFax.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Friend Shared Function ParamContactEmail(ByVal strContactEmail As String) As SqlClient.SqlParameter
@@ -587,7 +587,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	End Function
 	Friend Shared Function LikeParamContactEmail(ByVal strContactEmail As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactEmail", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactEmail.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactEmail", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactEmail.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Friend Shared Function ParamContactNote(ByVal strContactNote As String) As SqlClient.SqlParameter
@@ -596,7 +596,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	End Function
 	Friend Shared Function LikeParamContactNote(ByVal strContactNote As String) As SqlClient.SqlParameter
 		Return New SqlClient.SqlParameter() With _
-			  {.ParameterName = "@ContactNote", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactNote.Replace("%", "[%]") & "%"}
+			  {.ParameterName = "@ContactNote", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strContactNote.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	''' <summary>
