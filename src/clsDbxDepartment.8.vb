@@ -121,7 +121,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
         ' Surrounding '%' gives a contains match in SQL Server LIKE, and a literal '%' in the
         ' input is escaped as "[%]". "10%" becomes "%10[%]%". strDepartmentCode must not be
         ' Nothing, since Replace is called on it.
-        Return New SqlParameter With {.ParameterName = "@DepartmentCode", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strDepartmentCode.Replace("%", "[%]") & "%"}
+        Return New SqlParameter With {.ParameterName = "@DepartmentCode", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strDepartmentCode.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 
     End Function
 
@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 
         ' Same contains pattern as LikeParamDepartmentCode: "%" & name & "%", with a literal '%'
         ' written as "[%]". strDepartmentName must not be Nothing.
-        Return New SqlParameter With {.ParameterName = "@DepartmentName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strDepartmentName.Replace("%", "[%]") & "%"}
+        Return New SqlParameter With {.ParameterName = "@DepartmentName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strDepartmentName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 
     End Function
 #End Region
