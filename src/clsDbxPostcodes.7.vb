@@ -553,7 +553,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 		' Wraps the text in % so it matches anywhere in the field, and brackets a literal % so it
 		' is not read as a wildcard. Example: "12%" becomes "%12[%]%". The argument must not be
 		' Nothing, because Replace is called on it.
-		Return New SqlClient.SqlParameter With {.ParameterName = "@PostcodeNumber", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strPostcodeNumber.Replace("%", "[%]") & "%"}
+		Return New SqlClient.SqlParameter With {.ParameterName = "@PostcodeNumber", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strPostcodeNumber.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 #End Region
