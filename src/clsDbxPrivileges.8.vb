@@ -257,7 +257,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
    ''' becomes "%10[%]%". A Nothing argument throws NullReferenceException.
    ''' </summary>
    Friend Shared Function LikeParamPrivilegeDescription(ByVal strPrivilegeDescription As String) As SqlParameter
-      Return New SqlParameter With {.ParameterName = "@PrivilegeDescription", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strPrivilegeDescription.Replace("%", "[%]") & "%"}
+      Return New SqlParameter With {.ParameterName = "@PrivilegeDescription", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strPrivilegeDescription.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
    End Function
 
 #End Region
