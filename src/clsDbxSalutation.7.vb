@@ -833,8 +833,8 @@ Partial Friend NotInheritable Class clsDbxSalutation
 
       spnParameter.ParameterName = "@SalutationName"
       spnParameter.SqlDbType = SqlDbType.VarChar
-      ' Underscores and brackets in the input are passed through unchanged.
-      spnParameter.Value = "%" & strSalutationName.Replace("%", "[%]") & "%"
+      ' Underscores and opening brackets in the input are bracketed too, so they match literally.
+      spnParameter.Value = "%" & strSalutationName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
 
       Return spnParameter
 
