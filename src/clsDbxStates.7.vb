@@ -475,7 +475,7 @@ Partial Friend NotInheritable Class clsDbxStates
     param.SqlDbType = SqlDbType.VarChar
     ' The value is wrapped in '%' to match anywhere in the name, and each '%' in the input becomes
     ' '[%]' so it matches a literal percent; for example, "50%" becomes "%50[%]%".
-    param.Value = "%" & strStateName.Replace("%", "[%]") & "%"
+    param.Value = "%" & strStateName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
     Return param
   End Function
 
