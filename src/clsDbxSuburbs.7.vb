@@ -463,7 +463,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 	Friend Shared Function LikeParamSuburbName(ByVal strSuburbName As String) As SqlParameter
 		' This wraps the value in % for a contains match and escapes a literal % as [%], so "50%"
 		' becomes "%50[%]%". strSuburbName must not be Nothing.
-		Return New SqlParameter() With {.ParameterName = "@SuburbName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strSuburbName.Replace("%", "[%]") & "%"}
+		Return New SqlParameter() With {.ParameterName = "@SuburbName", .SqlDbType = SqlDbType.VarChar, .Value = "%" & strSuburbName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"}
 	End Function
 
 	Private Shared Function IsValidOrderBy(ByVal strOrderBy As String) As Boolean
