@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class clsDbxUsers
         Return New SqlParameter() With {
             .ParameterName = "@UserName",
             .SqlDbType = SqlDbType.VarChar,
-            .Value = "%" & strUserName.Replace("%", "[%]") & "%"
+            .Value = "%" & strUserName.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         }
     End Function
 
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class clsDbxUsers
         Return New SqlParameter() With {
             .ParameterName = "@UserPassword",
             .SqlDbType = SqlDbType.VarChar,
-            .Value = "%" & strUserPassword.Replace("%", "[%]") & "%"
+            .Value = "%" & strUserPassword.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         }
     End Function
 
