@@ -80,7 +80,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
         Dim xReturn As New SqlClient.SqlParameter
         xReturn.ParameterName = "@DefaultKey"
         xReturn.SqlDbType = SqlDbType.VarChar
-        xReturn.Value = "%" & strDefaultKey.Replace("%", "[%]") & "%"
+        xReturn.Value = "%" & strDefaultKey.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return xReturn
     End Function
 
@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
         Dim xReturn As New SqlClient.SqlParameter
         xReturn.ParameterName = "@DefaultValue"
         xReturn.SqlDbType = SqlDbType.VarChar
-        xReturn.Value = "%" & strDefaultValue.Replace("%", "[%]") & "%"
+        xReturn.Value = "%" & strDefaultValue.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]") & "%"
         Return xReturn
     End Function
 
