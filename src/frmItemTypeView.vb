@@ -18,7 +18,7 @@ Public Class frmItemTypeView
     Private Sub PopulateDG(Optional ByVal strType As String = "")
         Dim ds As DataSet
         ' The filter is wrapped for a substring match, e.g. "bolt" becomes "%bolt%".
-        ds = clsDbqItemType.GetDataSetLike(New SqlClient.SqlParameter() {clsDbqItemType.ParamItemTypeName("%" & strType & "%")})
+        ds = clsDbqItemType.GetDataSetLike(New SqlClient.SqlParameter() {clsDbqItemType.LikeParamItemTypeName(strType)})
         uspGrid.Populate(ds)
         gridNav.MyGrid = dg
         dg.Focus()
