@@ -66,7 +66,7 @@ Public Class SQLHelper
     End Function
 
     Public Shared Function EscapeLike(strValue As String) As String
-        Return strValue.Replace("%", "[%]")
+        Return strValue.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]")
     End Function
 
     Public Shared Function LikeParam(strValue As String) As String
