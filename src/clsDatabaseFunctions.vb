@@ -483,7 +483,7 @@ Public Class clsDatabaseFunctions
     End Function
 
     Public Shared Function QuoteGetDataset(ByVal strQuoteNo As String, ByVal strCustomer As String, ByVal strCustomerFirstName As String, ByVal strCustomerLastName As String, ByVal strStage As String, ByVal dtFrom As Date, ByVal dtTo As Date, ByVal strItemCode As String, ByVal strItemDesc As String) As DataSet
-        ' Each search text is wrapped in '%' as given, so a blank field becomes '%%'. That matches
+        ' Each search text is escaped for LIKE and wrapped in '%', so a blank field becomes '%%'. That matches
         ' every non-NULL value and filters nothing else. Only the date part of dtFrom is sent, and
         ' dtTo covers its whole day. If the query throws, ds stays Nothing and callers must check for it.
         Dim ds As System.Data.DataSet = Nothing
@@ -515,15 +515,15 @@ Public Class clsDatabaseFunctions
                                               "dbo.qReferral ON qQuote_1.ReferralID = dbo.qReferral.ReferralID INNER JOIN " & _
                                               "dbo.qTradingNames ON qQuote_1.TradingNameID = dbo.qTradingNames.TradingNameID " & _
                                               "ORDER BY MyQuotes.QuoteID DESC", _
-                                                   New SqlClient.SqlParameter("@QuoteNo", "%" & strQuoteNo & "%"), _
+                                                   New SqlClient.SqlParameter("@QuoteNo", SQLHelper.LikeParam(strQuoteNo)), _
                                                    New SqlClient.SqlParameter("@QuoteDateTimeFrom", dtFrom.Date), _
                                                    New SqlClient.SqlParameter("@QuoteDateTimeTo", dtTo.Date.AddDays(1)), _
-                                                   New SqlClient.SqlParameter("@ContactFirstName", "%" & strCustomerFirstName & "%"), _
-                                                   New SqlClient.SqlParameter("@ContactLastName", "%" & strCustomerLastName & "%"), _
-                                                   New SqlClient.SqlParameter("@ItemCode", "%" & strItemCode & "%"), _
-                                                   New SqlClient.SqlParameter("@CompanyName", "%" & strCustomer & "%"), _
-                                                   New SqlClient.SqlParameter("@ItemDescription", "%" & strItemDesc & "%"), _
-                                                    New SqlClient.SqlParameter("@StageDescription", "%" & strStage & "%"))
+                                                   New SqlClient.SqlParameter("@ContactFirstName", SQLHelper.LikeParam(strCustomerFirstName)), _
+                                                   New SqlClient.SqlParameter("@ContactLastName", SQLHelper.LikeParam(strCustomerLastName)), _
+                                                   New SqlClient.SqlParameter("@ItemCode", SQLHelper.LikeParam(strItemCode)), _
+                                                   New SqlClient.SqlParameter("@CompanyName", SQLHelper.LikeParam(strCustomer)), _
+                                                   New SqlClient.SqlParameter("@ItemDescription", SQLHelper.LikeParam(strItemDesc)), _
+                                                    New SqlClient.SqlParameter("@StageDescription", SQLHelper.LikeParam(strStage)))
 
 
         Catch ex As Exception
@@ -539,11 +539,11 @@ Public Class clsDatabaseFunctions
                                               "FROM (((((([qQuote] TM1 INNER JOIN [qStage] T2 ON T2.[StageID] = TM1.[StageID]) INNER JOIN [qReferral] T3 ON T3.[ReferralID] = TM1.[ReferralID]) INNER JOIN [qPayment] T4 ON T4.[PaymentID] = TM1.[PaymentID]) INNER JOIN [qTradingNames] T5 ON T5.[TradingNameID] = TM1.[TradingNameID]) INNER JOIN [xContacts] T6 ON T6.[ContactID] = TM1.[qCustomerContactContactID]) INNER JOIN [xCompanies] T7 ON T7.[CompanyID] = TM1.[qQuoteCustomerCompanyCompanyID]) LEFT JOIN (SELECT [QuoteID], SUM([QuoteItemQty] * [QuoteItemPrice]) AS QuoteTotalValue FROM [qQuoteItem] GROUP BY [QuoteID]) T8 ON T8.[QuoteID] = TM1.[QuoteID] " & _
                                               "WHERE (TM1.[QuoteNo] like '%' + @strQuoteNo + '%') AND (T7.[CompanyName] like '%' + @strCustomer + '%') AND (T6.[ContactFirstName] like '%' + @strCustomerFirstName + '%') AND (T6.[ContactLastName] like '%' + @strCustomerLastName + '%') AND (T2.[StageDescription] like '%' + @strStage + '%') AND (TM1.[QuoteIsActive] = 1) AND (TM1.[RevisionIsActive] = 1) AND (TM1.[QuoteDateTime] >= @dtFrom AND TM1.[QuoteDateTime] < @dtTo) " & _
                                               "ORDER BY TM1.[QuoteID] DESC", _
-                                                   SQLHelper.CreateParam("@strQuoteNo", SqlDbType.VarChar, strQuoteNo), _
-                                                   SQLHelper.CreateParam("@strCustomer", SqlDbType.VarChar, strCustomer), _
-                                                   SQLHelper.CreateParam("@strCustomerFirstName", SqlDbType.VarChar, strCustomerFirstName), _
-                                                  SQLHelper.CreateParam("@strCustomerLastName", SqlDbType.VarChar, strCustomerLastName), _
-                                                  SQLHelper.CreateParam("@strStage", SqlDbType.VarChar, strStage), _
+                                                   SQLHelper.CreateParam("@strQuoteNo", SqlDbType.VarChar, SQLHelper.EscapeLike(strQuoteNo)), _
+                                                   SQLHelper.CreateParam("@strCustomer", SqlDbType.VarChar, SQLHelper.EscapeLike(strCustomer)), _
+                                                   SQLHelper.CreateParam("@strCustomerFirstName", SqlDbType.VarChar, SQLHelper.EscapeLike(strCustomerFirstName)), _
+                                                  SQLHelper.CreateParam("@strCustomerLastName", SqlDbType.VarChar, SQLHelper.EscapeLike(strCustomerLastName)), _
+                                                  SQLHelper.CreateParam("@strStage", SqlDbType.VarChar, SQLHelper.EscapeLike(strStage)), _
                                                   SQLHelper.CreateParam("@dtFrom", SqlDbType.DateTime2, dtFrom), _
                                                   SQLHelper.CreateParam("@dtTo", SqlDbType.DateTime2, dtTo.Date.AddDays(1)))
     End Function
@@ -620,9 +620,9 @@ Public Class clsDatabaseFunctions
         Return SQLHelper.ExecuteDataSet("SELECT TM1.[ItemID], TM1.[ItemCode], TM1.[ItemDescription], T5.[ItemTypeName], TM1.[ItemPrice], TM1.[ItemNote], TM1.[ItemIsActive], T4.[LeadTimeDescription], T3.[WarrantyDescription], T2.[CompanyName], TM1.[ItemIsTaxable], TM1.[CompanyID], TM1.[WarrantyID], TM1.[LeadTimeID], TM1.[ItemTypeID], TM1.[ItemImage] " & _
                                         "FROM (((([qItem] TM1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = TM1.[CompanyID]) INNER JOIN [qWarranty] T3 ON T3.[WarrantyID] = TM1.[WarrantyID]) INNER JOIN [qLeadTime] T4 ON T4.[LeadTimeID] = TM1.[LeadTimeID]) LEFT JOIN [qItemType] T5 ON T5.[ItemTypeID] = TM1.[ItemTypeID]) " & _
                                         "WHERE (TM1.[ItemCode] like '%' + @strItemCode + '%') AND (TM1.[ItemDescription] like '%' + @strItemDescription + '%') AND (T2.[CompanyName] like '%' + @strSupplier + '%') AND (TM1.[ItemIsActive] = 1)", _
-                                            SQLHelper.CreateParam("@strItemCode", SqlDbType.VarChar, strItemCode), _
-                                            SQLHelper.CreateParam("@strItemDescription", SqlDbType.VarChar, strItemDescription), _
-                                            SQLHelper.CreateParam("@strSupplier", SqlDbType.VarChar, strSupplier))
+                                            SQLHelper.CreateParam("@strItemCode", SqlDbType.VarChar, SQLHelper.EscapeLike(strItemCode)), _
+                                            SQLHelper.CreateParam("@strItemDescription", SqlDbType.VarChar, SQLHelper.EscapeLike(strItemDescription)), _
+                                            SQLHelper.CreateParam("@strSupplier", SqlDbType.VarChar, SQLHelper.EscapeLike(strSupplier)))
     End Function
 #End Region
 
