@@ -1,8 +1,8 @@
 ' Tests of the catalogue jobs (issue 12) against the SQL Server stand-in (SqlServerFixture): catalogue items,
 ' companies with their trading names, addresses and contacts, one lookup list (departments, whose edit form
 ' checks both code and name for duplicates) and the users, each driven through the program's own forms; then
-' the rules they rest on: the duplicate checks, the active/inactive filters, and a contact's attachments (and
-' picture and user link) kept under that contact.
+' the rules they rest on: the duplicate checks, the active/inactive filters, literal search text, and a
+' contact's attachments (and picture and user link) kept under that contact.
 Imports System.Data.SqlClient
 Imports System.Drawing
 Imports System.Windows.Forms
@@ -550,6 +550,31 @@ Public Class CatalogueTests
             frmView.chkIsActive.Checked = False
             frmView.btnSearch.PerformClick()
             Assert.Equal(New List(Of String) From {strUser}, Column(frmView.dg, "UserName"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SearchTextIsMatchedLiterally()
+        ' an underscore typed into a search box finds only an underscore, not any one character
+        Dim strTag As String = Unique("")
+        Dim lngSupplierID As Long = AddCompany("Supplier", Unique("Supplier "))
+        Dim lngLeadTimeID As Long = clsDbqLeadTime.Insert(Unique("Lead "), True)
+        Dim lngWarrantyID As Long = clsDbqWarranty.Insert(Unique("Warranty "), True)
+        Dim lngTypeID As Long = clsDbqItemType.Insert("Type_" & strTag)
+        clsDbqItemType.Insert("TypeX" & strTag)
+        clsDbqItem.Insert("C_" & strTag, "underscore", 1D, "", True, lngSupplierID, lngWarrantyID, lngLeadTimeID, True, lngTypeID, Nothing, "")
+        clsDbqItem.Insert("CX" & strTag, "letter", 1D, "", True, lngSupplierID, lngWarrantyID, lngLeadTimeID, True, lngTypeID, Nothing, "")
+        Using frmView As New frmItemView()
+            Show(frmView)
+            frmView.txtItemCode.Text = "C_" & strTag
+            frmView.btnSearch.PerformClick()
+            Assert.Equal(New List(Of String) From {"C_" & strTag}, Column(frmView.dg, "ItemCode"))
+        End Using
+        Using frmView As New frmItemTypeView()
+            Show(frmView)
+            frmView.txtType.Text = "Type_" & strTag
+            frmView.btnSearch.PerformClick()
+            Assert.Equal(New List(Of String) From {"Type_" & strTag}, Column(frmView.dg, "ItemTypeName"))
         End Using
     End Sub
 
