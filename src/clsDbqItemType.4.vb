@@ -845,14 +845,15 @@ Partial Friend NotInheritable Class clsDbqItemType
 
 #End Region
 
-	''' <summary>Returns the sort condition unchanged if it holds only column names, brackets, commas, dots and spaces.</summary>
+	''' <summary>Returns the sort condition unchanged if it is a comma-separated list of column names, each optionally followed by ASC or DESC.</summary>
 	Private Shared Function SafeOrderBy(ByVal strOrderBy As String) As String
 		' \w admits letters, digits and underscores, so "[ItemTypeName] DESC, ItemTypeID" passes.
-		' Any quote, semicolon, parenthesis or hyphen makes the whole condition throw. Nothing or
+		' Any other word, quote, semicolon, parenthesis or hyphen makes the whole condition throw. Nothing or
 		' a blank string returns "(SELECT NULL)", which keeps the ORDER BY clause valid without
 		' choosing a column.
 		If String.IsNullOrEmpty(strOrderBy) OrElse strOrderBy.Trim().Length = 0 Then Return "(SELECT NULL)"
-		If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+		Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+		If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort condition: " & strOrderBy)
 		End If
 		Return strOrderBy
