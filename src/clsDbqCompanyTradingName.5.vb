@@ -555,7 +555,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
             ' The sort text is checked only after every parameter name has passed, so a bad
             ' parameter name is reported first.
             If Not IsSafeOrderBy5(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using scCmd As New SqlCommand(strSql, scConnection, stTransaction)
 
@@ -672,7 +672,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
             Next
             If colWhereParts.Count > 0 Then strSql &= " WHERE " & String.Join(" AND ", colWhereParts.ToArray)
             If Not IsSafeOrderBy5(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using scCmd As New SqlCommand(strSql, scConnection, stTransaction)
 
@@ -757,7 +757,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
                     ", [TradingNameID]" & _
                 " FROM [qCompanyTradingName]" & _
                 " WHERE [CompanyTradingNameID] = @CompanyTradingNameID" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scCmd As New SqlCommand(strSql, scConnection, stTransaction)
 
