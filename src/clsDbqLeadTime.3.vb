@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
             CheckOrderBy(strOrderBy)
 
             Dim strSQL As String = "SELECT [LeadTimeID], [LeadTimeDescription], [LeadTimeIsActive]" & _
-                                   " FROM [qLeadTime] ORDER BY " & strOrderBy
+                                   " FROM [qLeadTime]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConn As SqlConnection = New SqlConnection(g_strConnectionString)
                 scConn.Open()
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
             ' a rejected clause never reaches the server. WHERE must come before ORDER BY in the
             ' statement.
             CheckOrderBy(strOrderBy)
-            strSQL += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & strOrderBy
 
             Using scConn As SqlConnection = New SqlConnection(g_strConnectionString)
                 scConn.Open()
@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
             End If
 
             CheckOrderBy(strOrderBy)
-            strSQL += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & strOrderBy
 
             Using scConn As SqlConnection = New SqlConnection(g_strConnectionString)
                 scConn.Open()
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
             Dim strSQL As String = "SELECT [LeadTimeID], [LeadTimeDescription], [LeadTimeIsActive]" & _
                                    " FROM [qLeadTime]" & _
                                    " WHERE [LeadTimeID] = @LeadTimeID" & _
-                                   " ORDER BY " & strOrderBy
+                                   If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConn As SqlConnection = New SqlConnection(g_strConnectionString)
                 scConn.Open()
@@ -724,7 +724,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
     ''' name optionally followed by ASC or DESC. For example, "[LeadTimeDescription] DESC, LeadTimeID"
     ''' passes, while "LeadTimeID-1" and "LeadTimeID DESC DROP" throw. Char.IsLetterOrDigit accepts
     ''' any Unicode letter or digit, not only ASCII ones. Nothing and an empty string both return
-    ''' without an exception.
+    ''' without an exception, and the callers then leave out ORDER BY.
     ''' </summary>
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
 
