@@ -861,12 +861,14 @@ Partial Friend NotInheritable Class clsDbqMessageType
     ' bracketed, optionally dotted and followed by ASC or DESC, passes, so
     ' "[Name] DESC, MessageTypeID" is accepted, while text containing a semicolon, quote, dash or
     ' parenthesis is rejected. An empty string also matches, and Nothing skips the check. Either
-    ' way the statement ends in a bare "ORDER BY ", which SQL Server rejects when Fill runs.
+    ' way, as for a blank string, "(SELECT NULL)" is returned, which keeps the ORDER BY clause
+    ' valid without choosing a column.
     Dim strItem As String = "(\[[\w\s\.]+\]|\w+)(\.(\[[\w\s\.]+\]|\w+))*(\s+(ASC|DESC))?"
     If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, _
       "^\s*(" & strItem & "(\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
       Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
     End If
+    If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
     Return strOrderBy
 
   End Function 'CheckOrderBy
