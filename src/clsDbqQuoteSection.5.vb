@@ -130,9 +130,8 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                 strSQL += " WHERE " + Join(lstWhere.ToArray(), " AND ")
             End If
             ' ORDER BY is appended after the WHERE text because SQL Server requires that order. If
-            ' strOrderBy is Nothing or empty, the statement ends in a bare ORDER BY, SQL Server
-            ' rejects it, and the failure reaches the caller as an ApplicationException.
-            strSQL += " ORDER BY " + strOrderBy
+            ' strOrderBy is Nothing or blank, ORDER BY is left out and the rows come back unsorted.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " + strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection)
 
                 scCommand.CommandTimeout = 30
@@ -217,8 +216,8 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                              "[QuoteSectionCode], " & _
                              "[HideQuoteItemPrice] " & _
                              "FROM [qQuoteSection] " & _
-                             "WHERE [QuoteSectionID] = @QuoteSectionID ORDER BY " & _
-                                strOrderBy
+                             "WHERE [QuoteSectionID] = @QuoteSectionID" & _
+                                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using scCommand As New SqlCommand(strSQL, scConnection)
 
                 scCommand.CommandTimeout = 30
@@ -293,8 +292,8 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                              "[QuoteSectionSubTotal], " & _
                              "[QuoteSectionCode], " & _
                              "[HideQuoteItemPrice] " & _
-                             "FROM [qQuoteSection] ORDER BY " & _
-                                strOrderBy
+                             "FROM [qQuoteSection]" & _
+                                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using scCommand As New SqlCommand(strSQL, scConnection)
 
                 scCommand.CommandTimeout = 30
@@ -400,7 +399,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             If lstWhere.Count > 0 Then
                 strSQL += " WHERE " + Join(lstWhere.ToArray(), " AND ")
             End If
-            strSQL += " ORDER BY " + strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " + strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection)
 
                 scCommand.CommandTimeout = 30
@@ -511,7 +510,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             If lstWhere.Count > 0 Then
                 strSQL += " WHERE " + Join(lstWhere.ToArray(), " AND ")
             End If
-            strSQL += " ORDER BY " + strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " + strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection)
 
                 scCommand.CommandTimeout = 30
@@ -592,8 +591,8 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                              "[QuoteSectionCode], " & _
                              "[HideQuoteItemPrice] " & _
                              "FROM [qQuoteSection] " & _
-                             "WHERE [QuoteSectionID] = @QuoteSectionID ORDER BY " & _
-                                strOrderBy
+                             "WHERE [QuoteSectionID] = @QuoteSectionID" & _
+                                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using scCommand As New SqlCommand(strSQL, scConnection)
 
                 scCommand.CommandTimeout = 30
