@@ -29,7 +29,7 @@ Partial Friend Class clsDbqItem
 							"[ItemIsTaxable], [ItemTypeID], [ItemImage], [ItemBrochureLink] " &
 					"FROM [qItem] " &
 					"WHERE [ItemID] = @ItemID " &
-					"ORDER BY " & strOrderBy
+					If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
 			' Create Command
 			Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection)
@@ -122,7 +122,7 @@ Partial Friend Class clsDbqItem
 							"[CompanyID], [WarrantyID], [LeadTimeID], " &
 							"[ItemIsTaxable], [ItemTypeID], [ItemImage], [ItemBrochureLink] " &
 					"FROM [qItem] " &
-					"ORDER BY " & strOrderBy
+					If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
 			' Create Command
 			Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -253,9 +253,9 @@ Partial Friend Class clsDbqItem
 			End If
 
 			' ORDER BY must come after any WHERE. strOrderBy is inserted as SQL text rather than
-			' as a parameter, so it must be a valid column list such as "[ItemCode]". An empty
-			' value makes the statement fail.
-			strSQL = strSQL & " ORDER BY " & strOrderBy
+			' as a parameter, so it must be a valid column list such as "[ItemCode]". For Nothing
+			' or a blank value ORDER BY is left out.
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
 			' Create Command
 			Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -391,7 +391,7 @@ Partial Friend Class clsDbqItem
 
 			End If
 
-			strSQL = strSQL & " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
 			' Create Command
 			Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
