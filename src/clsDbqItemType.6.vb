@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class clsDbqItemType
         Try
 
             'Fill the Dataset.
-            Dim strSQL As String = "SELECT [ItemTypeID], [ItemTypeName] FROM [qItemType] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ItemTypeID], [ItemTypeName] FROM [qItemType]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cntConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cntConnection.Open()
                 Using cmdCommand As New SqlClient.SqlCommand(strSQL, cntConnection)
@@ -289,9 +289,9 @@ Partial Friend NotInheritable Class clsDbqItemType
             Next
             If listWhereClause.Count > 0 Then strSQL &= " WHERE " & Join(listWhereClause.ToArray, " AND ")
             ' The ORDER BY phrase is appended verbatim after the WHERE clause, which SQL requires
-            ' to come first. It must be a valid column list such as "[ItemTypeName] DESC"; an
-            ' empty phrase leaves a bare ORDER BY that the server rejects.
-            strSQL &= " ORDER BY " & strOrderBy
+            ' to come first. It must be a valid column list such as "[ItemTypeName] DESC"; for
+            ' Nothing or a blank phrase ORDER BY is left out.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cntConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cntConnection.Open()
@@ -388,7 +388,7 @@ Partial Friend NotInheritable Class clsDbqItemType
             Next
             If listWhereClause.Count > 0 Then strSQL &= " WHERE " & Join(listWhereClause.ToArray, " AND ")
             ' The sort must follow the WHERE clause, so this append stays last.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cntConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cntConnection.Open()
@@ -457,7 +457,7 @@ Partial Friend NotInheritable Class clsDbqItemType
         Try
 
             'Fill the Dataset.
-            Dim strSQL As String = "SELECT [ItemTypeID], [ItemTypeName] FROM [qItemType] WHERE [ItemTypeID] = @ItemTypeID ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ItemTypeID], [ItemTypeName] FROM [qItemType] WHERE [ItemTypeID] = @ItemTypeID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cntConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cntConnection.Open()
                 Using cmdCommand As New SqlClient.SqlCommand(strSQL, cntConnection)
@@ -522,7 +522,7 @@ Partial Friend NotInheritable Class clsDbqItemType
         Try
 
             'Fill the Dataset.
-            Dim strSQL As String = "SELECT [ItemTypeID], [ItemTypeName] FROM [qItemType] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ItemTypeID], [ItemTypeName] FROM [qItemType]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cmdCommand As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmdCommand.CommandTimeout = 30
                 Using adpAdapter As New SqlClient.SqlDataAdapter(cmdCommand)
@@ -604,7 +604,7 @@ Partial Friend NotInheritable Class clsDbqItemType
             If listWhereClause.Count > 0 Then strSQL &= " WHERE " & Join(listWhereClause.ToArray, " AND ")
             ' The phrase is appended after the WHERE clause; an empty phrase makes the query fail
             ' on the server.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cmdCommand As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmdCommand.CommandTimeout = 30
@@ -694,7 +694,7 @@ Partial Friend NotInheritable Class clsDbqItemType
             Next
             If listWhereClause.Count > 0 Then strSQL &= " WHERE " & Join(listWhereClause.ToArray, " AND ")
             ' The phrase goes after the WHERE clause and must name columns of qItemType.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cmdCommand As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmdCommand.CommandTimeout = 30
