@@ -94,11 +94,11 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
 
         Try
 
-            Const strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] ORDER BY "
+            Const strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate]"
             ' strOrderBy goes into the statement as SQL text, so it must be a valid column list
-            ' such as "[Name] DESC". An empty string leaves a bare ORDER BY and the query fails
-            ' with an ApplicationException.
-            Using cmdSelect As New SqlClient.SqlCommand(strSQL & strOrderBy, scConnection)
+            ' such as "[Name] DESC". For Nothing or a blank string ORDER BY is left out and the rows
+            ' come back unsorted.
+            Using cmdSelect As New SqlClient.SqlCommand(strSQL & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy), scConnection)
 
                 cmdSelect.CommandTimeout = 30
                 Using daSelect As New SqlClient.SqlDataAdapter(cmdSelect)
@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the filter has
             ' been built.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection)
 
                 cmdSelect.CommandTimeout = 30
@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                 End If
             Next
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection)
 
                 cmdSelect.CommandTimeout = 30
@@ -364,7 +364,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
 
             Const strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] WHERE [MessageTemplateID] = @MessageTemplateID"
             ' ORDER BY comes after the WHERE clause already held in the constant.
-            Using cmdSelect As New SqlClient.SqlCommand(strSQL & " ORDER BY " & strOrderBy, scConnection)
+            Using cmdSelect As New SqlClient.SqlCommand(strSQL & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy), scConnection)
 
                 cmdSelect.CommandTimeout = 30
                 cmdSelect.Parameters.AddWithValue("@MessageTemplateID", intMessageTemplateID)
@@ -428,8 +428,8 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
 
         Try
 
-            Const strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] ORDER BY "
-            Using cmdSelect As New SqlClient.SqlCommand(strSQL & strOrderBy, scConnection)
+            Const strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate]"
+            Using cmdSelect As New SqlClient.SqlCommand(strSQL & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy), scConnection)
 
                 cmdSelect.CommandTimeout = 30
                 Using daSelect As New SqlClient.SqlDataAdapter(cmdSelect)
@@ -513,7 +513,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                 lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection)
 
                 cmdSelect.CommandTimeout = 30
@@ -608,7 +608,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                 End If
             Next
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection)
 
                 cmdSelect.CommandTimeout = 30
@@ -676,7 +676,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
 
             Const strSQL As String = "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] FROM [qMessageTemplate] WHERE [MessageTemplateID] = @MessageTemplateID"
             ' ORDER BY is appended after the WHERE clause already held in the constant.
-            Using cmdSelect As New SqlClient.SqlCommand(strSQL & " ORDER BY " & strOrderBy, scConnection)
+            Using cmdSelect As New SqlClient.SqlCommand(strSQL & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy), scConnection)
 
                 cmdSelect.CommandTimeout = 30
                 cmdSelect.Parameters.AddWithValue("@MessageTemplateID", intMessageTemplateID)
