@@ -118,9 +118,8 @@ Partial Friend NotInheritable Class clsDbqMessageType
             End If
 
             ' strOrderBy goes into the SQL text as written, so it must be a valid ORDER BY list
-            ' such as "[Name] ASC". An empty string makes the statement invalid and ends in the
-            ' ApplicationException below.
-            strSQL &= " ORDER BY " & strOrderBy
+            ' such as "[Name] ASC". For Nothing or a blank string ORDER BY is left out.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cmdRetrieve As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdRetrieve.CommandTimeout = 30
@@ -184,7 +183,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
                 ) As clsDtqMessageType
         Try
             Dim strSQL As String
-            strSQL = "SELECT [MessageTypeID], [Name] FROM [qMessageType] WHERE [MessageTypeID] = @MessageTypeID ORDER BY " & strOrderBy
+            strSQL = "SELECT [MessageTypeID], [Name] FROM [qMessageType] WHERE [MessageTypeID] = @MessageTypeID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cmdRetrieve As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdRetrieve.CommandTimeout = 30
                 cmdRetrieve.Parameters.AddWithValue("@MessageTypeID", intMessageTypeID)
@@ -242,7 +241,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
                 ) As clsDsqMessageType
         Try
             Dim strSQL As String
-            strSQL = "SELECT [MessageTypeID], [Name] FROM [qMessageType] ORDER BY " & strOrderBy
+            strSQL = "SELECT [MessageTypeID], [Name] FROM [qMessageType]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cmdRetrieve As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdRetrieve.CommandTimeout = 30
                 Using daAdapter As New SqlDataAdapter(cmdRetrieve)
@@ -343,7 +342,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
                 strSQL &= " WHERE " & Join(alstrCriteria.ToArray, " AND ")
             End If
 
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cmdRetrieve As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdRetrieve.CommandTimeout = 30
@@ -453,7 +452,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
                 strSQL &= " WHERE " & Join(alstrCriteria.ToArray, " AND ")
             End If
 
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cmdRetrieve As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdRetrieve.CommandTimeout = 30
@@ -689,7 +688,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
                         "[MessageTypeID], " & _
                         "[Name] " & _
                     "FROM [qMessageType]" & _
-                    " ORDER BY " & strOrderBy
+                    If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
