@@ -38,8 +38,8 @@ Partial Friend NotInheritable Class clsDbqMessageType
                 strSql &= " WHERE " & Join(alstrWhere.ToArray, " AND ")
             End If
 
-            ' strOrderBy is required. An empty value leaves a bare ORDER BY and the query fails.
-            strSql &= " ORDER BY " & strOrderBy
+            ' For Nothing or a blank strOrderBy ORDER BY is left out.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             ' The DataAdapter must be configured to use the same connection as the tier instance,
             ' otherwise if the primary key is selected for insert then there can be a conflict where
