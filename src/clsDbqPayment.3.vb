@@ -113,9 +113,8 @@ Partial Friend NotInheritable Class clsDbqPayment 'dbo.qPayment
             End If
 
             ' strOrderBy is appended as given, so it must be a complete sort list such as
-            ' "[PaymentDescription] DESC". An empty string leaves a bare ORDER BY, and the server
-            ' rejects the statement.
-            strSQL &= " ORDER BY " & strOrderBy
+            ' "[PaymentDescription] DESC". For Nothing or a blank string ORDER BY is left out.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -238,7 +237,7 @@ Partial Friend NotInheritable Class clsDbqPayment 'dbo.qPayment
 
             ' ORDER BY goes after the LIKE/equality clause built above, so strOrderBy must be a
             ' complete sort list.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -326,7 +325,7 @@ Partial Friend NotInheritable Class clsDbqPayment 'dbo.qPayment
 
             ' strOrderBy follows the key filter directly, so it must be a complete sort list, as
             ' in the criteria overload.
-            Dim strSQL As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] WHERE [PaymentID] = @PaymentID ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] WHERE [PaymentID] = @PaymentID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -753,7 +752,7 @@ Partial Friend NotInheritable Class clsDbqPayment 'dbo.qPayment
 
             ' There is no WHERE clause here, so strOrderBy follows the table name directly and
             ' must be a complete sort list.
-            Dim strSQL As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scQuery As New SqlCommand(strSQL, scConnection)
                 scQuery.CommandTimeout = 30
