@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class clsDbqQuote
             End If
 
             ' Add the ORDER BY Clause
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create a Command Object for the SQL Statement
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class clsDbqQuote
                                             "[ParentID], [RevisionNo], [RevisionIsActive] " & _
                                      "FROM [qQuote] " & _
                                      "WHERE [QuoteID] = @QuoteID " & _
-                                     "ORDER BY " & strOrderBy
+                                     If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             ' Create a Command Object for the SQL Statement
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -293,7 +293,7 @@ Partial Friend NotInheritable Class clsDbqQuote
                                             "[StageID], [ReferralID], [PaymentID], [TradingNameID], [QuoteEstConversionDate], [QuoteEstSuccessRate], [QuoteActConversionDate], " & _
                                             "[QuoteHeader], " & _
                                             "[ParentID], [RevisionNo], [RevisionIsActive] " & _
-                                     "FROM [qQuote] ORDER BY " & strOrderBy
+                                     "FROM [qQuote]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Create a Command Object for the SQL Statement
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -463,7 +463,7 @@ Partial Friend NotInheritable Class clsDbqQuote
             End If
 
             ' Add the ORDER BY Clause
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create a Command Object for the SQL Statement
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -650,7 +650,7 @@ Partial Friend NotInheritable Class clsDbqQuote
             End If
 
             ' Add the ORDER BY Clause
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create a Command Object for the SQL Statement
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -766,7 +766,7 @@ Partial Friend NotInheritable Class clsDbqQuote
                                             "[ParentID], [RevisionNo], [RevisionIsActive] " & _
                                      "FROM [qQuote] " & _
                                      "WHERE [QuoteID] = @QuoteID " & _
-                                     "ORDER BY " & strOrderBy
+                                     If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             ' Create a Command Object for the SQL Statement
             Using scCommand As New SqlCommand(strSQL, scConnection)
