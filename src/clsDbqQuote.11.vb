@@ -337,9 +337,9 @@ Partial Friend NotInheritable Class clsDbqQuote
         Try
             Dim strSQL As String
             ' strOrderBy is added as SQL text, not as a parameter, so it must be a valid ORDER BY
-            ' list such as "[QuoteDateTime] DESC, [QuoteNo]". An empty string leaves a bare ORDER
-            ' BY and the query fails with a wrapped error.
-            strSQL = "SELECT [QuoteID], [QuoteNo], [QuoteDescription], [QuoteDateTime], [QuoteColourLetterHead], [QuotePrintTermsConditions], [QuoteIsVerbal], [QuoteGST], [QuoteFreight], [QuoteProfIndemnity], [QuoteCurrencyVariation], [QuoteLostTo], [qQuoteCustomerCompanyCompanyID], [qCustomerContactContactID], [qEmployeeContactContactID], [QuoteIsActive], [StageID], [ReferralID], [PaymentID], [TradingNameID], [QuoteEstConversionDate], [QuoteEstSuccessRate], [QuoteActConversionDate], [QuoteHeader], [ParentID], [RevisionNo], [RevisionIsActive] FROM [qQuote] ORDER BY " & strOrderBy
+            ' list such as "[QuoteDateTime] DESC, [QuoteNo]". For Nothing or a blank string ORDER BY
+            ' is left out.
+            strSQL = "SELECT [QuoteID], [QuoteNo], [QuoteDescription], [QuoteDateTime], [QuoteColourLetterHead], [QuotePrintTermsConditions], [QuoteIsVerbal], [QuoteGST], [QuoteFreight], [QuoteProfIndemnity], [QuoteCurrencyVariation], [QuoteLostTo], [qQuoteCustomerCompanyCompanyID], [qCustomerContactContactID], [qEmployeeContactContactID], [QuoteIsActive], [StageID], [ReferralID], [PaymentID], [TradingNameID], [QuoteEstConversionDate], [QuoteEstSuccessRate], [QuoteActConversionDate], [QuoteHeader], [ParentID], [RevisionNo], [RevisionIsActive] FROM [qQuote]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scDbCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 scDbCommand.CommandTimeout = 30
@@ -436,7 +436,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 
             ' ORDER BY must follow the WHERE clause in SQL, so this append has to stay after the
             ' WHERE is built.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using scDbCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 scDbCommand.CommandTimeout = 30
@@ -543,7 +543,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 
             ' The same order rule applies here: the WHERE clause first, then ORDER BY with the
             ' caller's text as given.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using scDbCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 scDbCommand.CommandTimeout = 30
