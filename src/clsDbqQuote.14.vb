@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 				"[RevisionIsActive] " & _
 				"FROM [qQuote] " & _
 				"WHERE [QuoteID] = @QuoteID" & _
-				" ORDER BY " & strOrderBy
+				If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 			' This overload has no transaction argument, so it can only run on a connection
 			' without a pending local transaction.
 			Using cmdCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 				"[RevisionNo], " & _
 				"[RevisionIsActive] " & _
 				"FROM [qQuote]" & _
-				" ORDER BY " & strOrderBy
+				If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 			Using cmdCommand As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
 				cmdCommand.CommandTimeout = 30
 				Using daAdapter As SqlDataAdapter = New SqlDataAdapter(cmdCommand)
@@ -316,7 +316,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 			End If
 			' ORDER BY is appended after the optional WHERE, as SQL requires that order. The WHERE
 			' list must therefore be complete before this line.
-			strSQL = strSQL & " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 			Using cmdCommand As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
 				cmdCommand.CommandTimeout = 30
 				cmdCommand.Parameters.AddRange(aspParams)
@@ -465,7 +465,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 			End If
 			' Sorting is applied after filtering. strOrderBy is inserted as written and must be a
 			' valid ORDER BY list for [qQuote].
-			strSQL = strSQL & " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 			Using cmdCommand As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
 				cmdCommand.CommandTimeout = 30
 				cmdCommand.Parameters.AddRange(aspParams)
