@@ -116,9 +116,9 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
             End If
 
             ' strOrderBy is appended as given, so it must be valid ORDER BY text, such as
-            ' "[QuoteFollowupDate] DESC, [QuoteFollowupTime] DESC". An empty value leaves a bare
-            ' ORDER BY and the query fails.
-            strSelectCmd &= " ORDER BY " & strOrderBy
+            ' "[QuoteFollowupDate] DESC, [QuoteFollowupTime] DESC". For Nothing or a blank value
+            ' ORDER BY is left out.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelectCmd &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strSelectCmd, scConnection)
                 scCommand.CommandTimeout = 30
@@ -171,13 +171,13 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     '''The records are sorted to the order specified by the OrderBy parameter.
     '''</remarks>
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngQuoteFollowupID As Long)
-        ' strOrderBy is concatenated into the SQL text as given and must be non-empty ORDER BY
-        ' text.
+        ' strOrderBy is concatenated into the SQL text as given and must be valid ORDER BY text;
+        ' for Nothing or a blank value ORDER BY is left out.
         Try
             ' SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup] WHERE [QuoteFollowupID] = @QuoteFollowupID ORDER BY OrderBy
             Dim strSelectCmd As String = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] " & _
             "FROM [qQuoteFollowup] WHERE [QuoteFollowupID] = @QuoteFollowupID" & _
-            " ORDER BY " & strOrderBy
+            If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using scCommand As New SqlCommand(strSelectCmd, scConnection)
                 scCommand.CommandTimeout = 30
                 scCommand.Parameters.AddWithValue("@QuoteFollowupID", lngQuoteFollowupID)
@@ -230,7 +230,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
             ' SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup] ORDER BY OrderBy
             Dim strSelectCmd As String = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] " & _
             "FROM [qQuoteFollowup]" & _
-            " ORDER BY " & strOrderBy
+            If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using scCommand As New SqlCommand(strSelectCmd, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30
                 Using sdaDataAdaptor As New SqlDataAdapter(scCommand)
@@ -303,8 +303,8 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     '''The records are sorted to the order specified by the OrderBy parameter.
     '''</remarks>
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
-        ' Filters use = only, as in the transactional Fill. strOrderBy is appended as given and
-        ' must be non-empty.
+        ' Filters use = only, as in the transactional Fill. strOrderBy is appended as given;
+        ' for Nothing or a blank value ORDER BY is left out.
         Try
             Dim strSelectCmd As String
             Dim aspParam As SqlParameter
@@ -326,7 +326,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 strSelectCmd &= " WHERE " & Join(lstWhereFields.ToArray, " AND ")
             End If
 
-            strSelectCmd &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelectCmd &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strSelectCmd, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30
@@ -403,7 +403,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
     '''</remarks>
     Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
         ' Same LIKE/= rules as FillLike, enlisted in stTransaction. strOrderBy is appended
-        ' verbatim and must be non-empty.
+        ' verbatim; for Nothing or a blank value ORDER BY is left out.
         Try
             Dim strSelectCmd As String
             Dim aspParam As SqlParameter
@@ -430,7 +430,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 strSelectCmd &= " WHERE " & Join(lstWhereFields.ToArray, " AND ")
             End If
 
-            strSelectCmd &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelectCmd &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strSelectCmd, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30
