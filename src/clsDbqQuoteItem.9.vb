@@ -45,9 +45,8 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
                 ' parameters there is no WHERE and every row is loaded.
                 strSQL = strSQL + " WHERE " + Join(astrWhere.ToArray, " AND ")
             End If
-            ' ORDER BY is added even when there is no WHERE, so strOrderBy must never be empty or
-            ' the statement ends in a bare ORDER BY.
-            strSQL += " ORDER BY " + strOrderBy
+            ' ORDER BY is added even when there is no WHERE, unless strOrderBy is Nothing or blank.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " + strOrderBy
             'Create the command
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 ' Thirty seconds, the same limit used by every command in this class.
@@ -138,8 +137,8 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     End Sub
 
     ''' <summary>
-    ''' Combines FillLike matching with FillSort ordering. strOrderBy is again appended as written
-    ''' and must not be empty.
+    ''' Combines FillLike matching with FillSort ordering. strOrderBy is again appended as written,
+    ''' unless it is Nothing or blank.
     ''' </summary>
     Friend Shared Sub FillLikeSort(ByVal dsDataSet As DataSet, _
     ByVal strOrderBy As String, _
@@ -176,7 +175,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
             If astrWhere.Count > 0 Then
                 strSQL = strSQL + " WHERE " + Join(astrWhere.ToArray, " AND ")
             End If
-            strSQL += " ORDER BY " + strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " + strOrderBy
             'Create the command
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30
