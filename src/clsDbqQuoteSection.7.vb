@@ -143,11 +143,11 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Add the WHERE clause to the SQL string to be executed.
             If strWheres.Count > 0 Then strSQL &= " WHERE " & Join(strWheres.ToArray(), " AND ")
             ' Add the ORDER BY clause to the SQL string.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' strOrderBy is appended unchanged after any WHERE clause, for example
-            ' "[QuoteSectionCode], [QuoteSectionID] DESC". It must be a valid ORDER BY list, and
-            ' an empty string leaves a bare ORDER BY that fails when run. The connection and
+            ' "[QuoteSectionCode], [QuoteSectionID] DESC". It must be a valid ORDER BY list; for
+            ' Nothing or a blank string ORDER BY is left out. The connection and
             ' transaction rules are the same as in GetDataSetLike.
             Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
                 ' Don't let these run forever.
@@ -439,9 +439,9 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 #If Not Debug Then
         Try
 #End If
-            ' strOrderBy is appended unchanged and must be a valid ORDER BY list. An empty string
-            ' leaves a bare ORDER BY that fails when run.
-            Dim strSql = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection] ORDER BY " & strOrderBy
+            ' strOrderBy is appended unchanged and must be a valid ORDER BY list. For Nothing or a
+            ' blank string ORDER BY is left out.
+            Dim strSql = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConnection As SqlConnection = New SqlConnection(g_strConnectionString)
                 ' Must open the connection before the execute.
@@ -566,10 +566,10 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Add the WHERE clause to the SQL string to be executed.
             If strWheres.Count > 0 Then strSql &= " WHERE " & Join(strWheres.ToArray(), " AND ")
             ' Add the ORDER BY clause to the SQL string to be executed.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
-            ' The ORDER BY is appended after the WHERE clause because SQL requires that order. An
-            ' empty strOrderBy makes the statement invalid.
+            ' The ORDER BY is appended after the WHERE clause because SQL requires that order. For
+            ' Nothing or a blank strOrderBy it is left out.
             Using cnConnection As SqlConnection = New SqlConnection(g_strConnectionString)
                 ' Must open the connection before the execute.
                 cnConnection.Open()
@@ -718,10 +718,9 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Add the WHERE clause to the SQL string to be executed.
             If strWheres.Count > 0 Then strSql &= " WHERE " & Join(strWheres.ToArray(), " AND ")
             ' Add the ORDER BY clause to the SQL string to be executed.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
-            ' An empty strOrderBy leaves a bare ORDER BY, and the query fails and is reported as
-            ' an ApplicationException in release builds.
+            ' For Nothing or a blank strOrderBy ORDER BY is left out.
             Using cnConnection As SqlConnection = New SqlConnection(g_strConnectionString)
                 ' Must open the connection before the execute.
                 cnConnection.Open()
@@ -804,7 +803,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 #End If
             ' strOrderBy still has to be a valid ORDER BY list even though the key filter narrows
             ' the rows.
-            Dim strSql = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection] WHERE [QuoteSectionID] = @QuoteSectionID ORDER BY " & strOrderBy
+            Dim strSql = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection] WHERE [QuoteSectionID] = @QuoteSectionID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' A new connection is made on each call. The explicit Close below is repeated by
             ' Dispose at End Using.
@@ -887,7 +886,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 #If Not Debug Then
         Try
 #End If
-            Dim strSql = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection] ORDER BY " & strOrderBy
+            Dim strSql = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' No transaction is set, so scConnection must have no pending local transaction.
             ' strOrderBy is appended unchanged and must be a valid ORDER BY list.
