@@ -117,9 +117,9 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             If (alstrParams.Count > 0) Then strSQL &= " WHERE " & Join(alstrParams.ToArray, " AND ")
 
             ' strOrderBy is appended exactly as given, so it must be a valid ORDER BY list, such
-            ' as "[QuoteSectionDesc], [QuoteSectionID] DESC". An empty string leaves a bare "ORDER
-            ' BY " and the command fails.
-            strSQL &= " ORDER BY " & strOrderBy
+            ' as "[QuoteSectionDesc], [QuoteSectionID] DESC". For Nothing or a blank string ORDER
+            ' BY is left out.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 #End Region
 
@@ -260,9 +260,9 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' the array (i.e. alstrParams) using the Microsoft.VisualBasic function Join(SourceArray(), Delimiter)...
             If (alstrParams.Count > 0) Then strSQL &= " WHERE " & Join(alstrParams.ToArray, " AND ")
 
-            ' strOrderBy is appended verbatim. It must be a non-empty, valid ORDER BY list, or the
-            ' command fails and is wrapped below.
-            strSQL &= " ORDER BY " & strOrderBy
+            ' strOrderBy is appended verbatim. It must be a valid ORDER BY list, or the command
+            ' fails and is wrapped below; for Nothing or a blank string ORDER BY is left out.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 #End Region
 
@@ -347,8 +347,8 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     End Sub
 
     ''' <summary>
-    ''' Single-id load with an ORDER BY. strOrderBy must still be a valid, non-empty list, or the
-    ''' command fails.
+    ''' Single-id load with an ORDER BY. strOrderBy must still be a valid list, or the command
+    ''' fails; for Nothing or a blank string ORDER BY is left out.
     ''' </summary>
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngQuoteSectionID As Long)
         ' *****************************************************************************************
@@ -361,7 +361,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
             ' strOrderBy follows the WHERE clause directly, so it must not itself start with ORDER
             ' BY.
-            strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection] WHERE [QuoteSectionID] = @QuoteSectionID ORDER BY " & strOrderBy
+            strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection] WHERE [QuoteSectionID] = @QuoteSectionID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Open the select command...
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -455,7 +455,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
         Try
 
             ' Create a SQL SELECT string - get all rows matching the parameters...
-            strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection] ORDER BY " & strOrderBy
+            strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Open the select command...
             Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -581,7 +581,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' the array (i.e. alstrParams) using the Microsoft.VisualBasic function Join(SourceArray(), Delimiter)...
             If (alstrParams.Count > 0) Then strSQL &= " WHERE " & Join(alstrParams.ToArray, " AND ")
 
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 #End Region
 
@@ -718,7 +718,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' the array (i.e. alstrParams) using the Microsoft.VisualBasic function Join(SourceArray(), Delimiter)...
             If (alstrParams.Count > 0) Then strSQL &= " WHERE " & Join(alstrParams.ToArray, " AND ")
 
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 #End Region
 
