@@ -80,8 +80,8 @@ Partial Friend NotInheritable Class clsDbqReferral
     '               ^^^ ALL Parameters must use the actual Database column name shown above as comments.  See the Queries for more specific information.
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsqReferral
         ' Same WHERE building as GetDataSet, with strOrderBy appended after it. For example,
-        ' "ReferralID" gives "... WHERE [ReferralID] = @ReferralID ORDER BY ReferralID". An empty
-        ' strOrderBy leaves "ORDER BY " with nothing after it, which fails as a syntax error.
+        ' "ReferralID" gives "... WHERE [ReferralID] = @ReferralID ORDER BY ReferralID". For
+        ' Nothing or a blank strOrderBy ORDER BY is left out.
         Dim clsDataSet As clsDsqReferral
         Try
             Dim lstWheres As New List(Of String)
@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class clsDbqReferral
                 strSQL &= " WHERE " & Join(lstWheres.ToArray, " AND ")
             End If
 
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 
             Using cnDatabase As New SqlConnection(g_strConnectionString)
@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class clsDbqReferral
     '               ^^^ ALL Parameters must use the actual Database column name shown above as comments.  See the Queries for more specific information.
     Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsqReferral
         ' Combines the LIKE/= choice of GetDataSetLike with the ORDER BY of GetDataSetSort.
-        ' strOrderBy must be non-empty text that is valid after ORDER BY.
+        ' strOrderBy must be text that is valid after ORDER BY, or Nothing or blank for none.
         Dim clsDataSet As clsDsqReferral
         Try
             Dim lstWheres As New List(Of String)
@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class clsDbqReferral
                 strSQL &= " WHERE " & Join(lstWheres.ToArray, " AND ")
             End If
 
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 
             Using cnDatabase As New SqlConnection(g_strConnectionString)
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class clsDbqReferral
         ' ReferralID.
         Dim clsDataSet As clsDsqReferral
         Try
-            Dim strSQL As String = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] WHERE [ReferralID] = @ReferralID ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] WHERE [ReferralID] = @ReferralID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cnDatabase As New SqlConnection(g_strConnectionString)
                 cnDatabase.Open()
@@ -667,9 +667,9 @@ Partial Friend NotInheritable Class clsDbqReferral
     ' Notes:        *** clsDtqReferral object - A strongly-typed DataTable object ("qReferral").  See the clsDbqReferral.clsDtqReferral class for more information.
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtqReferral
         ' Like GetDataTable(scConnection), but with strOrderBy appended as the ORDER BY text. For
-        ' example, "ReferralDescription" sorts by description. The text must be non-empty.
+        ' example, "ReferralDescription" sorts by description. For Nothing or blank text ORDER BY is left out.
         Try
-            Dim strSQL As String = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmdDatabase As New SqlCommand(strSQL, scConnection)
                 cmdDatabase.CommandTimeout = 30
