@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 			Dim strCommandText As String
 
 			' Build SELECT statement.
-			strCommandText = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] ORDER BY " & strOrderBy
+			strCommandText = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			' Instantiate a new DataAdapter based on this command.
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCommandText, scConnection, stTransaction)
@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 			End If
 
 			' Add sort clause.
-			strCommandText &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCommandText &= " ORDER BY " & strOrderBy
 
 			' Instantiate a new DataAdapter based on this command.
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCommandText, scConnection, stTransaction)
@@ -520,7 +520,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 			End If
 
 			' Add sort clause.
-			strCommandText &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCommandText &= " ORDER BY " & strOrderBy
 
 			' Instantiate a new DataAdapter based on this command.
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCommandText, scConnection, stTransaction)
@@ -619,7 +619,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 
 			' Build SELECT statement and WHERE clause.
 
-			strCommandText = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] WHERE [ReferralID] = @ReferralID ORDER BY " & strOrderBy
+			strCommandText = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] WHERE [ReferralID] = @ReferralID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			' Instantiate a new DataAdapter based on this command.
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCommandText, scConnection, stTransaction)
@@ -713,7 +713,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 			Dim strCommandText As String
 
 			' Build SELECT statement with sort clause.
-			strCommandText = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral] ORDER BY " & strOrderBy
+			strCommandText = "SELECT [ReferralID], [ReferralDescription], [ReferralIsActive] FROM [qReferral]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			' Instantiate a new DataAdapter based on this command...
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCommandText, scConnection, stTransaction)
@@ -838,7 +838,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 			End If
 
 			' Add sort clause.
-			strCommandText &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCommandText &= " ORDER BY " & strOrderBy
 
 			' Instantiate a new DataAdapter based on this command...
 			Using cmdSelect As New System.Data.SqlClient.SqlCommand(strCommandText, scConnection, stTransaction)
