@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 			Dim strSQL As String
 
 			' Initialize the SQL with the default.
-			strSQL = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] ORDER BY " & strOrderBy
+			strSQL = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			' Execute the query and return the data.
 			Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -475,7 +475,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 			End If
 
 			' Add the sort order to the SQL string.
-			strSQL = strSQL & " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
 			' Execute the query and return the data.
 			Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -576,7 +576,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 			End If
 
 			' Add the sort order to the SQL string.
-			strSQL = strSQL & " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
 			' Execute the query and return the data.
 			Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -640,7 +640,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 			Dim strSQL As String
 
 			' Initialize the SQL with the default.
-			strSQL = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] WHERE [TradingNameID] = @TradingNameID ORDER BY " & strOrderBy
+			strSQL = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] WHERE [TradingNameID] = @TradingNameID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			' Execute the query and return the data.
 			Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -709,7 +709,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 			Dim strSQL As String
 
 			' Initialize the SQL with the default.
-			strSQL = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] ORDER BY " & strOrderBy
+			strSQL = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			' Execute the query and return the data.
 			Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
