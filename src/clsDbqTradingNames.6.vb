@@ -109,9 +109,9 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 			End If
 
 			' ORDER BY has to follow the WHERE clause. strOrderBy goes into the SQL exactly as
-			' written, so it must be a valid sort list such as "[TradingNameDescription] DESC". An
-			' empty string leaves a bare ORDER BY and the query fails.
-			strSQL &= " ORDER BY " & strOrderBy
+			' written, so it must be a valid sort list such as "[TradingNameDescription] DESC". For
+			' Nothing or a blank string ORDER BY is left out.
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cmdCommand As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
 				cmdCommand.CommandTimeout = 30
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 
 			' The sort is applied after the mixed LIKE and equality filter. strOrderBy follows the
 			' same rules as in GetDataSetSort.
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cmdCommand As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
 				cmdCommand.CommandTimeout = 30
@@ -440,7 +440,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 			Dim strSQL As String
 
 			'   SQL Statement
-			strSQL = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] ORDER BY " & strOrderBy
+			strSQL = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 			Using scConnection As SqlConnection = New SqlConnection(g_strConnectionString)
 				scConnection.Open()
 				Using cmdCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
@@ -531,7 +531,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 				strSQL &= " WHERE " & Join(lstrWhereFields.ToArray(), " AND ")
 			End If
 
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using scConnection As SqlConnection = New SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -632,7 +632,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 				strSQL &= " WHERE " & Join(lstrWhereFields.ToArray(), " AND ")
 			End If
 
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using scConnection As SqlConnection = New SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -697,7 +697,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 		Try
 			' The sort only orders rows that share this TradingNameID.
 			Dim strSQL As String = _
-					"SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] WHERE [TradingNameID] = @TradingNameID ORDER BY " & strOrderBy
+					"SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] WHERE [TradingNameID] = @TradingNameID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using scConnection As SqlConnection = New SqlConnection(g_strConnectionString)
 				scConnection.Open()
