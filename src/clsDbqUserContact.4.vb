@@ -99,9 +99,8 @@ Partial Friend NotInheritable Class clsDbqUserContact
         strSQL &= " WHERE " & Join(lstrConditions.ToArray(), " AND ")
       End If
       ' strOrderBy is added as SQL text, not as a parameter, so it must be a valid ORDER BY list
-      ' such as "[UserID] DESC". An empty string leaves a bare ORDER BY, and the query then fails
-      ' with a syntax error.
-      strSQL &= " ORDER BY " & strOrderBy
+      ' such as "[UserID] DESC". For Nothing or a blank string ORDER BY is left out.
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
       Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
         scmCommand.CommandTimeout = 30
         scmCommand.Parameters.AddRange(aspParams)
@@ -178,7 +177,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
       ' create the SQL
       strSQL = "SELECT [UserContactID], [ContactID], [UserID] " & _
           "FROM [qUserContact] " & _
-          "WHERE [UserContactID] = @UserContactID ORDER BY " & strOrderBy
+          "WHERE [UserContactID] = @UserContactID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
       ' create and configure the command
       Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -255,7 +254,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
 
       ' create the SQL
       strSQL = "SELECT [UserContactID], [ContactID], [UserID] " & _
-          "FROM [qUserContact] ORDER BY " & strOrderBy
+          "FROM [qUserContact]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
       ' create and configure the command
       Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -357,7 +356,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
         strSQL &= " WHERE " & Join(lstrConditions.ToArray(), " AND ")
       End If
 
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       ' create and configure the command
       Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -455,7 +454,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
       If (lstrConditions.Count > 0) Then
         strSQL &= " WHERE " & Join(lstrConditions.ToArray(), " AND ")
       End If
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
       Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
         scmCommand.CommandTimeout = 30
         scmCommand.Parameters.AddRange(aspParams)
@@ -524,7 +523,7 @@ Partial Friend NotInheritable Class clsDbqUserContact
       ' create the SQL
       strSQL = "SELECT [UserContactID], [ContactID], [UserID] " & _
           "FROM [qUserContact] " & _
-          "WHERE [UserContactID] = @UserContactID ORDER BY " & strOrderBy
+          "WHERE [UserContactID] = @UserContactID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
       ' create and configure the command
       Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
