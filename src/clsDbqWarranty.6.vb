@@ -27,8 +27,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
     ' Builds one WHERE term per parameter, joined with AND, then appends strOrderBy. With no
     ' parameters, every row is returned, sorted. strOrderBy is inserted as SQL text, not as a
     ' parameter, so it must be a valid sort list over qWarranty's columns, such as
-    ' "[WarrantyDescription] ASC". Nothing or an empty string leaves a bare ORDER BY, and the
-    ' query fails when it runs.
+    ' "[WarrantyDescription] ASC". For Nothing or a blank string ORDER BY is left out.
     Dim lstParamStrings As List(Of String)
     Dim spParam As SqlParameter
     Dim strSQL As String
@@ -66,7 +65,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
       If lstParamStrings.Count > 0 Then _
         strSQL &= " WHERE " & Join(lstParamStrings.ToArray, " AND ")
       ' Add ORDER BY
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
       ' Create command
       Using cmdTemp As New SqlCommand(strSQL, scConnection, stTransaction)
         ' Set command parameter(s)
@@ -333,12 +332,12 @@ Partial Friend NotInheritable Class clsDbqWarranty
                              )
 
     ' Rows arrive in the ORDER BY order but are appended to whatever dsDataSet already holds, so
-    ' an already-filled table is not sorted as a whole. strOrderBy is SQL text, and Nothing or an
-    ' empty string makes the query fail.
+    ' an already-filled table is not sorted as a whole. strOrderBy is SQL text, and for Nothing or
+    ' a blank string ORDER BY is left out.
     Try
       ' Create query string
       Dim strSQL As String = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] FROM [qWarranty] " _
-        & "ORDER BY " & strOrderBy
+        & If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
       ' Open a connection
       Using cnSQL As New SqlConnection(mdlDeclarations.g_strConnectionString)
         cnSQL.Open()
@@ -456,7 +455,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
       If lstParamStrings.Count > 0 Then _
         strSQL &= " WHERE " & Join(lstParamStrings.ToArray, " AND ")
       ' Add ORDER BY clause
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
       ' Open a connection
       Using cnSQL As New SqlConnection(mdlDeclarations.g_strConnectionString)
         cnSQL.Open()
@@ -585,7 +584,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
       If lstParamStrings.Count > 0 Then _
         strSQL &= " WHERE " & Join(lstParamStrings.ToArray, " AND ")
       ' Add ORDER BY
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
       ' Open a connection
       Using cnSQL As New SqlConnection(mdlDeclarations.g_strConnectionString)
         cnSQL.Open()
@@ -671,7 +670,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
     Try
       ' Create default SQL with no WHERE or SORT clause
       strSQL = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] " _
-        & "FROM [qWarranty] WHERE [WarrantyID] = @WarrantyID ORDER BY " & strOrderBy
+        & "FROM [qWarranty] WHERE [WarrantyID] = @WarrantyID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
       ' Open a connection
       Using cnSQL As New SqlConnection(mdlDeclarations.g_strConnectionString)
         cnSQL.Open()
@@ -747,7 +746,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
     Try
       ' Create query string
       Dim strSQL As String = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] FROM [qWarranty] " _
-        & "ORDER BY " & strOrderBy
+        & If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
       ' Create command
       Using cmdTemp As New SqlCommand(strSQL, scConnection)
         cmdTemp.CommandTimeout = 30
@@ -858,7 +857,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
       If lstParamStrings.Count > 0 Then _
         strSQL &= " WHERE " & Join(lstParamStrings.ToArray, " AND ")
       ' Add ORDER BY clause
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
       ' Create command
       Using cmdTemp As New SqlCommand(strSQL, scConnection)
         cmdTemp.CommandTimeout = 30
