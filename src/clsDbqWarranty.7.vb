@@ -114,9 +114,9 @@ Partial Friend NotInheritable Class clsDbqWarranty
             End If
 
             ' strOrderBy is appended unchanged after the WHERE clause, so it must be a complete
-            ' ORDER BY list such as "[WarrantyDescription] DESC". An empty value leaves a bare
-            ' ORDER BY and the query fails.
-            strSelect &= " ORDER BY " & strOrderBy
+            ' ORDER BY list such as "[WarrantyDescription] DESC". For Nothing or a blank value
+            ' ORDER BY is left out.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection)
                 cmdCommand.CommandTimeout = 30
@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
             strSelect = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] " & _
                         "FROM [qWarranty] " & _
                         "WHERE [WarrantyID] = @WarrantyID " & _
-           "ORDER BY " & strOrderBy
+           If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection)
                 cmdCommand.CommandTimeout = 30
@@ -287,7 +287,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
             strSelect = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] " & _
                         "FROM [qWarranty] " & _
-           "ORDER BY " & strOrderBy
+           If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 30
@@ -397,7 +397,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
                 strSelect &= " WHERE " & Join(strWhere.ToArray(), " AND ")
             End If
 
-            strSelect &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 30
@@ -511,7 +511,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
                 strSelect &= " WHERE " & Join(strWhere.ToArray(), " AND ")
             End If
 
-            strSelect &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 30
