@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbqItem
 
@@ -501,19 +502,19 @@ Partial Friend NotInheritable Class clsDbqItem
 
 #End Region
 
-    ' Only column names, brackets, dots, commas and spaces may appear in a sort expression
+    ' Only a comma-separated list of column names, each optionally followed by ASC or DESC, may
+    ' be used as a sort expression
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-        ' Underscores and digits are also accepted, and Char.IsLetterOrDigit lets through
-        ' non-ASCII letters. ASC and DESC pass because they are letters. Example: "[ItemCode]
-        ' DESC, ItemPrice" passes, while "ItemPrice-1" fails on '-'.
-        If strOrderBy IsNot Nothing Then
-            For Each chChar As Char In strOrderBy
-                If Not (Char.IsLetterOrDigit(chChar) OrElse " ,[]_.".IndexOf(chChar) >= 0) Then
-                    Throw New ApplicationException("Invalid sort expression.")
-                End If
-            Next
+        ' A name may be plain or in brackets and dotted, and \w lets through non-ASCII letters.
+        ' Example: "[ItemCode] DESC, ItemPrice" passes, while "ItemPrice-1" or any other word
+        ' fails. Nothing or a blank text gives "(SELECT NULL)", which keeps the ORDER BY clause
+        ' valid without choosing a column.
+        If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
+        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
+            Throw New ApplicationException("Invalid sort expression.")
         End If
-        ' The text is returned unchanged, not cleaned. A Nothing input comes back as Nothing.
+        ' The text is returned unchanged, not cleaned.
         Return strOrderBy
     End Function
 
