@@ -4,6 +4,7 @@ Option Infer Off
 
 Imports System.Data.SqlClient
 Imports System.Collections.Generic
+Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbqItemType
 
@@ -92,23 +93,22 @@ Partial Friend NotInheritable Class clsDbqItemType
 	End Function
 
 	''' <summary>
-	''' Checks a caller-supplied sort expression one character at a time before it is put into SQL
-	''' text, because ORDER BY cannot be passed as a parameter. Letters, digits, "_", "[", "]", ",",
-	''' space and "." are allowed. For example, "[ItemTypeName] DESC, [ItemTypeID]" passes, while a
-	''' semicolon, quote, dash or parenthesis throws.
+	''' Checks a caller-supplied sort expression before it is put into SQL text, because ORDER BY
+	''' cannot be passed as a parameter. Only a comma-separated list of column names, plain or in
+	''' brackets and optionally dotted, each optionally followed by ASC or DESC, is allowed. For
+	''' example, "[ItemTypeName] DESC, [ItemTypeID]" passes, while any other word, semicolon, quote,
+	''' dash or parenthesis throws.
 	''' </summary>
 	Private Shared Function SafeOrderBy5(strOrderBy As String) As String
 
 		'Only column names, brackets, commas and sort directions are allowed
-		If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
-		' Null or empty input is returned unchanged. Callers append the result after "ORDER BY ",
-		' so the SQL then fails and the error is raised through the caller's Catch.
-		For Each chrOrder As Char In strOrderBy
-			' Char.IsLetterOrDigit also accepts non-Latin letters and digits.
-			If Not (Char.IsLetterOrDigit(chrOrder) OrElse "_[], .".IndexOf(chrOrder) >= 0) Then
-				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-			End If
-		Next chrOrder
+		If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
+		' Null, empty or blank input gives "(SELECT NULL)", which keeps the ORDER BY clause valid
+		' without choosing a column. \w also accepts non-Latin letters and digits.
+		Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+		If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
+			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+		End If
 		Return strOrderBy
 
 	End Function
