@@ -2,24 +2,26 @@ Option Explicit On
 Option Strict On
 
 Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbqMessageType
 #Region "Retrieve data"
 	''' <summary>
 	''' The ORDER BY text is concatenated into the SQL, not passed as a parameter, so it is
-	''' restricted to letters, digits, underscore, square brackets, period, comma and space. "[Name]
-	''' DESC, MessageTypeID" passes, while any text with a semicolon, quote, parenthesis or hyphen
+	''' restricted to a comma-separated list of column names, plain or in square brackets and
+	''' optionally dotted, each optionally followed by ASC or DESC. "[Name] DESC, MessageTypeID"
+	''' passes, while any other word or any text with a semicolon, quote, parenthesis or hyphen
 	''' throws.
 	''' </summary>
 	Private Shared Function CheckOrderBy4(ByVal strOrderBy As String) As String
-		' Nothing is handed back unchanged and is not checked.
-		If strOrderBy Is Nothing Then Return strOrderBy
-		For Each chrValue As Char In strOrderBy
-			' Char.IsLetterOrDigit accepts Unicode letters and digits as well as ASCII ones.
-			If Not (Char.IsLetterOrDigit(chrValue) OrElse "_[]., ".IndexOf(chrValue) >= 0) Then
-				Throw New ApplicationException("Invalid ORDER BY clause.")
-			End If
-		Next
+		' Nothing or a blank text gives "(SELECT NULL)", which keeps the ORDER BY clause valid
+		' without choosing a column.
+		If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
+		' \w accepts Unicode letters and digits as well as ASCII ones.
+		Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+		If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
+			Throw New ApplicationException("Invalid ORDER BY clause.")
+		End If
 		Return strOrderBy
 	End Function
 
