@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbqWarranty
 #Region " Public Methods "
@@ -532,22 +533,20 @@ Partial Friend NotInheritable Class clsDbqWarranty
 #End Region
 
 	''' <summary>
-	''' Validates the sort text and then returns it unchanged. It throws ApplicationException on the
-	''' first character outside the allowed set.
+	''' Validates the sort text and then returns it unchanged. It throws ApplicationException when
+	''' the text is not a comma-separated list of column names, each optionally followed by ASC or
+	''' DESC.
 	''' </summary>
 	Private Shared Function CheckOrderByClause(ByVal strOrderBy As String) As String
-		' Nothing skips the character check and is returned unchanged, so callers should always
-		' pass a sort column.
-		If (strOrderBy IsNot Nothing) Then
-			For Each chrCurrent As Char In strOrderBy
-				' Only letters, digits, space, underscore, comma, dot and square brackets may
-				' appear, because the sort text is pasted into the SQL rather than sent as a
-				' parameter. "[WarrantyDescription] DESC, WarrantyID" passes; "WarrantyID-1"
-				' throws on the '-'.
-				If Not (Char.IsLetterOrDigit(chrCurrent) OrElse " _,.[]".IndexOf(chrCurrent) >= 0) Then
-					Throw New ApplicationException("Invalid character in sort order: " & strOrderBy)
-				End If
-			Next
+		' Nothing or a blank text gives "(SELECT NULL)", which keeps the ORDER BY clause valid
+		' without choosing a column.
+		If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
+		' Only column names, plain or in square brackets and optionally dotted, may appear,
+		' because the sort text is pasted into the SQL rather than sent as a parameter.
+		' "[WarrantyDescription] DESC, WarrantyID" passes; "WarrantyID-1" or any other word throws.
+		Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+		If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
+			Throw New ApplicationException("Invalid character in sort order: " & strOrderBy)
 		End If
 		Return strOrderBy
 	End Function
