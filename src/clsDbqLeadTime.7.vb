@@ -500,13 +500,16 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 	Private Shared Function CheckOrderBy7(ByVal strOrderBy As String) As String
 
-		' The pattern allows only word characters, brackets, whitespace, commas and dots. For
-		' example, "[LeadTimeDescription] DESC, LeadTimeID" passes, while any quote, semicolon,
-		' dash or parenthesis fails. Nothing and "" also pass, but they leave ORDER BY with no
-		' column, which the server rejects.
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then _
+		' The pattern allows only a comma-separated list of column names, plain or in brackets and
+		' optionally dotted, each optionally followed by ASC or DESC. For example,
+		' "[LeadTimeDescription] DESC, LeadTimeID" passes, while any other word, quote, semicolon,
+		' dash or parenthesis fails. Nothing, "" and a blank text give "(SELECT NULL)", which keeps
+		' the ORDER BY clause valid without choosing a column.
+		Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
+		If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
 		Return strOrderBy
 
 	End Function
