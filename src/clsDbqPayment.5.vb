@@ -895,14 +895,16 @@ Partial Friend NotInheritable Class clsDbqPayment
 
 #End Region
 
-    ''' <summary>Rejects an ORDER BY clause that contains anything but column names, brackets, commas, dots and sort keywords.</summary>
+    ''' <summary>Rejects an ORDER BY clause that is not a comma-separated list of column names, each optionally followed by ASC or DESC.</summary>
     Private Shared Function CheckOrderByClause(ByVal strOrderBy As String) As String
-        ' A Nothing or empty clause skips the check and comes back unchanged. Every caller appends
-        ' the result straight after " ORDER BY ", so callers must pass a non-empty column list.
-        ' Only letters, digits, underscore, whitespace, square brackets, commas and dots pass. For
-        ' example, "[PaymentDescription] DESC, PaymentID" is accepted, while any semicolon, quote,
-        ' dash or parenthesis makes it throw.
-        If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+        ' A Nothing, empty or blank clause gives "(SELECT NULL)", which keeps the ORDER BY clause
+        ' that every caller appends valid without choosing a column.
+        If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
+        ' Only column names, plain or in square brackets and optionally dotted, pass. For example,
+        ' "[PaymentDescription] DESC, PaymentID" is accepted, while any other word, semicolon,
+        ' quote, dash or parenthesis makes it throw.
+        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
         ' The accepted clause goes into the SQL text as given; it is not trimmed, re-cased or
