@@ -10,9 +10,10 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
     ' Checks that an ORDER BY clause only names qWarranty columns, each optionally followed by ASC or DESC
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-        ' A null or empty clause skips every check below and is handed back as it came in.
+        ' A null or empty clause skips every check below and gives "(SELECT NULL)", which keeps
+        ' the ORDER BY clause valid without choosing a column.
         If String.IsNullOrEmpty(strOrderBy) Then
-            Return strOrderBy
+            Return "(SELECT NULL)"
         End If
         ' Each comma-separated term is checked on its own. "WarrantyDescription DESC,
         ' [WarrantyID]" gives two terms, and an empty term from a trailing or doubled comma has no
