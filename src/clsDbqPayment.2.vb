@@ -20,10 +20,10 @@ Partial Friend NotInheritable Class clsDbqPayment
 
     ''' <summary>Returns the sort expression if it only names columns of the qPayment table with an optional direction.</summary>
     Private Shared Function CheckOrderBy(strOrderBy As String) As String
-        ' Null or empty is returned unchanged without validation, and callers append the result
-        ' directly after "ORDER BY ".
+        ' Null or empty gives "(SELECT NULL)" without validation, and callers append the result
+        ' directly after "ORDER BY ", which then stays valid without choosing a column.
         If String.IsNullOrEmpty(strOrderBy) Then
-            Return strOrderBy
+            Return "(SELECT NULL)"
         End If
         ' Each comma-separated term must be one qPayment column, optionally in square brackets,
         ' followed by nothing or by ASC or DESC. "PaymentDescription DESC, [PaymentID]" passes.
