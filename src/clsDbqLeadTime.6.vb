@@ -16,11 +16,13 @@ Partial Friend NotInheritable Class clsDbqLeadTime
         ' example, "[LeadTimeDescription] DESC, LeadTimeID" passes, while
         ' "LEN(LeadTimeDescription)" or anything containing a semicolon or quote is rejected.
         Const strPattern As String = "^\s*(\[[^\]]+\]|\w+)(\.(\[[^\]]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[^\]]+\]|\w+)(\.(\[[^\]]+\]|\w+))*(\s+(ASC|DESC))?\s*)*$"
-        ' A null or empty expression skips the check and is returned unchanged. Matching ignores
-        ' case, so "asc" and "Desc" are both accepted.
+        ' A null or empty expression skips the check and gives "(SELECT NULL)", which keeps the
+        ' ORDER BY clause valid without choosing a column. Matching ignores case, so "asc" and
+        ' "Desc" are both accepted.
         If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, strPattern, RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
         End If
+        If String.IsNullOrEmpty(strOrderBy) Then Return "(SELECT NULL)"
         Return strOrderBy
     End Function
 
