@@ -955,10 +955,10 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ''' <returns>The unchanged ORDER BY list.</returns>
     ''' <remarks>This function can throw an exception.</remarks>
     Private Shared Function GetCheckedOrderBy(ByVal strOrderBy As String) As String
-        ' A null or empty list is handed back unchecked, and the caller appends it after "ORDER
-        ' BY" as it stands.
+        ' A null or empty list is not checked and gives "(SELECT NULL)", which keeps the ORDER BY
+        ' clause valid without choosing a column.
         If String.IsNullOrEmpty(strOrderBy) Then
-            Return strOrderBy
+            Return "(SELECT NULL)"
         End If
         ' The list is split on commas and each item is trimmed and checked alone, so "CompanyID
         ' DESC, [TradingNameID]" passes as two items. A bracketed name holding a comma or a space
