@@ -842,9 +842,10 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     ' Accepts only a comma-separated list of column names, each optionally followed by ASC or DESC.
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
-        ' Null or empty input is returned unchanged, without being matched against the pattern.
+        ' Null or empty input is not matched against the pattern and gives "(SELECT NULL)", which
+        ' keeps the ORDER BY clause valid without choosing a column.
         If String.IsNullOrEmpty(strOrderBy) Then
-            Return strOrderBy
+            Return "(SELECT NULL)"
         End If
 
         ' An identifier is either a bracketed name containing no "]", or a plain name that starts
