@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
       ' and has to be checked before it is appended.
       CheckOrderBy6(strOrderBy)
       ' ORDER BY has to follow the WHERE clause built above, so this append stays last.
-      strSelect &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
       Using scmSelect As New SqlCommand(strSelect, scConnection)
         scmSelect.CommandTimeout = 30
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
       strSelect &= " WHERE [QuoteItemID] = @QuoteItemID"
 
       CheckOrderBy6(strOrderBy)
-      strSelect &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
       Using scmSelect As New SqlCommand(strSelect, scConnection)
         scmSelect.CommandTimeout = 30
@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
       strSelect = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
       CheckOrderBy6(strOrderBy)
-      strSelect &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
       Using scmSelect As New SqlCommand(strSelect, scConnection, stTransaction)
         scmSelect.CommandTimeout = 30
@@ -508,7 +508,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
       If lstParam.Count > 0 Then strSelect &= " WHERE " & Join(lstParam.ToArray, " AND ")
       ' The WHERE clause is already in place, so ORDER BY follows it as SQL requires.
       CheckOrderBy6(strOrderBy)
-      strSelect &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
       Using scmSelect As New SqlCommand(strSelect, scConnection, stTransaction)
         scmSelect.CommandTimeout = 30
@@ -569,11 +569,13 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
   'allows only column names, brackets, commas, dots and ASC/DESC in a sort clause
   Private Shared Sub CheckOrderBy6(ByVal strOrderBy As String)
-    ' Only word characters, brackets, whitespace, commas and dots pass, so a sort like
-    ' "[QuoteSectionID], QuoteItemDescription DESC" is accepted, while quotes, semicolons, dashes
-    ' and parentheses are rejected. Nothing and an empty string also pass, but the bare ORDER BY
-    ' they leave makes the server reject the query.
-    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+    ' Only a comma-separated list of column names, plain or in brackets and optionally dotted,
+    ' each optionally followed by ASC or DESC, passes, so a sort like
+    ' "[QuoteSectionID], QuoteItemDescription DESC" is accepted, while other words, quotes,
+    ' semicolons, dashes and parentheses are rejected. Nothing and a blank string also pass, and
+    ' the callers then leave out ORDER BY.
+    Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
       Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
     End If
   End Sub 'CheckOrderBy
