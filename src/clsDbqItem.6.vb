@@ -140,15 +140,15 @@ Partial Friend NotInheritable Class clsDbqItem
             Next
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            ' The ORDER BY text cannot be sent as a parameter, so it is limited to letters,
-            ' digits, underscores, whitespace, square brackets, commas and dots. "[ItemCode] DESC,
-            ' ItemPrice" passes, while quotes, semicolons, parentheses and hyphens are rejected.
-            ' Nothing skips this check.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            ' ORDER BY must follow the WHERE clause, so this append has to stay after it. Nothing
-            ' or an empty string leaves " ORDER BY " with no column, which the server rejects, so
-            ' callers must pass at least one column.
-            strSQL &= " ORDER BY " & strOrderBy
+            ' The ORDER BY text cannot be sent as a parameter, so it is limited to a comma-separated
+            ' list of column names, each optionally followed by ASC or DESC. "[ItemCode] DESC,
+            ' ItemPrice" passes, while other words, quotes, semicolons, parentheses and hyphens are
+            ' rejected. Nothing skips this check.
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            ' ORDER BY must follow the WHERE clause, so this append has to stay after it. For
+            ' Nothing or a blank string it is left out.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create a SqlCommand and SqlDataAdapter to return a filled clsDsqItem
             Using cmdLoad As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -295,8 +295,9 @@ Partial Friend NotInheritable Class clsDbqItem
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Same whitelist as GetDataSetSort, applied after the WHERE clause is built.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create a SqlCommand and SqlDataAdapter to return a filled clsDsqItem
             Using cmdLoad As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -382,9 +383,10 @@ Partial Friend NotInheritable Class clsDbqItem
         ' Same lookup by ItemID as GetDataSet, with strOrderBy appended after the WHERE clause.
         Try
             ' The clause is checked before the SQL string exists, so a rejected clause never
-            ' reaches a command. Nothing or an empty string passes here and produces an ORDER BY
-            ' with no column, which the server rejects.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            ' reaches a command. Nothing or a blank string passes here, and ORDER BY is then left
+            ' out.
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             ' Create the SQL statement using the given parameters
             Dim strSQL As String = "SELECT [ItemID]," & _
@@ -402,7 +404,7 @@ Partial Friend NotInheritable Class clsDbqItem
                                            " [ItemBrochureLink]" & _
                                            " FROM [qItem]" & _
                                            " WHERE [ItemID] = @ItemID" & _
-                                           " ORDER BY " & strOrderBy
+                                           If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Create a SqlCommand and SqlDataAdapter to return a filled clsDsqItem
             Using cmdLoad As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -942,9 +944,10 @@ Partial Friend NotInheritable Class clsDbqItem
         ' Same as GetDataTable, with the rows sorted by strOrderBy.
         Try
 
-            ' Same whitelist as the other Sort methods. It runs before the SQL is built, and
-            ' Nothing or an empty string yields an ORDER BY with no column.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            ' Same whitelist as the other Sort methods. It runs before the SQL is built, and for
+            ' Nothing or a blank string ORDER BY is left out.
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             ' Create the SQL statement using the given parameters
             Dim strSQL As String = "SELECT [ItemID]," & _
@@ -961,7 +964,7 @@ Partial Friend NotInheritable Class clsDbqItem
                                            " [ItemImage]," & _
                                            " [ItemBrochureLink]" & _
                                            " FROM [qItem]" & _
-                                           " ORDER BY " & strOrderBy
+                                           If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Create a SqlCommand and SqlDataAdapter to return a filled clsDsqItem
             Using cmdLoad As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
