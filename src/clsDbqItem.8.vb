@@ -165,14 +165,13 @@ Partial Friend NotInheritable Class clsDbqItem
                 ' name may be bare or in brackets, may carry dotted prefixes, and may be followed
                 ' by ASC or DESC. "[ItemPrice] DESC, ItemCode" passes; "ItemPrice * 2" fails.
                 ' Whether the column exists is left to the server. A null or empty order skips
-                ' this check but still leaves ORDER BY with nothing after it, which the server
-                ' rejects, so a sort expression is required. This ArgumentException is wrapped by
+                ' this check, and ORDER BY is then left out. This ArgumentException is wrapped by
                 ' the catch below like any other error.
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
 
             ' Define SQL Command.
-            Dim strSQL As String = "SELECT [ItemID], [ItemCode], [ItemDescription], [ItemPrice], [ItemNote], [ItemIsActive], [CompanyID], [WarrantyID], [LeadTimeID], [ItemIsTaxable], [ItemTypeID], [ItemImage], [ItemBrochureLink] FROM [qItem] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ItemID], [ItemCode], [ItemDescription], [ItemPrice], [ItemNote], [ItemIsActive], [CompanyID], [WarrantyID], [LeadTimeID], [ItemIsTaxable], [ItemTypeID], [ItemImage], [ItemBrochureLink] FROM [qItem]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Create connection object.
             Using scConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -330,13 +329,13 @@ Partial Friend NotInheritable Class clsDbqItem
 
             ' Reject sort expressions that are not plain column lists.
             If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?(\s*,\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
-                ' Same pattern check as the other sorted loads. A null or empty order leaves a
-                ' bare ORDER BY that the server rejects.
+                ' Same pattern check as the other sorted loads. For a null or empty order ORDER BY
+                ' is left out.
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
 
             ' Add sort order to SQL Command.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create connection object.
             Using scConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -505,13 +504,12 @@ Partial Friend NotInheritable Class clsDbqItem
 
             ' Reject sort expressions that are not plain column lists.
             If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?(\s*,\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
-                ' A null or empty order passes this check but leaves a bare ORDER BY, which the
-                ' server rejects.
+                ' A null or empty order passes this check, and ORDER BY is then left out.
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
 
             ' Add sort order to SQL Command.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create connection object.
             Using scConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -616,13 +614,12 @@ Partial Friend NotInheritable Class clsDbqItem
 
             ' Reject sort expressions that are not plain column lists.
             If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?(\s*,\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
-                ' A null or empty order skips this check but yields a bare ORDER BY that the
-                ' server rejects.
+                ' A null or empty order skips this check, and ORDER BY is then left out.
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
 
             ' Define SQL Command.
-            Dim strSQL As String = "SELECT [ItemID], [ItemCode], [ItemDescription], [ItemPrice], [ItemNote], [ItemIsActive], [CompanyID], [WarrantyID], [LeadTimeID], [ItemIsTaxable], [ItemTypeID], [ItemImage], [ItemBrochureLink] FROM [qItem] WHERE [ItemID] = @ItemID ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ItemID], [ItemCode], [ItemDescription], [ItemPrice], [ItemNote], [ItemIsActive], [CompanyID], [WarrantyID], [LeadTimeID], [ItemIsTaxable], [ItemTypeID], [ItemImage], [ItemBrochureLink] FROM [qItem] WHERE [ItemID] = @ItemID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Create connection object.
             Using scConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -715,13 +712,12 @@ Partial Friend NotInheritable Class clsDbqItem
 
             ' Reject sort expressions that are not plain column lists.
             If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?(\s*,\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
-                ' A null or empty order skips this check and leaves a bare ORDER BY that the
-                ' server rejects.
+                ' A null or empty order skips this check, and ORDER BY is then left out.
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
 
             ' Define SQL Command.
-            Dim strSQL As String = "SELECT [ItemID], [ItemCode], [ItemDescription], [ItemPrice], [ItemNote], [ItemIsActive], [CompanyID], [WarrantyID], [LeadTimeID], [ItemIsTaxable], [ItemTypeID], [ItemImage], [ItemBrochureLink] FROM [qItem] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ItemID], [ItemCode], [ItemDescription], [ItemPrice], [ItemNote], [ItemIsActive], [CompanyID], [WarrantyID], [LeadTimeID], [ItemIsTaxable], [ItemTypeID], [ItemImage], [ItemBrochureLink] FROM [qItem]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Create command object.
             Using scmdCommand As New SqlCommand(strSQL, scConnection)
@@ -855,13 +851,13 @@ Partial Friend NotInheritable Class clsDbqItem
 
             ' Reject sort expressions that are not plain column lists.
             If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?(\s*,\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
-                ' Same sort-expression check as the other sorted loads; a null or empty order
-                ' leaves a bare ORDER BY.
+                ' Same sort-expression check as the other sorted loads; for a null or empty order
+                ' ORDER BY is left out.
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
 
             ' Add sort order to SQL Command.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create command object.
             Using scmdCommand As New SqlCommand(strSQL, scConnection)
@@ -1008,13 +1004,12 @@ Partial Friend NotInheritable Class clsDbqItem
 
             ' Reject sort expressions that are not plain column lists.
             If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?(\s*,\s*((\[[^\]]+\]|\w+)\.)*(\[[^\]]+\]|\w+)(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
-                ' A null or empty order passes this check but leaves a bare ORDER BY, which the
-                ' server rejects.
+                ' A null or empty order passes this check, and ORDER BY is then left out.
                 Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
             End If
 
             ' Add sort order to SQL Command.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create command object.
             Using scmdCommand As New SqlCommand(strSQL, scConnection)
