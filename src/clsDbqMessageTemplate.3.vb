@@ -81,18 +81,18 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
     ''' <summary>
     ''' This runs the same single-key query as GetDataTable with strOrderBy added after ORDER BY. A
     ''' sort expression cannot be sent as a SQL parameter, so it is joined into the SQL text once it
-    ''' passes the character check below.
+    ''' passes the check below.
     ''' </summary>
     Friend Shared Function GetDataTableSort(strOrderBy As String, intMessageTemplateID As Integer) As clsDtqMessageTemplate
 
-        ' The check accepts only letters, digits, underscores, square brackets, dots, commas and
-        ' spaces. For example, "[Name] DESC, MessageTypeID" passes, while "Name;" fails on the
-        ' semicolon. Nothing and "" also pass, but they leave a bare ORDER BY that the server
-        ' rejects, so callers must name at least one column.
+        ' The check accepts only a comma-separated list of column names, each optionally followed
+        ' by ASC or DESC. For example, "[Name] DESC, MessageTypeID" passes, while "Name;" fails on
+        ' the semicolon. Nothing and a blank string also pass, and ORDER BY is then left out.
         Try
 
             ' validate sort expression
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\., ]*$") Then
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' This is thrown inside the Try, so the general Catch wraps it again. Callers
                 ' receive it as the InnerException of the outer ApplicationException.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
@@ -103,7 +103,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                 "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] " &
                 "FROM [qMessageTemplate] " &
                 "WHERE [MessageTemplateID] = @MessageTemplateID " &
-                "ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             ' define connection
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
@@ -221,14 +221,15 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
 
     ''' <summary>
     ''' Whole-table load sorted by strOrderBy. The sort rules are the same as in GetDataTableSort,
-    ''' and Nothing or "" leaves a bare ORDER BY that fails at the server.
+    ''' and for Nothing or a blank string ORDER BY is left out.
     ''' </summary>
     Friend Shared Function GetDataSetSort(strOrderBy As String) As clsDsqMessageTemplate
 
         Try
 
             ' validate sort expression
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\., ]*$") Then
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' The general Catch wraps this a second time.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
@@ -237,7 +238,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
             Dim strQuery As String = "" &
                 "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] " &
                 "FROM [qMessageTemplate] " &
-                "ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             ' define connection
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
@@ -392,7 +393,8 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         Try
 
             ' validate sort expression
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\., ]*$") Then
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' The general Catch wraps this a second time.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
@@ -429,7 +431,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
             End If
 
             ' add sorting to query
-            strQuery &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strQuery &= " ORDER BY " & strOrderBy
 
             ' define connection
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
@@ -587,7 +589,8 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         Try
 
             ' validate sort expression
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\., ]*$") Then
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' The general Catch wraps this a second time.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
@@ -624,7 +627,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
             End If
 
             ' add sorting to query
-            strQuery &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strQuery &= " ORDER BY " & strOrderBy
 
             ' define connection
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
@@ -745,15 +748,16 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
     End Function
 
     ''' <summary>
-    ''' Single-key data set load with strOrderBy added to the SQL text after the character check.
-    ''' Nothing or "" leaves a bare ORDER BY that the server rejects.
+    ''' Single-key data set load with strOrderBy added to the SQL text after the sort check. For
+    ''' Nothing or a blank string ORDER BY is left out.
     ''' </summary>
     Friend Shared Function GetDataSetSort(strOrderBy As String, intMessageTemplateID As Integer) As clsDsqMessageTemplate
 
         Try
 
             ' validate sort expression
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\., ]*$") Then
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 ' The general Catch wraps this a second time.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
@@ -763,7 +767,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                 "SELECT [MessageTemplateID], [Name], [Message], [MessageTypeID] " &
                 "FROM [qMessageTemplate] " &
                 "WHERE [MessageTemplateID] = @MessageTemplateID " &
-                "ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             ' define connection
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
