@@ -78,11 +78,12 @@ ByVal ParamArray aspParams() As SqlParameter)
 
         Try
             ' strOrderBy is spliced into the SQL text rather than passed as a parameter, so it may
-            ' hold only letters, digits, underscores, whitespace, square brackets, commas and
-            ' dots. For example, "[PaymentDescription] DESC, [PaymentID]" passes, while any quote,
-            ' semicolon or parenthesis raises an error before a query is sent. An empty string
-            ' also matches the pattern.
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            ' hold only a comma-separated list of column names, each optionally followed by ASC or
+            ' DESC. For example, "[PaymentDescription] DESC, [PaymentID]" passes, while any other
+            ' word, quote, semicolon or parenthesis raises an error before a query is sent. An
+            ' empty or blank string also matches the pattern, and ORDER BY is then left out.
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -102,7 +103,7 @@ ByVal ParamArray aspParams() As SqlParameter)
                 strSelect += " WHERE " & Join(colParams.ToArray(), " AND ")
             End If
             ' ORDER BY is appended after the WHERE clause, as SQL requires.
-            strSelect += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect += " ORDER BY " & strOrderBy
 
             ' Create the command object and parameters
             Using cmdSelect As New SqlCommand(strSelect, scConnection)
@@ -157,12 +158,13 @@ ByVal ParamArray aspParams() As SqlParameter)
     ''' </summary>
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngPaymentID As Int64)
         ' Build the SQL command string
-        Dim strSelect As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] WHERE [PaymentID] = @PaymentID ORDER BY " & strOrderBy
+        Dim strSelect As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] WHERE [PaymentID] = @PaymentID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
         Try
             ' In this overload the ORDER BY text is already part of strSelect, but no command is
             ' created or sent until this check has passed.
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -220,10 +222,11 @@ ByVal ParamArray aspParams() As SqlParameter)
     ''' </summary>
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction)
         ' Build the SQL command string
-        Dim strSelect As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment] ORDER BY " & strOrderBy
+        Dim strSelect As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
         Try
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -295,7 +298,8 @@ ByVal ParamArray aspParams() As SqlParameter)
         Dim strSelect As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment]"
 
         Try
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -310,7 +314,7 @@ ByVal ParamArray aspParams() As SqlParameter)
             If colParams.Count > 0 Then
                 strSelect += " WHERE " & Join(colParams.ToArray(), " AND ")
             End If
-            strSelect += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect += " ORDER BY " & strOrderBy
 
             ' Create the command object and parameters
             Using cmdSelect As New SqlCommand(strSelect, scConnection, stTransaction)
@@ -382,7 +386,8 @@ ByVal ParamArray aspParams() As SqlParameter)
         Dim strSelect As String = "SELECT [PaymentID], [PaymentDescription], [PaymentIsActive] FROM [qPayment]"
 
         Try
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -401,7 +406,7 @@ ByVal ParamArray aspParams() As SqlParameter)
             If colParams.Count > 0 Then
                 strSelect += " WHERE " & Join(colParams.ToArray(), " AND ")
             End If
-            strSelect += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect += " ORDER BY " & strOrderBy
 
             ' Create the command object and parameters
             Using cmdSelect As New SqlCommand(strSelect, scConnection, stTransaction)
