@@ -368,15 +368,16 @@ Partial Friend NotInheritable Class clsDbqStage
 
     Try
 
-      ' The sort text is pasted into the SQL rather than sent as a parameter, so only letters,
-      ' digits, underscores, brackets, whitespace, commas and dots pass. "[StageDescription] DESC,
-      ' StageID" passes, while any quote, semicolon, dash or parenthesis is rejected. Null is
-      ' tested as empty and passes, but that leaves nothing after ORDER BY, which SQL Server
-      ' rejects.
-      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      ' The sort text is pasted into the SQL rather than sent as a parameter, so only a
+      ' comma-separated list of column names, each optionally followed by ASC or DESC, passes.
+      ' "[StageDescription] DESC, StageID" passes, while any other word, quote, semicolon, dash
+      ' or parenthesis is rejected. Null is tested as empty and passes, and ORDER BY is then left
+      ' out.
+      Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
       Dim lstrSQL As String
-      lstrSQL = "SELECT [StageID], [StageDescription], [StageIsActive] FROM [qStage] ORDER BY " & strOrderBy
+      lstrSQL = "SELECT [StageID], [StageDescription], [StageIsActive] FROM [qStage]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
@@ -473,10 +474,11 @@ Partial Friend NotInheritable Class clsDbqStage
         lstrSQL = lstrSQL & " WHERE " & Join(lstrWhereClauses.ToArray, " AND ")
       End If
 
-      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' ORDER BY has to follow the WHERE clause, so it is appended only after the filters are
       ' built.
-      lstrSQL = lstrSQL & " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then lstrSQL = lstrSQL & " ORDER BY " & strOrderBy
 
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
@@ -582,8 +584,9 @@ Partial Friend NotInheritable Class clsDbqStage
         lstrSQL = lstrSQL & " WHERE " & Join(lstrWhereClauses.ToArray, " AND ")
       End If
 
-      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-      lstrSQL = lstrSQL & " ORDER BY " & strOrderBy
+      Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then lstrSQL = lstrSQL & " ORDER BY " & strOrderBy
 
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
@@ -654,11 +657,12 @@ Partial Friend NotInheritable Class clsDbqStage
 
     Try
 
-      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
       Dim lstrSQL As String
       ' The sort still runs even though the filter is on a single StageID value.
-      lstrSQL = "SELECT [StageID], [StageDescription], [StageIsActive] FROM [qStage] WHERE [StageID] = @StageID ORDER BY " & strOrderBy
+      lstrSQL = "SELECT [StageID], [StageDescription], [StageIsActive] FROM [qStage] WHERE [StageID] = @StageID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
@@ -730,10 +734,11 @@ Partial Friend NotInheritable Class clsDbqStage
 
     Try
 
-      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
       Dim lstrSQL As String
-      lstrSQL = "SELECT [StageID], [StageDescription], [StageIsActive] FROM [qStage] ORDER BY " & strOrderBy
+      lstrSQL = "SELECT [StageID], [StageDescription], [StageIsActive] FROM [qStage]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
