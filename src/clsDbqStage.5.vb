@@ -3,14 +3,16 @@ Partial Friend NotInheritable Class clsDbqStage
 
     ''' <summary>
     ''' Sort expressions are pasted straight into the statement text because ORDER BY cannot be sent
-    ''' as a parameter, so this check guards them. Letters, digits, underscore, whitespace, commas,
-    ''' dots and square brackets pass. "[StageDescription] DESC, StageID" is accepted; anything with
-    ''' quotes, parentheses, semicolons or dashes is refused. Nothing is treated as an empty string,
-    ''' and an empty string also passes.
+    ''' as a parameter, so this check guards them. Only a comma-separated list of column names, each
+    ''' optionally followed by ASC or DESC, passes. "[StageDescription] DESC, StageID" is accepted;
+    ''' anything with other words, quotes, parentheses, semicolons or dashes is refused. Nothing is
+    ''' treated as an empty string, and an empty or blank string also passes, so that the callers
+    ''' leave out ORDER BY.
     ''' </summary>
     Private Shared Function IsValidOrderBy(ByVal strOrderBy As String) As Boolean
         'Only column names, brackets, commas, dots, spaces and sort keywords are allowed
-        Return Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s,\.\[\]]*$")
+        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        Return Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase)
     End Function
 
 
@@ -60,14 +62,14 @@ Partial Friend NotInheritable Class clsDbqStage
         Try
             ' This check runs inside Try, so a rejected sort expression is wrapped again by the
             ' general catch below, with this message kept as the inner exception. No statement
-            ' reaches the server in that case. An empty expression passes and leaves a bare ORDER
-            ' BY, which the server rejects with a syntax error.
+            ' reaches the server in that case. An empty expression passes and ORDER BY is then left
+            ' out.
             If Not IsValidOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             'Build sql statement
             Dim sqlText As String = "SELECT [StageID], " &
               "[StageDescription], " &
               "[StageIsActive] " &
-            "FROM [qStage] ORDER BY " & strOrderBy
+            "FROM [qStage]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             'Create the command and set its properties
             Using sCmd As New SqlClient.SqlCommand(sqlText, scConnection, stTransaction)
                 sCmd.CommandTimeout = 30
@@ -169,7 +171,7 @@ Partial Friend NotInheritable Class clsDbqStage
             ' The ORDER BY must be appended after the optional WHERE clause, because SQL requires
             ' it last. Adding it earlier would place the filter after the sort and break the
             ' statement.
-            sqlText &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then sqlText &= " ORDER BY " & strOrderBy
             'Create the command and set its properties
             Using sCmd As New SqlClient.SqlCommand(sqlText, scConnection, stTransaction)
                 sCmd.CommandTimeout = 30
@@ -270,7 +272,7 @@ Partial Friend NotInheritable Class clsDbqStage
                 'Add the search arguments to the sql statement if any
                 sqlText &= " WHERE " & Join(lstSqlWhere.ToArray, " AND ")
             End If
-            sqlText &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then sqlText &= " ORDER BY " & strOrderBy
             'Create the command and set its properties
             Using sCmd As New SqlClient.SqlCommand(sqlText, scConnection, stTransaction)
                 sCmd.CommandTimeout = 30
@@ -339,7 +341,7 @@ Partial Friend NotInheritable Class clsDbqStage
             Dim sqlText As String = "SELECT [StageID], " &
               "[StageDescription], " &
               "[StageIsActive] " &
-            "FROM [qStage] WHERE [StageID] = @StageID ORDER BY " & strOrderBy
+            "FROM [qStage] WHERE [StageID] = @StageID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             'Create the command and set its properties
             Using sCmd As New SqlClient.SqlCommand(sqlText, scConnection, stTransaction)
                 sCmd.CommandTimeout = 30
@@ -406,7 +408,7 @@ Partial Friend NotInheritable Class clsDbqStage
             Dim sqlText As String = "SELECT [StageID], " &
               "[StageDescription], " &
               "[StageIsActive] " &
-            "FROM [qStage] ORDER BY " & strOrderBy
+            "FROM [qStage]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             'Create the command and set its properties
             Using sCmd As New SqlClient.SqlCommand(sqlText, scConnection, stTransaction)
                 sCmd.CommandTimeout = 30
@@ -494,7 +496,7 @@ Partial Friend NotInheritable Class clsDbqStage
                 'Add the search arguments to the sql statement if any
                 sqlText &= " WHERE " & Join(lstSqlWhere.ToArray, " AND ")
             End If
-            sqlText &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then sqlText &= " ORDER BY " & strOrderBy
             'Create the command and set its properties
             Using sCmd As New SqlClient.SqlCommand(sqlText, scConnection, stTransaction)
                 sCmd.CommandTimeout = 30
@@ -592,7 +594,7 @@ Partial Friend NotInheritable Class clsDbqStage
                 'Add the search arguments to the sql statement if any
                 sqlText &= " WHERE " & Join(lstSqlWhere.ToArray, " AND ")
             End If
-            sqlText &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then sqlText &= " ORDER BY " & strOrderBy
             'Create the command and set its properties
             Using sCmd As New SqlClient.SqlCommand(sqlText, scConnection, stTransaction)
                 sCmd.CommandTimeout = 30
