@@ -551,7 +551,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
     End Function
 
     ''' <summary>
-    ''' Returns every row, ordered by strOrderBy after it passes the character check.
+    ''' Returns every row, ordered by strOrderBy after it passes the sort check.
     ''' </summary>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtqTradingNames
 
@@ -559,14 +559,15 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 
         Try
 
-            ' strOrderBy is appended to the SQL text rather than passed as a parameter, so only
-            ' word characters, square brackets, dots, commas and whitespace are allowed.
-            ' "[TradingNameCode] DESC, TradingNameID" passes. Anything with quotes, semicolons,
-            ' parentheses or dashes is rejected. An empty string also passes and leaves a bare
-            ' ORDER BY, which the server rejects.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            ' strOrderBy is appended to the SQL text rather than passed as a parameter, so only a
+            ' comma-separated list of column names, each optionally followed by ASC or DESC, is
+            ' allowed. "[TradingNameCode] DESC, TradingNameID" passes. Anything with other words,
+            ' quotes, semicolons, parentheses or dashes is rejected. An empty or blank string also
+            ' passes, and ORDER BY is then left out.
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
-            Dim strSQL As String = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
@@ -691,9 +692,10 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 
             ' The sort expression is checked before the connection is opened, so a rejected
             ' expression never reaches the server.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
@@ -824,9 +826,10 @@ Partial Friend NotInheritable Class clsDbqTradingNames
                 strSQL = strSQL & " WHERE " & Join(aListWhere.ToArray, " AND ")
             End If
 
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
