@@ -147,16 +147,17 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Dim dtqData As clsDbqTradingNames.clsDtqTradingNames
 
         Try
-            ' The pattern admits only letters, digits, underscore, square brackets, dots, commas
-            ' and spaces, which is enough for a list like "[CompanyID] DESC, TradingNameCode".
-            ' Quotes, semicolons, parentheses, dashes and equals signs are rejected. Appending ""
+            ' The pattern admits only a comma-separated list of column names, each optionally
+            ' followed by ASC or DESC, such as "[CompanyID] DESC, TradingNameCode". Other words,
+            ' quotes, semicolons, parentheses, dashes and equals signs are rejected. Appending ""
             ' turns Nothing into an empty string, so a null argument reaches the match instead of
-            ' raising NullReferenceException.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\., ]*$") Then _
+            ' raising NullReferenceException; for it, as for a blank string, ORDER BY is left out.
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim strSQLSelect As String
-            strSQLSelect = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] ORDER BY " & strOrderBy
+            strSQLSelect = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmSelect As New SqlCommand(strSQLSelect, scConnection)
                 '---Select command
@@ -308,11 +309,12 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             ' bad parameter name is reported before a bad sort order. The check's own
             ' ApplicationException is caught below and wrapped once more, so its text reaches the
             ' caller as the InnerException message.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\., ]*$") Then _
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             ' ORDER BY is appended last, after any WHERE clause, because SQL requires that order.
-            strSQLSelect += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLSelect += " ORDER BY " & strOrderBy
 
             Using cmSelect As New SqlCommand(strSQLSelect, scConnection)
                 '---Select command
@@ -471,10 +473,11 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             If lstWhere.Count > 0 Then _
             strSQLSelect += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\., ]*$") Then _
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
-            strSQLSelect += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLSelect += " ORDER BY " & strOrderBy
 
             Using cmSelect As New SqlCommand(strSQLSelect, scConnection)
                 '---Select command
@@ -579,14 +582,15 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Dim dtqData As clsDbqTradingNames.clsDtqTradingNames
 
         Try
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\., ]*$") Then _
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim strSQLSelect As String
             strSQLSelect = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode]" & _
                 " FROM [qTradingNames]" & _
                 " WHERE [TradingNameID] = @TradingNameID" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmSelect As New SqlCommand(strSQLSelect, scConnection)
                 '---Select command
@@ -682,7 +686,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 
     End Function
     ''' <summary>
-    ''' All rows into the data set, ordered by strOrderBy after the same character check.
+    ''' All rows into the data set, ordered by strOrderBy after the same sort check.
     ''' </summary>
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
      ByVal scConnection As SqlConnection) _
@@ -691,11 +695,12 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Dim dsqData As clsDsqTradingNames
 
         Try
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\., ]*$") Then _
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim strSQLSelect As String
-            strSQLSelect = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] ORDER BY " & strOrderBy
+            strSQLSelect = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmSelect As New SqlCommand(strSQLSelect, scConnection)
                 '---Select command
@@ -837,10 +842,11 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 
             ' Validated here, after the WHERE clause, because ORDER BY is concatenated into the
             ' text and cannot be sent as a parameter.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\., ]*$") Then _
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
-            strSQLSelect += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLSelect += " ORDER BY " & strOrderBy
 
             Using cmSelect As New SqlCommand(strSQLSelect, scConnection)
                 '---Select command
@@ -990,12 +996,13 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             If lstWhere.Count > 0 Then _
             strSQLSelect += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            ' The same character check as the other sorted variants. Nothing passes as an empty
+            ' The same sort check as the other sorted variants. Nothing passes as an empty
             ' string.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\., ]*$") Then _
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
-            strSQLSelect += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLSelect += " ORDER BY " & strOrderBy
 
             Using cmSelect As New SqlCommand(strSQLSelect, scConnection)
                 '---Select command
@@ -1097,14 +1104,15 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Dim dsqData As clsDsqTradingNames
 
         Try
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\[\]\., ]*$") Then _
+            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim strSQLSelect As String
             strSQLSelect = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode]" & _
                 " FROM [qTradingNames]" & _
                 " WHERE [TradingNameID] = @TradingNameID" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmSelect As New SqlCommand(strSQLSelect, scConnection)
                 '---Select command
