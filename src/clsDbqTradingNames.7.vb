@@ -46,7 +46,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             ' general Catch below, with its text appended to the retrieval error.
             If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             Dim strSQLText As String =
-             "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] ORDER BY " & strOrderBy
+             "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scmCommand As New SqlCommand(strSQLText, scConnection)
                 scmCommand.CommandTimeout = 30
@@ -127,7 +127,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             ' The sort order is checked only after the filter has been built, but before any SQL
             ' is sent.
             If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            strSQLText = strSQLText & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLText = strSQLText & " ORDER BY " & strOrderBy
 
             Using scmCommand As New SqlCommand(strSQLText, scConnection)
                 scmCommand.CommandTimeout = 30
@@ -210,7 +210,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             Next
             If aspLocalParams.Count > 0 Then strSQLText = strSQLText & " WHERE " & Join(aspLocalParams.ToArray(), " AND ")
             If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            strSQLText = strSQLText & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLText = strSQLText & " ORDER BY " & strOrderBy
 
             Using scmCommand As New SqlCommand(strSQLText, scConnection)
                 scmCommand.CommandTimeout = 30
@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Try
             If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             Dim strSQLText As String =
-             "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] WHERE [TradingNameID] = @TradingNameID ORDER BY " & strOrderBy
+             "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] WHERE [TradingNameID] = @TradingNameID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scmCommand As New SqlCommand(strSQLText, scConnection)
                 scmCommand.CommandTimeout = 30
@@ -307,7 +307,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Try
             If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             Dim strSQLText As String =
-             "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames] ORDER BY " & strOrderBy
+             "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scmCommand As New SqlCommand(strSQLText, scConnection, stTransaction)
                 scmCommand.CommandTimeout = 30
@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             Next
             If aspLocalParams.Count > 0 Then strSQLText = strSQLText & " WHERE " & Join(aspLocalParams.ToArray(), " AND ")
             If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            strSQLText = strSQLText & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLText = strSQLText & " ORDER BY " & strOrderBy
 
             Using scmCommand As New SqlCommand(strSQLText, scConnection, stTransaction)
                 scmCommand.CommandTimeout = 30
@@ -455,7 +455,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             Next
             If aspLocalParams.Count > 0 Then strSQLText = strSQLText & " WHERE " & Join(aspLocalParams.ToArray(), " AND ")
             If Not IsSafeOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            strSQLText = strSQLText & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLText = strSQLText & " ORDER BY " & strOrderBy
 
             Using scmCommand As New SqlCommand(strSQLText, scConnection, stTransaction)
                 scmCommand.CommandTimeout = 30
@@ -495,13 +495,14 @@ Partial Friend NotInheritable Class clsDbqTradingNames
     End Sub
 
     ''' <summary>
-    ''' Only letters, digits, underscores, whitespace, square brackets, commas and dots are
-    ''' accepted. So "[CompanyID], TradingNameDescription DESC" passes, while text containing a
-    ''' semicolon, quote, parenthesis or minus sign fails. Nothing is treated as an empty string,
-    ''' and an empty string passes, so callers must still supply at least one column.
+    ''' Only a comma-separated list of column names, each optionally followed by ASC or DESC, is
+    ''' accepted. So "[CompanyID], TradingNameDescription DESC" passes, while text containing
+    ''' other words, a semicolon, quote, parenthesis or minus sign fails. Nothing is treated as an
+    ''' empty string, and an empty or blank string passes; the callers then leave out ORDER BY.
     ''' </summary>
     Private Shared Function IsSafeOrderBy(strOrderBy As String) As Boolean
-        Return Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$")
+        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        Return Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase)
     End Function
 
 #End Region
