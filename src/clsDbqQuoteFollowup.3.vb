@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 				"[QuoteID], " & _
 				"[QuoteFollowupDate], " & _
 				"[QuoteFollowupTime] " & _
-				"FROM [qQuoteFollowup] ORDER BY " & strOrderBy
+				"FROM [qQuoteFollowup]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using cnn As New SqlConnection(g_strConnectionString)
 				cnn.Open()
@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 			If (lstWhere.Count > 0) Then
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cnn As New SqlConnection(g_strConnectionString)
 				cnn.Open()
@@ -311,7 +311,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 			If (lstWhere.Count > 0) Then
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cnn As New SqlConnection(g_strConnectionString)
 				cnn.Open()
@@ -382,7 +382,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 				"[QuoteFollowupTime] " & _
 				"FROM [qQuoteFollowup] " & _
 				"WHERE [QuoteFollowupID] = @QuoteFollowupID " & _
-				"ORDER BY " & strOrderBy
+				If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
 			Using cnn As New SqlConnection(g_strConnectionString)
 				cnn.Open()
@@ -448,7 +448,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 				"[QuoteID], " & _
 				"[QuoteFollowupDate], " & _
 				"[QuoteFollowupTime] " & _
-				"FROM [qQuoteFollowup] ORDER BY " & strOrderBy
+				"FROM [qQuoteFollowup]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using cnn As New SqlConnection(g_strConnectionString)
 				cnn.Open()
@@ -543,7 +543,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 			If (lstWhere.Count > 0) Then
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cnn As New SqlConnection(g_strConnectionString)
 				cnn.Open()
@@ -647,7 +647,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 			If (lstWhere.Count > 0) Then
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cnn As New SqlConnection(g_strConnectionString)
 				cnn.Open()
