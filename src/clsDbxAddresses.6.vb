@@ -8,11 +8,11 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	''' <param name="strOrderBy">ORDER BY.</param>
 	Private Shared Function SafeOrderBy(ByVal strOrderBy As String) As String
 
-		' Only letters, digits, underscore, whitespace, square brackets, commas and dots pass, so
-		' quotes, semicolons, parentheses and hyphens make it throw. It checks characters, not
-		' grammar: any word passes, not only column names and ASC or DESC. Example: "[PostcodeID]
+		' Only a comma-separated list of column names passes, each plain or in square brackets,
+		' optionally dotted and optionally followed by ASC or DESC, so quotes, semicolons,
+		' parentheses, hyphens and further words make it throw. Example: "[PostcodeID]
 		' DESC, AddressLine1" passes; "AddressLine1; x" throws.
-		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		End If
 
