@@ -577,11 +577,11 @@ Partial Friend NotInheritable Class clsDbxAttachment
         Dim dtReturn As clsDtxAttachment
 
         Try
-            ' Sort text is accepted only if it holds word characters, whitespace, square brackets,
-            ' commas and periods, so "[AttachmentFileName] DESC, AttachmentID" passes but quotes,
-            ' semicolons, dashes or parentheses throw before any SQL is built. It is checked
+            ' Sort text is accepted only as comma-separated column names, each optionally followed
+            ' by ASC or DESC, so "[AttachmentFileName] DESC, AttachmentID" passes but quotes,
+            ' semicolons, dashes, parentheses or other words throw before any SQL is built. It is checked
             ' because it is joined into the SQL text rather than passed as a parameter.
-            If (strOrderBy IsNot Nothing) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If (strOrderBy IsNot Nothing) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -708,7 +708,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
             If (lstrCriteria.Count > 0) Then
                 strSQL &= " WHERE " & Join(lstrCriteria.ToArray, " AND ")
             End If
-            If (strOrderBy IsNot Nothing) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If (strOrderBy IsNot Nothing) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             ' ORDER BY is appended after the WHERE clause, as SQL requires that order.
@@ -844,7 +844,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
             If (lstrCriteria.Count > 0) Then
                 strSQL &= " WHERE " & Join(lstrCriteria.ToArray, " AND ")
             End If
-            If (strOrderBy IsNot Nothing) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If (strOrderBy IsNot Nothing) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             If (strOrderBy IsNot Nothing) AndAlso (strOrderBy.Trim.Length > 0) Then
