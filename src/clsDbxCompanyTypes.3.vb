@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
                                           ByVal lngCompanyTypeID As Long _
                                           ) As clsDtxCompanyTypes
     Try
-      Dim strSQL As String = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] FROM [xCompanyTypes] WHERE [CompanyTypeID] = @CompanyTypeID ORDER BY " & CheckOrderBy(strOrderBy)
+      Dim strSQL As String = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] FROM [xCompanyTypes] WHERE [CompanyTypeID] = @CompanyTypeID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
       Using scConnection As New SqlConnection(g_strConnectionString)
         ' The Using block closes and disposes the connection even when Fill throws.
         scConnection.Open()
@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
                                         ByVal strOrderBy As String _
                                         ) As clsDsxCompanyTypes
     Try
-      Dim strSQL As String = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] FROM [xCompanyTypes] ORDER BY " & CheckOrderBy(strOrderBy)
+      Dim strSQL As String = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] FROM [xCompanyTypes]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
         Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
       If lstClauses.Count > 0 Then strSQL &= " WHERE " & Join(lstClauses.ToArray, " AND ")
       ' ORDER BY has to follow the WHERE clause, so this append must stay after the filter is
       ' built.
-      strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
         End If
       Next
       If lstClauses.Count > 0 Then strSQL &= " WHERE " & Join(lstClauses.ToArray, " AND ")
-      strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
@@ -329,7 +329,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
                                         ByVal lngCompanyTypeID As Long _
                                         ) As clsDsxCompanyTypes
     Try
-      Dim strSQL As String = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] FROM [xCompanyTypes] WHERE [CompanyTypeID] = @CompanyTypeID ORDER BY " & CheckOrderBy(strOrderBy)
+      Dim strSQL As String = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] FROM [xCompanyTypes] WHERE [CompanyTypeID] = @CompanyTypeID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
         Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -630,8 +630,8 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
   ''' Only a comma-separated list of column names passes, each optionally dotted or bracketed and
   ''' optionally followed by ASC or DESC. "[CompanyTypeName] DESC, CompanyTypeID" is accepted,
   ''' while a quote, semicolon, dash, parenthesis or further word makes it throw. Null or empty
-  ''' comes back unchanged, so sort callers must pass a non-empty column list to get a complete
-  ''' ORDER BY.
+  ''' comes back unchanged; the sort callers leave out ORDER BY for a null or blank sort
+  ''' expression.
   ''' </summary>
   Private Shared Function CheckOrderBy( _
                                        ByVal strOrderBy As String _
