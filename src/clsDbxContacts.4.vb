@@ -353,14 +353,13 @@ Partial Friend NotInheritable Class clsDbxContacts
 
             ' The check runs before the SQL is built because strOrderBy is concatenated as text
             ' and cannot be passed as a parameter. An empty or Nothing strOrderBy passes the check
-            ' but leaves a bare ORDER BY, which the server rejects; that error reaches the caller
-            ' wrapped by the catch below.
+            ' and leaves out ORDER BY, so the rows come back unsorted.
             If Not IsSafeOrderByClause(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             '//// Build sql string
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture]" & _
                 " FROM [xContacts]" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             '//// Execute SQL
             Using scon As New SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -470,7 +469,7 @@ Partial Friend NotInheritable Class clsDbxContacts
             If Not IsSafeOrderByClause(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' For example, strOrderBy "[ContactLastName]" with @CompanyID gives "... WHERE
             ' [CompanyID] = @CompanyID ORDER BY [ContactLastName]".
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             '//// Execute SQL
             Using scon As New SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -589,7 +588,7 @@ Partial Friend NotInheritable Class clsDbxContacts
             If Not IsSafeOrderByClause(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' For example, "@ContactLastName" = "Sm%" with strOrderBy "ContactFirstName" gives
             ' "... WHERE [ContactLastName] LIKE @ContactLastName ORDER BY ContactFirstName".
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             '//// Execute SQL
             Using scon As New SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -681,7 +680,7 @@ Partial Friend NotInheritable Class clsDbxContacts
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture]" & _
                 " FROM [xContacts]" & _
                 " WHERE [ContactID] = @ContactID" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             '//// Execute SQL
             Using scon As New SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -775,7 +774,7 @@ Partial Friend NotInheritable Class clsDbxContacts
             '//// Build sql string
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture]" & _
                 " FROM [xContacts]" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             '//// Execute SQL
             Using scon As New SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
