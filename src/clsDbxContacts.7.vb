@@ -499,7 +499,7 @@ Partial Friend NotInheritable Class clsDbxContacts
             ' Get SELECT Statement.
             Dim strSelect As String = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], " & _
                   "[ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], " & _
-                  "[ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts] ORDER BY " & strOrderBy
+                  "[ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             ' Define Command
             Using scmCommand As SqlCommand = New SqlCommand(strSelect, scConnection, stTransaction)
 
@@ -632,7 +632,7 @@ Partial Friend NotInheritable Class clsDbxContacts
             End If
 
             ' Append ORDER BY Clause to SELECT Statement.
-            strSelect &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
             ' Define Command
             Using scmCommand As SqlCommand = New SqlCommand(strSelect, scConnection, stTransaction)
@@ -779,7 +779,7 @@ Partial Friend NotInheritable Class clsDbxContacts
             End If
 
             ' Append ORDER BY Clause to SELECT Statement.
-            strSelect &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
             ' Define Command
             Using scmCommand As SqlCommand = New SqlCommand(strSelect, scConnection, stTransaction)
