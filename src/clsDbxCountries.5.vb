@@ -342,10 +342,10 @@ Partial Friend NotInheritable Class clsDbxCountries
 
             ' The base statement ends with a space, so none is needed before ORDER BY;
             ' "CountryName DESC" gives "... FROM [xCountries] ORDER BY CountryName DESC". A
-            ' Nothing or empty strOrderBy passes the check and leaves ORDER BY with no column,
-            ' which SQL Server rejects; the caller then gets the wrapped exception.
+            ' Nothing or empty strOrderBy passes the check and leaves out ORDER BY, so the rows
+            ' come back unsorted.
             ssSQL &= _
-                "ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
 
             '**     Execute the SQL and obtain a DataTable of xCountries table
@@ -534,7 +534,7 @@ Partial Friend NotInheritable Class clsDbxCountries
             ' without one, and ORDER BY must follow WHERE. Example: "... WHERE [CountryCode] =
             ' @CountryCode ORDER BY CountryName".
             ssSQL &= _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 
             '**     Execute the SQL and obtain a DataTable of xCountries table
@@ -724,7 +724,7 @@ Partial Friend NotInheritable Class clsDbxCountries
             ' ORDER BY goes last, after any WHERE. With no parameters the statement reads "...
             ' FROM [xCountries] ORDER BY " plus the clause.
             ssSQL &= _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 
             '**     Execute the SQL and obtain a DataTable of xCountries table
@@ -875,7 +875,7 @@ Partial Friend NotInheritable Class clsDbxCountries
                 "SELECT [CountryID], [CountryName], [CountryCode] " & _
                 "FROM [xCountries] " & _
                 "WHERE [CountryID] = @CountryID " & _
-                "ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
 
             '**     Execute the SQL and obtain a DataTable of xCountries table
@@ -1021,7 +1021,7 @@ Partial Friend NotInheritable Class clsDbxCountries
 
             ' The base statement ends with a space, so the clause is appended without one.
             ssSQL &= _
-            "ORDER BY " & strOrderBy
+            If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             '**     Execute the SQL and obtain a DataTable of xCountries table
             '*************************************************************************
@@ -1196,7 +1196,7 @@ Partial Friend NotInheritable Class clsDbxCountries
             ' Implicit line continuation after &= builds the same statement as the underscore form
             ' elsewhere. The leading space separates ORDER BY from the last clause.
             ssSQL &=
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 
             '**     Execute the SQL and obtain a DataTable of xCountries table
@@ -1384,7 +1384,7 @@ Partial Friend NotInheritable Class clsDbxCountries
             End If
 
             ssSQL &= _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 
             '**     Execute the SQL and obtain a DataTable of xCountries table
