@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class clsDbxCountries
             Dim strSelect As String = _
                         "SELECT [CountryID], [CountryName], [CountryCode] " & _
                             "FROM [xCountries] " & _
-                            "ORDER BY " & CheckedOrderBy(strOrderBy)
+                            If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & CheckedOrderBy(strOrderBy))
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
@@ -414,7 +414,7 @@ Partial Friend NotInheritable Class clsDbxCountries
 
             ' ORDER BY must come after WHERE in SQL, so it is appended only once the filter
             ' clauses are joined.
-            strSelect &= " ORDER BY " & CheckedOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & CheckedOrderBy(strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
@@ -545,7 +545,7 @@ Partial Friend NotInheritable Class clsDbxCountries
                 strSelect &= " WHERE " & Join(colWhereClauses.ToArray, " AND ")
             End If
 
-            strSelect &= " ORDER BY " & CheckedOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & CheckedOrderBy(strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
@@ -640,7 +640,7 @@ Partial Friend NotInheritable Class clsDbxCountries
                         "SELECT [CountryID], [CountryName], [CountryCode] " & _
                             "FROM [xCountries] " & _
                             "WHERE [CountryID] = @CountryID" & _
-                            " ORDER BY " & CheckedOrderBy(strOrderBy)
+                            If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckedOrderBy(strOrderBy))
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
@@ -729,7 +729,7 @@ Partial Friend NotInheritable Class clsDbxCountries
             Dim strSelect As String = _
                         "SELECT [CountryID], [CountryName], [CountryCode] " & _
                             "FROM [xCountries] " & _
-                            "ORDER BY " & CheckedOrderBy(strOrderBy)
+                            If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & CheckedOrderBy(strOrderBy))
 
             Using cmdSQLCommand As New SqlCommand(strSelect, scConnection)
 
@@ -836,7 +836,7 @@ Partial Friend NotInheritable Class clsDbxCountries
                 strSelect &= " WHERE " & Join(colWhereClauses.ToArray, " AND ")
             End If
 
-            strSelect &= " ORDER BY " & CheckedOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & CheckedOrderBy(strOrderBy)
 
             Using cmdSQLCommand As New SqlCommand(strSelect, scConnection)
 
@@ -950,7 +950,7 @@ Partial Friend NotInheritable Class clsDbxCountries
                 strSelect &= " WHERE " & Join(colWhereClauses.ToArray, " AND ")
             End If
 
-            strSelect &= " ORDER BY " & CheckedOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & CheckedOrderBy(strOrderBy)
 
             Using cmdSQLCommand As New SqlCommand(strSelect, scConnection)
 
