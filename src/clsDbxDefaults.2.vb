@@ -321,7 +321,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
             ' The sort text is checked before the connection opens, so a rejected clause fails
             ' without a database round trip and reaches the caller wrapped in
             ' ApplicationException.
-            Dim strSQL As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] ORDER BY " & CheckOrderByClause(strOrderBy)
+            Dim strSQL As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderByClause(strOrderBy))
 
             Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -391,7 +391,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
                 strFields.Add("[" & pmParam.ParameterName.Trim("@"c) & "] = " & pmParam.ParameterName)
             Next
             If strFields.Count > 0 Then strSQL &= " WHERE " & Join(strFields.ToArray(), " AND ")
-            strSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
 
             Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -471,7 +471,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
             Next
             If strFields.Count > 0 Then strSQL &= " WHERE " & Join(strFields.ToArray(), " AND ")
             ' The sort is checked after the filter is built but still before any connection opens.
-            strSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
 
             Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -529,7 +529,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
         Dim dtReturn As clsDtxDefaults
 
         Try
-            Dim strSQL As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] WHERE [DefaultID] = @DefaultID ORDER BY " & CheckOrderByClause(strOrderBy)
+            Dim strSQL As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] WHERE [DefaultID] = @DefaultID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderByClause(strOrderBy))
 
             Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -589,7 +589,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
         Dim dsReturn As clsDsxDefaults
 
         Try
-            Dim strSQL As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] ORDER BY " & CheckOrderByClause(strOrderBy)
+            Dim strSQL As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderByClause(strOrderBy))
 
             Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cnConnection.Open()
