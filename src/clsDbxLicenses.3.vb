@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
         Try
             ' The sort text cannot be passed as a parameter, so it is checked by
             ' ValidateOrderByClause before being joined into the SQL.
-            Dim strSQL As String = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses] WHERE [LicenseKey] = @LicenseKey ORDER BY " & ValidateOrderByClause(strOrderBy)
+            Dim strSQL As String = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses] WHERE [LicenseKey] = @LicenseKey" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderByClause(strOrderBy))
             Using cn As New SqlConnection(g_strConnectionString)
                 cn.Open()
                 Using cm As New SqlCommand(strSQL, cn)
@@ -375,7 +375,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtxLicenses
         Try
             ' All rows are read and sorted by the checked clause.
-            Dim strSQL As String = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses] ORDER BY " & ValidateOrderByClause(strOrderBy)
+            Dim strSQL As String = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderByClause(strOrderBy))
             Using cm As New SqlCommand(strSQL, scConnection)
                 cm.CommandTimeout = 30
                 Using da As New SqlDataAdapter(cm)
@@ -445,7 +445,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
             End If
             ' ORDER BY must follow the WHERE text, so it is appended only after the filter has
             ' been built.
-            strSQL &= " ORDER BY " & ValidateOrderByClause(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & ValidateOrderByClause(strOrderBy)
             Using cm As New SqlCommand(strSQL, scConnection)
                 cm.CommandTimeout = 30
                 cm.Parameters.AddRange(aspParams)
@@ -529,7 +529,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
             End If
             ' As in GetDataTableSort, the sort is appended after the WHERE text so the SQL keeps
             ' its required order.
-            strSQL &= " ORDER BY " & ValidateOrderByClause(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & ValidateOrderByClause(strOrderBy)
             Using cm As New SqlCommand(strSQL, scConnection)
                 cm.CommandTimeout = 30
                 cm.Parameters.AddRange(aspParams)
@@ -581,7 +581,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal strLicenseKey As String) As clsDtxLicenses
         Try
             ' Sorting applies to the rows matching the key, which is expected to be at most one.
-            Dim strSQL As String = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses] WHERE [LicenseKey] = @LicenseKey ORDER BY " & ValidateOrderByClause(strOrderBy)
+            Dim strSQL As String = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses] WHERE [LicenseKey] = @LicenseKey" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderByClause(strOrderBy))
             Using cm As New SqlCommand(strSQL, scConnection)
                 cm.CommandTimeout = 30
                 cm.Parameters.AddWithValue("@LicenseKey", strLicenseKey)
