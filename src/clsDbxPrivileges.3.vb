@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
 				Next
 				If (lstParamFields.Count > 0) Then strSQL &= " WHERE " & Join(lstParamFields.ToArray(), " AND ")
 				' ORDER BY is appended after WHERE, because SQL requires that order.
-				strSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
+				If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
 
 				Using scConnection As New SqlConnection(g_strConnectionString)
 					scConnection.Open()
@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
 				Next
 				If (lstParamFields.Count > 0) Then strSQL &= " WHERE " & Join(lstParamFields.ToArray(), " AND ")
 				' The sort is applied after the LIKE and equality filters are joined.
-				strSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
+				If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & CheckOrderByClause(strOrderBy)
 
 				Using scConnection As New SqlConnection(g_strConnectionString)
 					scConnection.Open()
@@ -283,7 +283,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
 
 			Try
 				' The key filter comes before ORDER BY in the SQL text.
-				Dim strSQL As String = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] WHERE [PrivilegeID] = @PrivilegeID ORDER BY " & CheckOrderByClause(strOrderBy)
+				Dim strSQL As String = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] WHERE [PrivilegeID] = @PrivilegeID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderByClause(strOrderBy))
 				Using scConnection As New SqlConnection(g_strConnectionString)
 					scConnection.Open()
 					Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -591,16 +591,15 @@ Partial Friend NotInheritable Class clsDbxPrivileges
 	#Region " Helpers "
 
 		''' <summary>
-		''' Allows only word characters, square brackets, dots, whitespace and commas.
-		''' "[PrivilegeLevel] DESC, PrivilegeID" passes, while any clause containing ';', a quote,
-		''' '(' or '-' throws.
+		''' Allows only a comma-separated list of column names, each optionally dotted or bracketed
+		''' and optionally followed by ASC or DESC. "[PrivilegeLevel] DESC, PrivilegeID" passes,
+		''' while any clause containing ';', a quote, '(', '-' or further words throws.
 		''' </summary>
 		Private Shared Function CheckOrderByClause(ByVal strOrderBy As String) As String
 			' Null or empty input is returned as is, without the pattern check.
 			If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
-			' The pattern is anchored at both ends, so every character of the clause must be in
-			' the allowed set.
-			If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]+$") Then
+			' The pattern is anchored at both ends, so the whole clause must be such a list.
+			If Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 			Return strOrderBy
