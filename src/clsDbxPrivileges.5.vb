@@ -263,14 +263,14 @@ Partial Friend NotInheritable Class clsDbxPrivileges
         Try
             Dim strCommand As String
 
-            ' An order-by text of Nothing skips this check. Otherwise only word characters, square
-            ' brackets, whitespace, commas and periods are accepted, as in "[PrivilegeLevel] DESC,
-            ' PrivilegeID". Text with quotes, semicolons, hyphens or parentheses throws before the
-            ' command is built.
-            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$")) Then _
+            ' An order-by text of Nothing skips this check. Otherwise only comma-separated column
+            ' names, each optionally followed by ASC or DESC, are accepted, as in "[PrivilegeLevel]
+            ' DESC, PrivilegeID". Text with quotes, semicolons, hyphens, parentheses or further
+            ' words throws before the command is built.
+            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase)) Then _
              Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             ' The sort text is inserted into the SQL directly, because ORDER BY cannot take a
-            ' parameter. The check above is what limits its characters.
+            ' parameter. The check above is what limits it.
             strCommand = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges]"
             If (Not String.IsNullOrWhiteSpace(strOrderBy)) Then _
              strCommand &= " ORDER BY " & strOrderBy
@@ -350,7 +350,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
              strCommand &= " WHERE " & String.Join(" AND ", lstWhere.ToArray)
             ' The sort text is checked and appended only after the WHERE clause is complete,
             ' because ORDER BY has to come last in the statement.
-            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$")) Then _
+            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase)) Then _
              Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             If (Not String.IsNullOrWhiteSpace(strOrderBy)) Then _
              strCommand &= " ORDER BY " & strOrderBy
@@ -440,7 +440,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
             If (lstWhere.Count > 0) Then
                 strCommand &= " WHERE " & String.Join(" AND ", lstWhere.ToArray)
             End If
-            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$")) Then _
+            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase)) Then _
              Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             If (Not String.IsNullOrWhiteSpace(strOrderBy)) Then _
              strCommand &= " ORDER BY " & strOrderBy
@@ -499,7 +499,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
         Try
             Dim strCommand As String
 
-            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$")) Then _
+            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase)) Then _
              Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             strCommand = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] WHERE [PrivilegeID] = @PrivilegeID"
             If (Not String.IsNullOrWhiteSpace(strOrderBy)) Then _
@@ -563,7 +563,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
         Try
             Dim strCommand As String
 
-            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$")) Then _
+            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase)) Then _
              Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             strCommand = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges]"
             If (Not String.IsNullOrWhiteSpace(strOrderBy)) Then _
