@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
       ' cannot be passed as a parameter.
       CheckOrderBy(strOrderBy)
       ' The ORDER BY comes after the WHERE clause, so both filter and sort apply to one query.
-      strTmp &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strTmp &= " ORDER BY " & strOrderBy
 
       Using cnSql As New SqlConnection(g_strConnectionString)
         cnSql.Open()
@@ -173,7 +173,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
       ' The check runs before the query text is built, so a rejected sort clause never reaches the
       ' server.
       CheckOrderBy(strOrderBy)
-      Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation] WHERE [SalutationID] = @SalutationID ORDER BY " & strOrderBy
+      Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation] WHERE [SalutationID] = @SalutationID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
       Using cnSql As New SqlConnection(g_strConnectionString)
         cnSql.Open()
         Using cmSql As New SqlCommand(strTmp, cnSql)
@@ -484,7 +484,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
     Try
       ' Validation comes first, so an invalid sort clause fails before the command is created.
       CheckOrderBy(strOrderBy)
-      Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation] ORDER BY " & strOrderBy
+      Dim strTmp As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
       Using cmSql As New SqlCommand(strTmp, scConnection)
         cmSql.CommandTimeout = 30
@@ -551,8 +551,8 @@ Partial Friend NotInheritable Class clsDbxSalutation
       ' The sort clause is validated only after the WHERE clause is built, but always before any
       ' database access.
       CheckOrderBy(strOrderBy)
-      ' If strOrderBy is Nothing, it passes CheckOrderBy and adds nothing after ORDER BY.
-      strTmp &= " ORDER BY " & strOrderBy
+      ' If strOrderBy is Nothing or blank, it passes CheckOrderBy and ORDER BY is left out.
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strTmp &= " ORDER BY " & strOrderBy
 
       Using cmSql As New SqlCommand(strTmp, scConnection)
         cmSql.CommandTimeout = 30
