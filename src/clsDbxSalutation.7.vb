@@ -140,11 +140,11 @@ Partial Friend NotInheritable Class clsDbxSalutation
 			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
 			' *** Build SQL SELECT statement.
-			Const cstrSQL As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation] ORDER BY "
+			Const cstrSQL As String = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]"
 
-			' Nothing or an empty string passes the check but leaves ORDER BY with no column,
-			' which the server rejects. Callers must name at least one column.
-			Using cmdToExecute As SqlCommand = New SqlCommand(cstrSQL & strOrderBy, scConnection, stTransaction)
+			' Nothing or an empty string passes the check and leaves out ORDER BY, so the rows
+			' come back unsorted.
+			Using cmdToExecute As SqlCommand = New SqlCommand(cstrSQL & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy), scConnection, stTransaction)
 
 				' *** Set timeout to 30 seconds.
 				cmdToExecute.CommandTimeout = 30
@@ -238,7 +238,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
 			' *** Reject sort clauses that could carry SQL.
 			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
 			' *** Reject sort clauses that could carry SQL.
 			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
 
