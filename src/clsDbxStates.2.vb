@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class clsDbxStates
         Dim dtx As clsDtxStates
         Try
             ' Build query.
-            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates] ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy(strOrderBy))
             ' Open connection.
             Using cnx As New SqlClient.SqlConnection(g_strConnectionString)
                 cnx.Open()
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class clsDbxStates
             End If
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the conditions
             ' are in place.
-            strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy) ' Open connection.
+            strSQL &= If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy(strOrderBy)) ' Open connection.
             Using cnx As New SqlClient.SqlConnection(g_strConnectionString)
                 cnx.Open()
                 ' Create command.
@@ -444,7 +444,7 @@ Partial Friend NotInheritable Class clsDbxStates
             End If
             ' As in GetDataTableSort, ORDER BY is appended after the WHERE clause. The LIKE or "="
             ' choice per parameter does not affect sorting.
-            strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
             ' Open connection.
             Using cnx As New SqlClient.SqlConnection(g_strConnectionString)
                 cnx.Open()
@@ -522,7 +522,7 @@ Partial Friend NotInheritable Class clsDbxStates
         Dim dtx As clsDtxStates
         Try
             ' Build query.
-            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates] WHERE [StateID] = @StateID ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates] WHERE [StateID] = @StateID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy(strOrderBy))
             ' Open connection.
             Using cnx As New SqlClient.SqlConnection(g_strConnectionString)
                 cnx.Open()
@@ -598,7 +598,7 @@ Partial Friend NotInheritable Class clsDbxStates
         Dim dsx As clsDsxStates
         Try
             ' Build query.
-            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates] ORDER BY " & ValidateOrderBy(strOrderBy)
+            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy(strOrderBy))
             ' Open connection.
             Using cnx As New SqlClient.SqlConnection(g_strConnectionString)
                 cnx.Open()
@@ -692,7 +692,7 @@ Partial Friend NotInheritable Class clsDbxStates
                 lstWhere.Add("[" & spmCurrent.ParameterName.Trim(New Char() {"@"c}) & "] = " & spmCurrent.ParameterName)
             Next
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
-            strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
             ' Open connection.
             Using cnx As New SqlClient.SqlConnection(g_strConnectionString)
                 cnx.Open()
@@ -779,9 +779,8 @@ Partial Friend NotInheritable Class clsDbxStates
     ''' <param name="strOrderBy">The sort order to check.</param>
     ''' <returns>The unchanged sort order.</returns>
     Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
-        ' Nothing is treated as an empty string, and both pass the loop. Either one leaves "ORDER
-        ' BY " with no column, which SQL Server rejects when the query runs, and the caller's
-        ' catch then wraps that error.
+        ' Nothing is treated as an empty string, and both pass the loop. The callers leave out
+        ' ORDER BY for either one.
         For Each chrCurrent As Char In If(strOrderBy, String.Empty)
             ' Only letters, digits, '_', '[', ']', ',', ' ' and '.' are allowed. Quotes,
             ' semicolons, hyphens and parentheses are refused, which limits the text to
