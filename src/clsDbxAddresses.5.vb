@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
             ' the filter has been built.
             If aslWhere.Count > 0 Then strSQL += " WHERE " & Join(aslWhere.ToArray(), " AND ")
             '   Add ORDER BY clause
-            strSQL += " ORDER BY " & ValidateAddressOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & ValidateAddressOrderBy(strOrderBy)
             '   Setup command object
             Using scmCommand As New SqlCommand(strSQL, scConnection)
                 scmCommand.CommandTimeout = 30
@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
             "[PostcodeID], [CountryID], [CompanyID] " & _
             "FROM [xAddresses] " & _
             "WHERE [AddressID] = @AddressID " & _
-            "ORDER BY " & ValidateAddressOrderBy(strOrderBy)
+            If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & ValidateAddressOrderBy(strOrderBy))
             '   Setup command object
             Using scmCommand As New SqlCommand(strSQL, scConnection)
                 scmCommand.CommandTimeout = 30
@@ -252,7 +252,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
             strSQL = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], " & _
             "[PostcodeID], [CountryID], [CompanyID] " & _
             "FROM [xAddresses] " & _
-            "ORDER BY " & ValidateAddressOrderBy(strOrderBy)
+            If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & ValidateAddressOrderBy(strOrderBy))
             '   Setup command object
             Using scmCommand As New SqlCommand(strSQL, scConnection)
                 scmCommand.CommandTimeout = 30
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
             Next
             If aslWhere.Count > 0 Then strSQL += " WHERE " & Join(aslWhere.ToArray(), " AND ")
             '   Add ORDER BY clause
-            strSQL += " ORDER BY " & ValidateAddressOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & ValidateAddressOrderBy(strOrderBy)
             '   Setup command object
             Using scmCommand As New SqlCommand(strSQL, scConnection)
                 scmCommand.CommandTimeout = 30
@@ -423,7 +423,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
             Next
             If aslWhere.Count > 0 Then strSQL += " WHERE " & Join(aslWhere.ToArray(), " AND ")
             '   Add ORDER BY clause
-            strSQL += " ORDER BY " & ValidateAddressOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & ValidateAddressOrderBy(strOrderBy)
             '   Setup command object
             Using scmCommand As New SqlCommand(strSQL, scConnection)
                 scmCommand.CommandTimeout = 30
@@ -488,7 +488,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
             "[PostcodeID], [CountryID], [CompanyID] " & _
             "FROM [xAddresses] " & _
             "WHERE [AddressID] = @AddressID " & _
-            "ORDER BY " & ValidateAddressOrderBy(strOrderBy)
+            If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & ValidateAddressOrderBy(strOrderBy))
             '   Setup command object
             Using scmCommand As New SqlCommand(strSQL, scConnection)
                 scmCommand.CommandTimeout = 30
