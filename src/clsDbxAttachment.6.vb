@@ -110,8 +110,8 @@ Partial Friend NotInheritable Class clsDbxAttachment
 			End If
 			' strOrderBy goes into the SQL as text, not as a parameter, so it must be a valid
 			' ORDER BY list such as "[AttachmentFileName], [AttachmentID] DESC". An empty string
-			' leaves a bare ORDER BY and the query fails.
-			strSQL &= " ORDER BY " & strOrderBy
+			' leaves out ORDER BY.
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 
 			Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
 			If strParams.Count > 0 Then
 				strSQL &= " WHERE " & Join(strParams.ToArray, " AND ")
 			End If
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 
 			Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -452,7 +452,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
 	Friend Shared Sub FillSort(ByVal dsDataSet As Data.DataSet, ByVal strOrderBy As String)
 		Try
 
-			Dim strSQL As String = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment] ORDER BY " & strOrderBy
+			Dim strSQL As String = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using conConnection As New SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
 				conConnection.Open()
@@ -548,7 +548,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
 			If strParams.Count > 0 Then
 				strSQL &= " WHERE " & Join(strParams.ToArray, " AND ")
 			End If
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using conConnection As New SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
 				conConnection.Open()
@@ -652,7 +652,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
 			If strParams.Count > 0 Then
 				strSQL &= " WHERE " & Join(strParams.ToArray, " AND ")
 			End If
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using conConnection As New SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
 				conConnection.Open()
@@ -722,7 +722,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
 	Friend Shared Sub FillSort(ByVal dsDataSet As Data.DataSet, ByVal strOrderBy As String, ByVal lngAttachmentID As Long)
 		Try
 
-			Dim strSQL As String = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment] WHERE [AttachmentID] = @AttachmentID ORDER BY " & strOrderBy
+			Dim strSQL As String = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment] WHERE [AttachmentID] = @AttachmentID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using conConnection As New SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
 				conConnection.Open()
