@@ -34,9 +34,9 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             If lstWhereElements.Count > 0 Then strQuery &= " WHERE " & String.Join(" AND ", lstWhereElements.ToArray)
             ' strOrderBy goes into the query as SQL text, not as a parameter. It can list several
             ' columns and directions, such as "[AttachmentTypeDescription] DESC,
-            ' [AttachmentTypeID]". An empty or invalid value makes SQL Server reject the query,
-            ' and the caller then receives the wrapped ApplicationException.
-            strQuery &= " ORDER BY " & strOrderBy
+            ' [AttachmentTypeID]". An empty value leaves out ORDER BY. An invalid value makes SQL
+            ' Server reject the query, and the caller then receives the wrapped ApplicationException.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strQuery &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strQuery, scConnection)
                 ' A query still running after 30 seconds is cancelled with a SqlException, which
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             Next
 
             If lstWhereElements.Count > 0 Then strQuery &= " WHERE " & String.Join(" AND ", lstWhereElements.ToArray)
-            strQuery &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strQuery &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strQuery, scConnection)
                 scCommand.CommandTimeout = 30
@@ -217,8 +217,8 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             Dim strQuery As String
 
             ' strOrderBy only orders the rows that share this single key. It is still inserted as
-            ' SQL text, so an empty value makes the query fail.
-            strQuery = "SELECT [AttachmentTypeID], [AttachmentTypeDescription] FROM [xAttachmentType] WHERE [AttachmentTypeID] = @AttachmentTypeID ORDER BY " & strOrderBy
+            ' SQL text; an empty value leaves out ORDER BY.
+            strQuery = "SELECT [AttachmentTypeID], [AttachmentTypeDescription] FROM [xAttachmentType] WHERE [AttachmentTypeID] = @AttachmentTypeID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scCommand As New SqlCommand(strQuery, scConnection)
                 scCommand.CommandTimeout = 30
@@ -283,9 +283,9 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             ' Query database for records
             Dim strQuery As String
 
-            ' strOrderBy follows the same rules as in GetDataTableSort, and an empty value makes
-            ' the query fail.
-            strQuery = "SELECT [AttachmentTypeID], [AttachmentTypeDescription] FROM [xAttachmentType] ORDER BY " & strOrderBy
+            ' strOrderBy follows the same rules as in GetDataTableSort, and an empty value leaves
+            ' out ORDER BY.
+            strQuery = "SELECT [AttachmentTypeID], [AttachmentTypeDescription] FROM [xAttachmentType]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scCommand As New SqlCommand(strQuery, scConnection)
                 scCommand.CommandTimeout = 30
@@ -369,7 +369,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             Next
 
             If lstWhereElements.Count > 0 Then strQuery &= " WHERE " & String.Join(" AND ", lstWhereElements.ToArray)
-            strQuery &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strQuery &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strQuery, scConnection)
                 scCommand.CommandTimeout = 30
@@ -461,7 +461,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             Next
 
             If lstWhereElements.Count > 0 Then strQuery &= " WHERE " & String.Join(" AND ", lstWhereElements.ToArray)
-            strQuery &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strQuery &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strQuery, scConnection)
                 scCommand.CommandTimeout = 30
@@ -525,7 +525,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             ' Query database for records
             Dim strQuery As String
 
-            strQuery = "SELECT [AttachmentTypeID], [AttachmentTypeDescription] FROM [xAttachmentType] WHERE [AttachmentTypeID] = @AttachmentTypeID ORDER BY " & strOrderBy
+            strQuery = "SELECT [AttachmentTypeID], [AttachmentTypeDescription] FROM [xAttachmentType] WHERE [AttachmentTypeID] = @AttachmentTypeID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scCommand As New SqlCommand(strQuery, scConnection)
                 scCommand.CommandTimeout = 30
