@@ -121,7 +121,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             ValidateOrderBy6(strOrderBy)
 
             ' Specify the ORDER BY
-            strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
 
             ' Open a SqlCommand and automatically close it.
             Using sccCommand As New SqlCommand(strSQLCmd, scConnection, stTransaction)
@@ -632,7 +632,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[AttachmentTypeDescription]" & _
                         " FROM " & _
                         "[xAttachmentType]" & _
-                        " ORDER BY " & strOrderBy
+                        If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Open a SqlConnection and automatically close it.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -847,7 +847,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             ValidateOrderBy6(strOrderBy)
 
             ' Specify the ORDER BY
-            strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
 
             ' Open a SqlConnection and automatically close it.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -1079,7 +1079,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             ValidateOrderBy6(strOrderBy)
 
             ' Specify the ORDER BY
-            strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
 
             ' Open a SqlConnection and automatically close it.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -1242,7 +1242,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         " FROM " & _
                         "[xAttachmentType] " & _
                         "WHERE [AttachmentTypeID] = @AttachmentTypeID" & _
-                        " ORDER BY " & strOrderBy
+                        If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Open a SqlConnection and automatically close it.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -1394,7 +1394,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[AttachmentTypeDescription]" & _
                         " FROM " & _
                         "[xAttachmentType]" & _
-                        " ORDER BY " & strOrderBy
+                        If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' Open a SqlCommand and automatically close it.
             Using sccCommand As New SqlCommand(strSQLCmd, scConnection)
@@ -1592,7 +1592,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             ValidateOrderBy6(strOrderBy)
 
             ' Specify the ORDER BY
-            strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLCmd = strSQLCmd & " ORDER BY " & strOrderBy
 
             ' Open a SqlCommand and automatically close it.
             Using sccCommand As New SqlCommand(strSQLCmd, scConnection)
