@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
             Dim strSelect As String = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite]" & _
                                 " FROM [xCompanies]" & _
-                                " ORDER BY " & strOrderBy
+                                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
 
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
                 strSelect += " WHERE " & Join(colspParamNames.ToArray(), " AND ")
             End If
 
-            strSelect += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect += " ORDER BY " & strOrderBy
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
 
@@ -412,7 +412,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
                 strSelect += " WHERE " & Join(colspParamNames.ToArray(), " AND ")
             End If
 
-            strSelect += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect += " ORDER BY " & strOrderBy
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
 
@@ -492,7 +492,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
             Dim strSelect As String = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite]" & _
                                 " FROM [xCompanies]" & _
                                 " WHERE [CompanyID] = @CompanyID" & _
-                                " ORDER BY " & strOrderBy
+                                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
 
@@ -568,7 +568,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
             Dim strSelect As String = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite]" & _
                               " FROM [xCompanies]" & _
-                              " ORDER BY " & strOrderBy
+                              If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
 
@@ -666,7 +666,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
                 strSelect += " WHERE " & Join(colspParamNames.ToArray(), " AND ")
             End If
 
-            strSelect += " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect += " ORDER BY " & strOrderBy
 
             Using cmdCommand As New SqlCommand(strSelect, scConnection, stTransaction)
 
