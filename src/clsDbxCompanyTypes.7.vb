@@ -46,13 +46,13 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
       ByVal scConnection As SqlConnection)
     Try
       ' strOrderBy is appended to the SQL text as given and must be a valid ORDER BY list; an
-      ' empty string makes the query fail.
+      ' empty string leaves out ORDER BY.
       Dim strSQL As String = _
           "SELECT [CompanyTypeID], " & _
                "[CompanyTypeName], " & _
                "[CompanyTypeShow] " & _
           "FROM [xCompanyTypes] " & _
-          "ORDER BY " & strOrderBy
+          If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
       Using sqlcmCommand As _
           New SqlCommand(strSQL, scConnection)
         sqlcmCommand.CommandTimeout = 30
@@ -159,9 +159,8 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
             " AND "))
       End If
       ' strOrderBy is placed into the SQL text as given, so it must be a valid ORDER BY list such
-      ' as "[CompanyTypeName] DESC"; an empty string leaves "ORDER BY " and the server rejects the
-      ' query.
-      strSQL &= (" ORDER BY " & strOrderBy)
+      ' as "[CompanyTypeName] DESC"; an empty string leaves out ORDER BY.
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= (" ORDER BY " & strOrderBy)
 
       Using sqlcmCommand As _
           New SqlCommand(strSQL, scConnection)
@@ -285,7 +284,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
             " AND "))
       End If
       ' ORDER BY must follow the WHERE clause, so it is appended only after the conditions.
-      strSQL &= (" ORDER BY " & strOrderBy)
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= (" ORDER BY " & strOrderBy)
 
       Using sqlcmCommand As _
           New SqlCommand(strSQL, scConnection)
@@ -362,7 +361,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
                "[CompanyTypeShow] " & _
           "FROM [xCompanyTypes] " & _
           "WHERE [CompanyTypeID] = @CompanyTypeID " & _
-          "ORDER BY " & strOrderBy
+          If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
       Using sqlcmCommand As _
           New SqlCommand(strSQL, scConnection)
@@ -430,7 +429,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
                "[CompanyTypeName], " & _
                "[CompanyTypeShow] " & _
           "FROM [xCompanyTypes] " & _
-          "ORDER BY " & strOrderBy
+          If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
       Using sqlcmCommand As _
           New SqlCommand(strSQL, scConnection, stTransaction)
         sqlcmCommand.CommandTimeout = 30
@@ -534,7 +533,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
         strSQL &= (" WHERE " & Join(alWhereClause.ToArray, _
             " AND "))
       End If
-      strSQL &= (" ORDER BY " & strOrderBy)
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= (" ORDER BY " & strOrderBy)
 
       Using sqlcmCommand As _
           New SqlCommand(strSQL, scConnection, stTransaction)
@@ -657,7 +656,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
         strSQL &= (" WHERE " & Join(alWhereClause.ToArray, _
             " AND "))
       End If
-      strSQL &= (" ORDER BY " & strOrderBy)
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= (" ORDER BY " & strOrderBy)
 
       Using sqlcmCommand As _
           New SqlCommand(strSQL, scConnection, stTransaction)
