@@ -149,8 +149,8 @@ Partial Friend NotInheritable Class clsDbxConfigurations
         Try
             ' strOrderBy is appended verbatim after "ORDER BY", so it must be a column list
             ' without the keyword, for example "[ConfigurationKey], [ConfigurationPC] DESC". An
-            ' empty string makes the statement invalid.
-            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] ORDER BY " & strOrderBy
+            ' empty string leaves out ORDER BY.
+            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cnn As New SqlConnection(g_strConnectionString)
                 cnn.Open()
                 Using cmd As New SqlCommand(strSql, cnn)
@@ -218,7 +218,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' ORDER BY must come after WHERE. strOrderBy follows the same rules as in
             ' GetDataTableSort(String).
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             Using cnn As New SqlConnection(g_strConnectionString)
                 cnn.Open()
                 Using cmd As New SqlCommand(strSql, cnn)
@@ -292,9 +292,8 @@ Partial Friend NotInheritable Class clsDbxConfigurations
                 End If
             Next
             If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
-            ' Appended after the WHERE clause. An empty strOrderBy leaves a bare "ORDER BY" and
-            ' the query fails.
-            strSql &= " ORDER BY " & strOrderBy
+            ' Appended after the WHERE clause. An empty strOrderBy leaves out ORDER BY.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             Using cnn As New SqlConnection(g_strConnectionString)
                 cnn.Open()
 
@@ -355,7 +354,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal strConfigurationKey As String, ByVal strConfigurationPC As String) As clsDtxConfigurations
         ' strOrderBy must still be a valid column list even though at most one row is expected.
         Try
-            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC ORDER BY " & strOrderBy
+            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cnn As New SqlConnection(g_strConnectionString)
                 cnn.Open()
                 Using cmd As New SqlCommand(strSql, cnn)
@@ -412,7 +411,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsxConfigurations
         ' Same as GetDataSet(), with strOrderBy appended verbatim after "ORDER BY".
         Try
-            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] ORDER BY " & strOrderBy
+            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cnn As New SqlConnection(g_strConnectionString)
                 cnn.Open()
                 Using cmd As New SqlCommand(strSql, cnn)
@@ -482,7 +481,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' strOrderBy goes after the WHERE clause and must be a valid column list without the
             ' ORDER BY keyword.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             Using cnn As New SqlConnection(g_strConnectionString)
                 cnn.Open()
                 Using cmd As New SqlCommand(strSql, cnn)
