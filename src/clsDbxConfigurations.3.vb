@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
     ''' Returns a sorted data set. String parameters filter by LIKE pattern, other parameters by
     ''' equality, and all filters are joined with AND. strOrderBy goes in verbatim after ORDER BY,
     ''' so it must be a complete sort list such as "[ConfigurationKey], [ConfigurationPC] DESC". An
-    ''' empty string leaves a bare ORDER BY and the query fails.
+    ''' empty string leaves out ORDER BY.
     ''' </summary>
     Friend Shared Function GetDataSetLikeSort( _
             ByVal strOrderBy As String, _
@@ -41,7 +41,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             If astrParams.Count > 0 Then
                 strSQL &= " WHERE " & Join(astrParams.ToArray, " AND ")
             End If
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             ' Each call opens its own connection from g_strConnectionString and disposes it on
             ' exit, even when the query fails.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 
     ''' <summary>
     ''' Same filter as GetDataSet with a sort added. strOrderBy is appended verbatim and must be a
-    ''' complete, non-empty sort list.
+    ''' complete sort list or empty.
     ''' </summary>
     Friend Shared Function GetDataSetSort( _
             ByVal strOrderBy As String, _
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
         Dim dsxConfigurations As clsDsxConfigurations
         Try
             Dim strSQL As String
-            strSQL = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC ORDER BY " & strOrderBy
+            strSQL = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
                 Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -472,7 +472,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
         Dim dtxConfigurations As clsDtxConfigurations
         Try
             Dim strSQL As String
-            strSQL = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] ORDER BY " & strOrderBy
+            strSQL = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using scCommand As New SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 30
                 Using sdaAdapter As New SqlDataAdapter(scCommand)
@@ -549,7 +549,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             End If
             ' ORDER BY has to follow WHERE, which is why the sort is appended only after the
             ' filter is built.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 30
                 scCommand.Parameters.AddRange(aspParams)
