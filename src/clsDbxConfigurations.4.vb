@@ -13,8 +13,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
     ''' <summary>
     ''' Returns the rows matching every parameter, sorted by strOrderBy. strOrderBy is appended as
     ''' it stands, so it must be a valid ORDER BY list such as "[ConfigurationKey],
-    ''' [ConfigurationPC] DESC". An empty string leaves "ORDER BY" with nothing after it and the
-    ''' query fails.
+    ''' [ConfigurationPC] DESC". An empty string leaves out ORDER BY.
     ''' </summary>
     Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
         As clsDtxConfigurations
@@ -49,7 +48,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             If sstrWhereClauses.Count > 0 Then strSql &= " WHERE " & Join(sstrWhereClauses.ToArray(), " AND ")
 
             ' Add the ORDER By clause
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             ' Open the command
             Using sqlCmd As New SqlCommand(strSql, scConnection)
@@ -119,7 +118,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
         ByVal strConfigurationKey As String, ByVal strConfigurationPC As String) As clsDtxConfigurations
         Try
-            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC ORDER BY " & strOrderBy
+            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using sqlCmd As New SqlCommand(strSql, scConnection)
                 sqlCmd.CommandTimeout = 30
                 sqlCmd.Parameters.AddWithValue("@ConfigurationKey", strConfigurationKey)
@@ -171,7 +170,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
     ''' </summary>
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsxConfigurations
         Try
-            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] ORDER BY " & strOrderBy
+            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using sqlCmd As New SqlCommand(strSql, scConnection)
                 sqlCmd.CommandTimeout = 30
                 Using sdaAdapter As New SqlDataAdapter(sqlCmd)
@@ -249,7 +248,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             If sstrWhereClauses.Count > 0 Then strSql &= " WHERE " & Join(sstrWhereClauses.ToArray(), " AND ")
 
             ' Add the order by clause
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             ' Open the command
             Using sqlCmd As New SqlCommand(strSql, scConnection)
@@ -343,7 +342,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             If sstrWhereClauses.Count > 0 Then strSql &= " WHERE " & Join(sstrWhereClauses.ToArray(), " AND ")
 
             ' Add the order by clause
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             ' Open the command
             Using sqlCmd As New SqlCommand(strSql, scConnection)
@@ -403,7 +402,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
         ByVal strConfigurationKey As String, ByVal strConfigurationPC As String) As clsDsxConfigurations
         Try
-            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC ORDER BY " & strOrderBy
+            Dim strSql As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using sqlCmd As New SqlCommand(strSql, scConnection)
                 sqlCmd.CommandTimeout = 30
                 sqlCmd.Parameters.AddWithValue("@ConfigurationKey", strConfigurationKey)
