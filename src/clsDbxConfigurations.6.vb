@@ -261,9 +261,8 @@ Partial Friend NotInheritable Class clsDbxConfigurations
         Try
 
             ' strOrderBy is appended as SQL text, so it must be a complete ORDER BY list such as
-            ' "[ConfigurationKey], [ConfigurationPC] DESC". An empty string leaves "ORDER BY " at
-            ' the end, and the query fails.
-            Dim strSQL As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] ORDER BY " & strOrderBy
+            ' "[ConfigurationKey], [ConfigurationPC] DESC". An empty string leaves out ORDER BY.
+            Dim strSQL As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -370,7 +369,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 
             ' ORDER BY must come after the WHERE clause built above, which is why it is appended
             ' only once the filters are joined.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -481,9 +480,9 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             Next
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            ' strOrderBy must be a non-empty ORDER BY list, and it is placed after the WHERE
+            ' strOrderBy must be an ORDER BY list or empty, and it is placed after the WHERE
             ' clause.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -556,9 +555,9 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 
         Try
 
-            ' strOrderBy follows the fixed WHERE clause and must be a complete ORDER BY list, so
-            ' an empty string makes the query fail.
-            Dim strSQL As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC ORDER BY " & strOrderBy
+            ' strOrderBy follows the fixed WHERE clause and must be a complete ORDER BY list; an
+            ' empty string leaves out ORDER BY.
+            Dim strSQL As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -633,7 +632,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
         ' transaction. strOrderBy must be a complete ORDER BY list.
         Try
 
-            Dim strSQL As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] FROM [xConfigurations]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmdCommand As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmdCommand.CommandTimeout = 30
@@ -727,7 +726,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
             Next
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cmdCommand As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmdCommand.CommandTimeout = 30
