@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class clsDbxCountries
                 " [CountryName]," & _
                 " [CountryCode]" & _
                 " FROM [xCountries]" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cn As New SqlConnection(g_strConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbxCountries
             End If
             ' The sort is appended after the WHERE clause, as SQL requires. strOrderBy is taken
             ' into the text as it stands, like the overload without parameters.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using cn As New SqlConnection(g_strConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -535,7 +535,7 @@ Partial Friend NotInheritable Class clsDbxCountries
             End If
             ' Placed after WHERE, and strOrderBy goes into the SQL text unchanged, so it must be a
             ' valid ORDER BY list.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using cn As New SqlConnection(g_strConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -613,7 +613,7 @@ Partial Friend NotInheritable Class clsDbxCountries
                 " FROM [xCountries]" & _
                 " WHERE" & _
                 " [CountryID] = @CountryID" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cn As New SqlConnection(g_strConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -692,7 +692,7 @@ Partial Friend NotInheritable Class clsDbxCountries
                 " [CountryName]," & _
                 " [CountryCode]" & _
                 " FROM [xCountries]" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cn As New SqlConnection(g_strConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
