@@ -59,7 +59,7 @@ Imports System.Collections.Generic
                 End If
 
                 'Add ORDER BY clause
-                strSQL = strSQL & " ORDER BY " & strOrderBy
+                If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
                 Using scConn As New SqlConnection(g_strConnectionString)
                     scConn.Open()
@@ -240,7 +240,7 @@ Imports System.Collections.Generic
                 End If
 
                 'Add ORDER BY clause
-                strSQL = strSQL & " ORDER BY " & strOrderBy
+                If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
                 Using scConn As New SqlConnection(g_strConnectionString)
                     scConn.Open()
@@ -350,7 +350,7 @@ Imports System.Collections.Generic
                 Dim strSQL As String
 
                 'Compose SELECT Select
-                strSQL = "SELECT [CountryID], [CountryName], [CountryCode] FROM [xCountries] WHERE [CountryID] = @CountryID ORDER BY " & strOrderBy
+                strSQL = "SELECT [CountryID], [CountryName], [CountryCode] FROM [xCountries] WHERE [CountryID] = @CountryID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
                 Using scConn As New SqlConnection(g_strConnectionString)
                     scConn.Open()
@@ -1001,7 +1001,7 @@ Imports System.Collections.Generic
                 Dim strSQL As String
 
                 'Compose SELECT Select
-                strSQL = "SELECT [CountryID], [CountryName], [CountryCode] FROM [xCountries] ORDER BY " & strOrderBy
+                strSQL = "SELECT [CountryID], [CountryName], [CountryCode] FROM [xCountries]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
                 Using scCmd As New SqlCommand(strSQL, scConnection)
                     scCmd.CommandTimeout = 30
@@ -1176,7 +1176,7 @@ Imports System.Collections.Generic
                 End If
 
                 'Add ORDER BY clause
-                strSQL = strSQL & " ORDER BY " & strOrderBy
+                If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
                 Using scCmd As New SqlCommand(strSQL, scConnection)
                     scCmd.CommandTimeout = 30
