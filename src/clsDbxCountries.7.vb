@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class clsDbxCountries
 
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngCountryID As Long)
         Try
-            Dim strSQL As String = "SELECT [CountryID], [CountryName], [CountryCode] FROM [xCountries] WHERE [CountryID] = @CountryID ORDER BY " & CheckOrderBy7(strOrderBy)
+            Dim strSQL As String = "SELECT [CountryID], [CountryName], [CountryCode] FROM [xCountries] WHERE [CountryID] = @CountryID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy7(strOrderBy))
             Using scCommand As New SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 30
                 scCommand.Parameters.AddWithValue("@CountryID", lngCountryID)
@@ -45,7 +45,7 @@ Partial Friend NotInheritable Class clsDbxCountries
 
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction)
         Try
-            Dim strSQL As String = "SELECT [CountryID], [CountryName], [CountryCode] FROM [xCountries] ORDER BY " & CheckOrderBy7(strOrderBy)
+            Dim strSQL As String = "SELECT [CountryID], [CountryName], [CountryCode] FROM [xCountries]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy7(strOrderBy))
             Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30
                 Using sdaAdapter As New SqlDataAdapter(scCommand)
@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class clsDbxCountries
             If lstWhere.Count > 0 Then
                 strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray(), " AND ")
             End If
-            strSQL = strSQL & " ORDER BY " & CheckOrderBy7(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & CheckOrderBy7(strOrderBy)
             Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30
                 scCommand.Parameters.AddRange(aspParams)
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class clsDbxCountries
             If lstWhere.Count > 0 Then
                 strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray(), " AND ")
             End If
-            strSQL = strSQL & " ORDER BY " & CheckOrderBy7(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & CheckOrderBy7(strOrderBy)
             Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.CommandTimeout = 30
                 scCommand.Parameters.AddRange(aspParams)
