@@ -37,9 +37,8 @@ Partial Friend NotInheritable Class clsDbxDefaults
 				strSelect &= " WHERE " & Join(aryWhere.ToArray(), " AND ")
 			End If
 			' strOrderBy goes into the SQL text unchanged, so it must be a complete ORDER BY list
-			' such as "[DefaultKey] DESC". An empty string leaves a bare ORDER BY and the query
-			' fails.
-			strSelect &= " ORDER BY " & strOrderBy
+			' such as "[DefaultKey] DESC". An empty string leaves out ORDER BY.
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
 			' If the connection has a pending transaction, SqlCommand requires that same
 			' transaction here or execution throws. Pass Nothing when there is no transaction.
@@ -260,9 +259,9 @@ Partial Friend NotInheritable Class clsDbxDefaults
 	Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String)
 
 		Try
-			' strOrderBy goes into the SQL unchanged and must be a complete, non-empty ORDER BY
-			' list.
-			Dim strSelect As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] ORDER BY " & strOrderBy
+			' strOrderBy goes into the SQL unchanged and must be a complete ORDER BY list or
+			' empty.
+			Dim strSelect As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using scConnection As New SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -345,7 +344,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
 			If aryWhere.Count > 0 Then
 				strSelect &= " WHERE " & Join(aryWhere.ToArray(), " AND ")
 			End If
-			strSelect &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
 			Using scConnection As New SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -439,7 +438,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
 			If aryWhere.Count > 0 Then
 				strSelect &= " WHERE " & Join(aryWhere.ToArray(), " AND ")
 			End If
-			strSelect &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
 			Using scConnection As New SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -498,9 +497,9 @@ Partial Friend NotInheritable Class clsDbxDefaults
 	Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal lngDefaultID As Long)
 
 		Try
-			' The key filter comes before ORDER BY, and strOrderBy must still be a valid,
-			' non-empty sort list.
-			Dim strSelect As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] WHERE [DefaultID] = @DefaultID ORDER BY " & strOrderBy
+			' The key filter comes before ORDER BY, and strOrderBy must still be a valid sort
+			' list or empty.
+			Dim strSelect As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] WHERE [DefaultID] = @DefaultID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using scConnection As New SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -556,9 +555,9 @@ Partial Friend NotInheritable Class clsDbxDefaults
 	Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
 
 		Try
-			' strOrderBy is used unchanged and must be non-empty. The connection handling is the
+			' strOrderBy is used unchanged; empty leaves out ORDER BY. The connection handling is the
 			' same as the unsorted overload.
-			Dim strSelect As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults] ORDER BY " & strOrderBy
+			Dim strSelect As String = "SELECT [DefaultID], [DefaultKey], [DefaultValue] FROM [xDefaults]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using scmCommand As New SqlCommand(strSelect, scConnection)
 				scmCommand.CommandTimeout = 30
@@ -635,7 +634,7 @@ Partial Friend NotInheritable Class clsDbxDefaults
 			If aryWhere.Count > 0 Then
 				strSelect &= " WHERE " & Join(aryWhere.ToArray(), " AND ")
 			End If
-			strSelect &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
 			Using scmCommand As New SqlCommand(strSelect, scConnection)
 				scmCommand.CommandTimeout = 30
