@@ -117,9 +117,9 @@ Partial Friend NotInheritable Class clsDbxDepartment
 
 			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray(), " AND ")
 			' strOrderBy is added as SQL text, not as a parameter, so it must be a valid ORDER BY
-			' list such as "[DepartmentName], [DepartmentCode]". An empty value leaves a bare
-			' ORDER BY and the query fails.
-			strSQL &= " ORDER BY " & strOrderBy
+			' list such as "[DepartmentName], [DepartmentCode]". An empty value leaves out
+			' ORDER BY.
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			' Setup the command and parameters
 			Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -190,14 +190,13 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			"[DepartmentCode], " & _
 			"[DepartmentName] " & _
 			"FROM [xDepartment] " & _
-			"WHERE [DepartmentID] = @DepartmentID " & _
-			"ORDER BY "
+			"WHERE [DepartmentID] = @DepartmentID "
 
 			' Setup the command and parameters
-			Using scCommand As New SqlCommand(strSQL & strOrderBy, scConnection)
+			Using scCommand As New SqlCommand(strSQL & If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy), scConnection)
 
-				' strOrderBy is appended after the constant's trailing "ORDER BY ", so it must be
-				' a non-empty column list.
+				' "ORDER BY " and strOrderBy are appended after the constant, and left out for a
+				' blank strOrderBy.
 				scCommand.CommandTimeout = 30
 				scCommand.Parameters.AddWithValue("@DepartmentID", lngDepartmentID)
 
@@ -263,11 +262,10 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			"[DepartmentID], " & _
 			"[DepartmentCode], " & _
 			"[DepartmentName] " & _
-			"FROM [xDepartment] " & _
-			"ORDER BY "
+			"FROM [xDepartment] "
 
 			' Setup the command and parameters
-			Using scCommand As New SqlCommand(strSQL & strOrderBy, scConnection, stTransaction)
+			Using scCommand As New SqlCommand(strSQL & If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy), scConnection, stTransaction)
 
 				scCommand.CommandTimeout = 30
 
@@ -368,7 +366,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			Next
 
 			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray(), " AND ")
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			' Setup the command and parameters
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -481,7 +479,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			Next
 
 			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray(), " AND ")
-			strSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 			' Setup the command and parameters
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
