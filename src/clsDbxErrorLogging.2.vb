@@ -405,9 +405,8 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
 
     Try
       ' strOrderBy is placed into the SQL text exactly as given. It must be a valid ORDER BY list
-      ' such as "LogDate DESC, LogId". An empty string leaves "ORDER BY" with nothing after it,
-      ' and the query fails.
-      Dim strSql As String = "SELECT [LogId], [LogDescription], [LogDate], [LogUser] FROM [xErrorLogging] ORDER BY " & strOrderBy
+      ' such as "LogDate DESC, LogId". An empty string leaves out ORDER BY.
+      Dim strSql As String = "SELECT [LogId], [LogDescription], [LogDate], [LogUser] FROM [xErrorLogging]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
       Using scConnection As SqlConnection = New SqlConnection(g_strConnectionString)
         scConnection.Open()
         Using scCommand As SqlCommand = New SqlCommand(strSql, scConnection)
@@ -491,9 +490,9 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
         End If
       Next
       If aWhereClauses.Count > 0 Then strSql = strSql & " WHERE " & Join(aWhereClauses.ToArray(), " AND ")
-      ' The sort goes after the WHERE clause, exactly as given; an empty strOrderBy makes the
-      ' query fail.
-      strSql = strSql & " ORDER BY " & strOrderBy
+      ' The sort goes after the WHERE clause, exactly as given; an empty strOrderBy leaves out
+      ' ORDER BY.
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
       Using scConnection As SqlConnection = New SqlConnection(g_strConnectionString)
         scConnection.Open()
         Using scCommand As SqlCommand = New SqlCommand(strSql, scConnection)
@@ -589,9 +588,9 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
       ' Filters are joined with AND, and with no parameters every row is returned in the requested
       ' order.
       If aWhereClauses.Count > 0 Then strSql = strSql & " WHERE " & Join(aWhereClauses.ToArray(), " AND ")
-      ' The sort goes after the WHERE clause, exactly as given; an empty strOrderBy makes the
-      ' query fail.
-      strSql = strSql & " ORDER BY " & strOrderBy
+      ' The sort goes after the WHERE clause, exactly as given; an empty strOrderBy leaves out
+      ' ORDER BY.
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
       Using scConnection As SqlConnection = New SqlConnection(g_strConnectionString)
         scConnection.Open()
         Using scCommand As SqlCommand = New SqlCommand(strSql, scConnection)
