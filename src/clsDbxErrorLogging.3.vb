@@ -23,9 +23,8 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
         ' ApplicationException. The same order is kept in every method below.
         Try
             ' strOrderBy is appended as written after the WHERE clause, for example "[LogDate]
-            ' DESC". An empty string or Nothing leaves a bare "ORDER BY", which fails when Fill
-            ' runs.
-            Dim strSQL As String = "SELECT [LogId], [LogDescription], [LogDate], [LogUser] FROM [xErrorLogging] WHERE [LogId] = @LogId ORDER BY " & strOrderBy
+            ' DESC". An empty string or Nothing leaves out ORDER BY.
+            Dim strSQL As String = "SELECT [LogId], [LogDescription], [LogDate], [LogUser] FROM [xErrorLogging] WHERE [LogId] = @LogId" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -114,8 +113,8 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
 
         Try
             ' strOrderBy is appended as written, for example "[LogDate] DESC". An empty string or
-            ' Nothing leaves a bare "ORDER BY", which fails when Fill runs.
-            Dim strSQL As String = "SELECT [LogId], [LogDescription], [LogDate], [LogUser] FROM [xErrorLogging] ORDER BY " & strOrderBy
+            ' Nothing leaves out ORDER BY.
+            Dim strSQL As String = "SELECT [LogId], [LogDescription], [LogDate], [LogUser] FROM [xErrorLogging]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -240,9 +239,8 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
             End If
             ' ORDER BY must follow WHERE in SQL, so it is appended after the filter. strOrderBy is
             ' inserted exactly as written, for example "[LogDate] DESC". An empty string or
-            ' Nothing leaves a bare "ORDER BY", which fails at Fill and comes back as an
-            ' ApplicationException.
-            strSQL &= " ORDER BY " & strOrderBy
+            ' Nothing leaves out ORDER BY.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -369,7 +367,7 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
             If lstrSQL.Count > 0 Then
                 strSQL &= " WHERE " & Join(lstrSQL.ToArray, " AND ")
             End If
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -445,8 +443,8 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
 
         Try
             ' strOrderBy is appended after the LogId filter exactly as written. An empty value
-            ' leaves a bare "ORDER BY", which fails when Fill runs.
-            Dim strSQL As String = "SELECT [LogId], [LogDescription], [LogDate], [LogUser] FROM [xErrorLogging] WHERE [LogId] = @LogId ORDER BY " & strOrderBy
+            ' leaves out ORDER BY.
+            Dim strSQL As String = "SELECT [LogId], [LogDescription], [LogDate], [LogUser] FROM [xErrorLogging] WHERE [LogId] = @LogId" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
