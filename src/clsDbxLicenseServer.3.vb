@@ -13,8 +13,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 
 			' Builds "SELECT ... FROM [xLicenseServer] WHERE ... ORDER BY strOrderBy". strOrderBy
 			' is appended as SQL text, not as a parameter, so it must already be a valid ORDER BY
-			' list such as "[LicenseServerDate] DESC". An empty string leaves a bare ORDER BY and
-			' the query fails.
+			' list such as "[LicenseServerDate] DESC". An empty string leaves out ORDER BY.
 			Dim sSQLSelect As String
 
 			' Create a list to hold the where clauses and add the each parameter
@@ -56,7 +55,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 			End If
 
 			' Add the ORDER BY
-			sSQLSelect &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSQLSelect &= " ORDER BY " & strOrderBy
 
 			Using cn As New SqlConnection(g_strConnectionString)
 
@@ -202,7 +201,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 			sSQLSelect = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] FROM [xLicenseServer] WHERE [LicenseServerKey] = @LicenseServerKey"
 
 			'Specify the order by statement
-			sSQLSelect &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSQLSelect &= " ORDER BY " & strOrderBy
 
 			Using cn As New SqlConnection(g_strConnectionString)
 
@@ -885,7 +884,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 			sSQLSelect = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] FROM [xLicenseServer]"
 
 			'Specify the order by statement
-			sSQLSelect &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSQLSelect &= " ORDER BY " & strOrderBy
 
 			Using cmd As New SqlCommand(sSQLSelect, scConnection)
 
@@ -1044,7 +1043,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 			End If
 
 			' Add the ORDER BY
-			sSQLSelect &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSQLSelect &= " ORDER BY " & strOrderBy
 
 			Using cmd As New SqlCommand(sSQLSelect, scConnection)
 
@@ -1214,7 +1213,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 			End If
 
 			' Add the ORDER BY
-			sSQLSelect &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSQLSelect &= " ORDER BY " & strOrderBy
 
 			Using cmd As New SqlCommand(sSQLSelect, scConnection)
 
