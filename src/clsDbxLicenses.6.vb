@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
             Dim strSQLCommand As String = _
                 "SELECT [LicenseKey], [LicenseValue], [LicenseDate] " & _
                 "FROM [xLicenses] " & _
-                "ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             Using scConnection As SqlClient.SqlConnection = New SqlClient.SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -184,7 +184,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
 
             ' ORDER BY is appended even with no parameters, giving "FROM [xLicenses] ORDER BY
             ' ...". strOrderBy must be complete ORDER BY text.
-            strSQLCommand &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLCommand &= " ORDER BY " & strOrderBy
 
             Using scConnection As SqlClient.SqlConnection = New SqlClient.SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -295,9 +295,9 @@ Partial Friend NotInheritable Class clsDbxLicenses
                 strSQLCommand &= " WHERE " & Join(lstrWhere.ToArray(), " AND ")
             End If
 
-            ' ORDER BY must come after the WHERE clause built above. An empty strOrderBy makes the
-            ' statement invalid.
-            strSQLCommand &= " ORDER BY " & strOrderBy
+            ' ORDER BY must come after the WHERE clause built above. An empty strOrderBy leaves it
+            ' out.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLCommand &= " ORDER BY " & strOrderBy
 
             Using scConnection As SqlClient.SqlConnection = New SqlClient.SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -374,7 +374,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
             Dim strSQLCommand As String = _
                 "SELECT [LicenseKey], [LicenseValue], [LicenseDate] " & _
                 "FROM [xLicenses] " & _
-                "WHERE [LicenseKey] = @LicenseKey ORDER BY " & strOrderBy
+                "WHERE [LicenseKey] = @LicenseKey" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConnection As SqlClient.SqlConnection = New SqlClient.SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -448,7 +448,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
             Dim strSQLCommand As String = _
                 "SELECT [LicenseKey], [LicenseValue], [LicenseDate] " & _
                 "FROM [xLicenses] " & _
-                "ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             Using scCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQLCommand, scConnection)
                 scCommand.CommandTimeout = 30
@@ -532,7 +532,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
             End If
 
             ' This runs after the WHERE clause so the statement order is valid.
-            strSQLCommand &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLCommand &= " ORDER BY " & strOrderBy
 
             Using scCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQLCommand, scConnection)
                 scCommand.CommandTimeout = 30
@@ -623,7 +623,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
                 strSQLCommand &= " WHERE " & Join(lstrWhere.ToArray(), " AND ")
             End If
 
-            strSQLCommand &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLCommand &= " ORDER BY " & strOrderBy
 
             Using scCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQLCommand, scConnection)
                 scCommand.CommandTimeout = 30
@@ -686,7 +686,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
             Dim strSQLCommand As String = _
                 "SELECT [LicenseKey], [LicenseValue], [LicenseDate] " & _
                 "FROM [xLicenses] " & _
-                "WHERE [LicenseKey] = @LicenseKey ORDER BY " & strOrderBy
+                "WHERE [LicenseKey] = @LicenseKey" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQLCommand, scConnection)
                 scCommand.CommandTimeout = 30
@@ -750,7 +750,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
             Dim strSQLCommand As String = _
                 "SELECT [LicenseKey], [LicenseValue], [LicenseDate] " & _
                 "FROM [xLicenses] " & _
-                "ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             ' The transaction is set on the command for the same reason as in the transaction
             ' Fill.
