@@ -32,9 +32,9 @@ Partial Friend NotInheritable Class clsDbxLicenses
                 strSQL = strSQL & " WHERE " & Join(clsWhere.ToArray(), " AND ")
             End If
 
-            ' strOrderBy is appended as raw SQL and must be a non-empty column list such as
-            ' "[LicenseDate] DESC", or the statement will not parse.
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            ' strOrderBy is appended as raw SQL and must be a column list such as
+            ' "[LicenseDate] DESC", or empty to leave out ORDER BY.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using spCommand As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
                 ' Each command waits at most 30 seconds before it times out.
@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
                 strSQL = strSQL & " WHERE " & Join(clsWhere.ToArray(), " AND ")
             End If
 
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using spCommand As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
                 spCommand.CommandTimeout = 30
