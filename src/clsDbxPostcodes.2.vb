@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 
         ' strOrderBy is added to the SQL text exactly as written and is not a bound parameter. It
         ' must be a column list without the ORDER BY keyword, for example "[PostcodeNumber] DESC".
-        ' An empty string leaves "ORDER BY" with nothing after it, which the server rejects.
+        ' An empty string leaves out ORDER BY.
         Dim dtxPostcodes As clsDtxPostcodes
 
         Try
@@ -435,7 +435,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
             Dim strSqlStatement As String = "SELECT [PostcodeID], " & _
              "[PostcodeNumber] " & _
              "FROM [xPostcodes] " & _
-             "ORDER BY " & strOrderBy
+             If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             ' Open the connection.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -579,7 +579,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
             End If
 
             ' Add the ORDER BY clause.
-            strSqlStatement &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSqlStatement &= " ORDER BY " & strOrderBy
 
             ' Open the connection.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -701,7 +701,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
     Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtxPostcodes
 
         ' strOrderBy is added as written after the conditions and must be a valid column list
-        ' without the ORDER BY keyword. An empty value makes the statement invalid.
+        ' without the ORDER BY keyword. An empty value leaves out ORDER BY.
         Dim dtxPostcodes As clsDtxPostcodes
 
         Try
@@ -733,7 +733,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
             End If
 
             ' Add the ORDER BY clause.
-            strSqlStatement &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSqlStatement &= " ORDER BY " & strOrderBy
 
             ' Open the connection.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -831,8 +831,8 @@ Partial Friend NotInheritable Class clsDbxPostcodes
     ''' <returns>clsDtxPostcodes</returns>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal lngPostcodeID As Long) As clsDtxPostcodes
 
-        ' The sort applies only to the rows that share this ID. strOrderBy is added as written and
-        ' must not be empty.
+        ' The sort applies only to the rows that share this ID. strOrderBy is added as written; an
+        ' empty one leaves out ORDER BY.
         Dim dtxPostcodes As clsDtxPostcodes
 
         Try
@@ -841,7 +841,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
              "[PostcodeNumber] " & _
              "FROM [xPostcodes] " & _
              "WHERE [PostcodeID] = @PostcodeID " & _
-             "ORDER BY " & strOrderBy
+             If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             ' Open the connection.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -945,7 +945,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
             Dim strSqlStatement As String = "SELECT [PostcodeID], " & _
              "[PostcodeNumber] " & _
              "FROM [xPostcodes] " & _
-             "ORDER BY " & strOrderBy
+             If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             ' Open the connection.
             Using scConnection As New SqlConnection(g_strConnectionString)
