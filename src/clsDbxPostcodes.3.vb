@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
                 ' parameters there is no WHERE clause and the whole table is returned.
                 strSelectCmd &= " WHERE " & Join(asWhereParams.ToArray, " AND ")
             End If
-            strSelectCmd &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelectCmd &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             ' Open connection.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
             If asWhereParams.Count > 0 Then
                 strSelectCmd &= " WHERE " & Join(asWhereParams.ToArray, " AND ")
             End If
-            strSelectCmd &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelectCmd &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             ' Open connection.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -239,7 +239,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
             Dim strSelectCmd As String
 
             ' Build the SQL Select statement
-            strSelectCmd = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes] WHERE [PostcodeID] = @PostcodeID ORDER BY " & CheckOrderBy(strOrderBy)
+            strSelectCmd = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes] WHERE [PostcodeID] = @PostcodeID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
             ' Open connection.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -624,7 +624,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
             Dim strSelectCmd As String
 
             ' Build the SQL Select statement.
-            strSelectCmd = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes] ORDER BY " & CheckOrderBy(strOrderBy)
+            strSelectCmd = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
             ' Create Command.
             Using scCommand As New SqlCommand(strSelectCmd, scConnection)
@@ -709,7 +709,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
             End If
             ' ORDER BY must follow the WHERE clause, so it is appended only after all conditions
             ' are built.
-            strSelectCmd &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelectCmd &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             ' Create Command.
             Using scCommand As New SqlCommand(strSelectCmd, scConnection)
