@@ -250,7 +250,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
         Try
             Dim strSql As String = "SELECT [PostcodeID], [PostcodeNumber] " & _
                                     "FROM [xPostcodes] " & _
-                                    "ORDER BY " & strOrderBy
+                                    If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
@@ -374,7 +374,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
@@ -509,7 +509,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
@@ -593,7 +593,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
             Dim strSql As String = "SELECT [PostcodeID], [PostcodeNumber] " & _
                                     "FROM [xPostcodes] " & _
                                     "WHERE [PostcodeID] = @PostcodeID " & _
-                                    "ORDER BY " & strOrderBy
+                                    If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
 
@@ -666,7 +666,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
         Try
             Dim strSql As String = "SELECT [PostcodeID], [PostcodeNumber] " & _
                                     "FROM [xPostcodes] " & _
-                                    "ORDER BY " & strOrderBy
+                                    If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
             Using scCommand As New SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 30
@@ -776,7 +776,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 30
@@ -897,7 +897,7 @@ Partial Friend NotInheritable Class clsDbxPostcodes
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 30
