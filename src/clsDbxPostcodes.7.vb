@@ -38,11 +38,11 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 	''' <param name="strOrderBy">Fields to sort data by, separated with commas.</param>
 	Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal lngPostcodeID As Long)
 		Try
-			' strOrderBy is appended as SQL text, not passed as a parameter. It must be a
-			' non-empty list of column names, optionally with ASC or DESC. An empty string leaves
-			' a dangling ORDER BY and the query fails.
-			Const strSql As String = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes] WHERE [PostcodeID] = @PostcodeID ORDER BY "
-			Using scCommand As New SqlClient.SqlCommand(strSql & strOrderBy, scConnection)
+			' strOrderBy is appended as SQL text, not passed as a parameter. It must be a list of
+			' column names, optionally with ASC or DESC. An empty string leaves out ORDER BY, so
+			' the rows come back unsorted.
+			Const strSql As String = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes] WHERE [PostcodeID] = @PostcodeID"
+			Using scCommand As New SqlClient.SqlCommand(strSql & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy), scConnection)
 				scCommand.CommandTimeout = 30
 				scCommand.Parameters.AddWithValue("@PostcodeID", lngPostcodeID)
 				Using sdaDataAdapter As New SqlClient.SqlDataAdapter(scCommand)
@@ -81,8 +81,8 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 	''' </summary>
 	Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction)
 		Try
-			Const strSql As String = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes] ORDER BY "
-			Using scCommand As New SqlClient.SqlCommand(strSql & strOrderBy, scConnection, stTransaction)
+			Const strSql As String = "SELECT [PostcodeID], [PostcodeNumber] FROM [xPostcodes]"
+			Using scCommand As New SqlClient.SqlCommand(strSql & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy), scConnection, stTransaction)
 				scCommand.CommandTimeout = 30
 				Using sdaDataAdapter As New SqlClient.SqlDataAdapter(scCommand)
 					sdaDataAdapter.Fill(dsDataSet, "xPostcodes")
@@ -154,8 +154,8 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 			If aslParams.Count > 0 Then
                 strSql += " WHERE " + String.Join(" AND ", aslParams.ToArray())
 			End If
-			' strOrderBy goes in as raw SQL text and must not be empty.
-			strSql += " ORDER BY " + strOrderBy
+			' strOrderBy goes in as raw SQL text; an empty one leaves out ORDER BY.
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql += " ORDER BY " + strOrderBy
 
 			Using scCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 30
@@ -231,8 +231,8 @@ Partial Friend NotInheritable Class clsDbxPostcodes
 			If aslParams.Count > 0 Then
                 strSql += " WHERE " + String.Join(" AND ", aslParams.ToArray())
 			End If
-			' strOrderBy goes in as raw SQL text and must not be empty.
-			strSql += " ORDER BY " + strOrderBy
+			' strOrderBy goes in as raw SQL text; an empty one leaves out ORDER BY.
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql += " ORDER BY " + strOrderBy
 
 			Using scCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 30
