@@ -195,9 +195,8 @@ Partial Friend NotInheritable Class clsDbxSalutation
             Dim strSQL As String
 
             ' strOrderBy is appended verbatim and must be a complete ORDER BY list such as
-            ' "[SalutationName] DESC". An empty string leaves "ORDER BY" with nothing after it,
-            ' and the query fails.
-            strSQL = "SELECT [SalutationID], [SalutationName] FROM [xSalutation] ORDER BY " & strOrderBy
+            ' "[SalutationName] DESC". An empty string leaves out ORDER BY.
+            strSQL = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cnConnection As New SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -312,7 +311,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
             End If
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the filter is
             ' built.
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using cnConnection As New SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -433,8 +432,8 @@ Partial Friend NotInheritable Class clsDbxSalutation
             If os.Count > 0 Then
                 strSQL = strSQL & " WHERE " & Join(os.ToArray, " AND ")
             End If
-            ' strOrderBy is appended verbatim after the WHERE clause and must not be empty.
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            ' strOrderBy is appended verbatim after the WHERE clause; empty leaves out ORDER BY.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using cnConnection As New SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -508,10 +507,10 @@ Partial Friend NotInheritable Class clsDbxSalutation
 
             Dim strSQL As String
 
-            ' strOrderBy is appended verbatim and must not be empty.
+            ' strOrderBy is appended verbatim; empty leaves out ORDER BY.
             strSQL = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]" & _
             " WHERE [SalutationID] = @SalutationID" & _
-            " ORDER BY " & strOrderBy
+            If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cnConnection As New SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -581,12 +580,12 @@ Partial Friend NotInheritable Class clsDbxSalutation
     ''' </summary>
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection)
 
-        ' Uses the caller's connection; strOrderBy is appended verbatim and must not be empty.
+        ' Uses the caller's connection; strOrderBy is appended verbatim; empty leaves out ORDER BY.
         Try
 
             Dim strSQL As String
 
-            strSQL = "SELECT [SalutationID], [SalutationName] FROM [xSalutation] ORDER BY " & strOrderBy
+            strSQL = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmdSelect As New SqlCommand(strSQL, scConnection)
                 cmdSelect.CommandTimeout = 30
@@ -690,7 +689,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
                 strSQL = strSQL & " WHERE " & Join(os.ToArray, " AND ")
             End If
 
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using cmdSelect As New SqlCommand(strSQL, scConnection)
                 cmdSelect.CommandTimeout = 30
@@ -804,7 +803,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
                 strSQL = strSQL & " WHERE " & Join(os.ToArray, " AND ")
             End If
 
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using cmdSelect As New SqlCommand(strSQL, scConnection)
                 cmdSelect.CommandTimeout = 30
@@ -865,15 +864,15 @@ Partial Friend NotInheritable Class clsDbxSalutation
     ''' </summary>
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal lngSalutationID As Int64)
 
-        ' Looks up by SalutationID over the caller's connection; strOrderBy is appended verbatim
-        ' and must not be empty.
+        ' Looks up by SalutationID over the caller's connection; strOrderBy is appended verbatim;
+        ' empty leaves out ORDER BY.
         Try
 
             Dim strSQL As String
 
             strSQL = "SELECT [SalutationID], [SalutationName] FROM [xSalutation]" & _
             " WHERE [SalutationID] = @SalutationID" & _
-            " ORDER BY " & strOrderBy
+            If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmdSelect As New SqlCommand(strSQL, scConnection)
                 cmdSelect.CommandTimeout = 30
