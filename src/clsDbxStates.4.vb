@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbxStates
         Try
             ' ORDER BY cannot be passed as a parameter, so the sort text is checked by SafeOrderBy
             ' before it is concatenated.
-            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates] WHERE [StateID] = @StateID ORDER BY " & SafeOrderBy4(strOrderBy)
+            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates] WHERE [StateID] = @StateID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & SafeOrderBy4(strOrderBy))
             Using scmdCommand As New SqlCommand(strSQL, scConnection)
                 ' Each query is allowed 30 seconds before the command times out.
                 scmdCommand.CommandTimeout = 30
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class clsDbxStates
     '''------------------------------------------------------------------------------------------------------------------
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsxStates
         Try
-            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates] ORDER BY " & SafeOrderBy4(strOrderBy)
+            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & SafeOrderBy4(strOrderBy))
             Using scmdCommand As New SqlCommand(strSQL, scConnection)
                 scmdCommand.CommandTimeout = 30
                 Using sdaAdapter As New SqlDataAdapter(scmdCommand)
@@ -162,7 +162,7 @@ Partial Friend NotInheritable Class clsDbxStates
 
             ' ORDER BY must follow the WHERE clause, so it is appended only after the filters are
             ' joined.
-            strSQL &= " ORDER BY " & SafeOrderBy4(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & SafeOrderBy4(strOrderBy)
             Using scmdCommand As New SqlCommand(strSQL, scConnection)
                 scmdCommand.CommandTimeout = 30
                 scmdCommand.Parameters.AddRange(aspParams)
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbxStates
 
             ' ORDER BY must follow the WHERE clause, so it is appended only after the filters are
             ' joined.
-            strSQL &= " ORDER BY " & SafeOrderBy4(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & SafeOrderBy4(strOrderBy)
             Using scmdCommand As New SqlCommand(strSQL, scConnection)
                 scmdCommand.CommandTimeout = 30
                 scmdCommand.Parameters.AddRange(aspParams)
@@ -304,7 +304,7 @@ Partial Friend NotInheritable Class clsDbxStates
 
         Try
             ' Filters to one StateID and then applies the checked sort expression.
-            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates] WHERE [StateID] = @StateID ORDER BY " & SafeOrderBy4(strOrderBy)
+            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates] WHERE [StateID] = @StateID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & SafeOrderBy4(strOrderBy))
             Using scmdCommand As New SqlCommand(strSQL, scConnection)
                 scmdCommand.CommandTimeout = 30
                 scmdCommand.Parameters.AddWithValue("@StateID", lngStateID)
@@ -630,7 +630,7 @@ Partial Friend NotInheritable Class clsDbxStates
     '''------------------------------------------------------------------------------------------------------------------
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtxStates
         Try
-            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates] ORDER BY " & SafeOrderBy4(strOrderBy)
+            Dim strSQL As String = "SELECT [StateID], [StateName] FROM [xStates]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & SafeOrderBy4(strOrderBy))
             Using scmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 scmdCommand.CommandTimeout = 30
                 Using sdaAdapter As New SqlDataAdapter(scmdCommand)
