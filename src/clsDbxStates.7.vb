@@ -68,9 +68,8 @@ Partial Friend NotInheritable Class clsDbxStates
         strSQL += " WHERE " & Join(astrWhereFields.ToArray, " AND ")
       End If
       ' strOrderBy goes into the SQL text as given, so it must be a valid ORDER BY list for
-      ' xStates, such as "[StateName]". An empty string leaves a bare ORDER BY and the query
-      ' fails.
-      strSQL += " ORDER BY " & strOrderBy
+      ' xStates, such as "[StateName]". An empty string leaves out ORDER BY.
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & strOrderBy
       Using cmSelect As New SqlCommand(strSQL, scConnection, stTransaction)
         cmSelect.CommandTimeout = 30
         cmSelect.Parameters.AddRange(aspParams)
