@@ -45,10 +45,8 @@ Partial Friend NotInheritable Class clsDbxStatus
             ' parameters are joined with AND, so a row must satisfy all of them.
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
             ' strOrderBy is appended after the keyword, so it holds only the column list, such as
-            ' "[StatusName] DESC". An empty value leaves "ORDER BY" with nothing after it, the
-            ' server rejects the statement, and the error reaches the caller as the
-            ' ApplicationException below.
-            strCmdText &= " ORDER BY " & strOrderBy
+            ' "[StatusName] DESC". An empty value leaves out ORDER BY.
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCmdText &= " ORDER BY " & strOrderBy
             Using cmdSelect As New SqlCommand(strCmdText, scConnection)
                 ' Thirty seconds, the same as the SqlCommand default. It sets how long the command
                 ' waits for the query before the attempt is abandoned with an error.
@@ -111,7 +109,7 @@ Partial Friend NotInheritable Class clsDbxStatus
             ' BY.
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]" &
                                        " WHERE [StatusID] = @StatusID" &
-                                       " ORDER BY " & strOrderBy
+                                       If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cmdSelect As New SqlCommand(strCmdText, scConnection)
                 cmdSelect.CommandTimeout = 30
                 cmdSelect.Parameters.AddWithValue("@StatusID", lngStatusID)
@@ -158,7 +156,7 @@ Partial Friend NotInheritable Class clsDbxStatus
         ' Same as GetDataSet without filter, sorted by the caller's column list.
         Try
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]" &
-                                       " ORDER BY " & strOrderBy
+                                       If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cmdSelect As New SqlCommand(strCmdText, scConnection)
                 cmdSelect.CommandTimeout = 30
                 Using daTable As New SqlDataAdapter(cmdSelect)
@@ -231,7 +229,7 @@ Partial Friend NotInheritable Class clsDbxStatus
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
             ' ORDER BY must come after WHERE in the statement, so it is appended only after the
             ' filter is in place.
-            strCmdText &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCmdText &= " ORDER BY " & strOrderBy
             Using cmdSelect As New SqlCommand(strCmdText, scConnection)
                 cmdSelect.CommandTimeout = 30
                 cmdSelect.Parameters.AddRange(aspParams)
@@ -309,7 +307,7 @@ Partial Friend NotInheritable Class clsDbxStatus
                 End If
             Next
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
-            strCmdText &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCmdText &= " ORDER BY " & strOrderBy
             Using cmdSelect As New SqlCommand(strCmdText, scConnection)
                 cmdSelect.CommandTimeout = 30
                 cmdSelect.Parameters.AddRange(aspParams)
@@ -363,7 +361,7 @@ Partial Friend NotInheritable Class clsDbxStatus
             ' Key filter with the caller's column list appended after ORDER BY.
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]" &
                                        " WHERE [StatusID] = @StatusID" &
-                                       " ORDER BY " & strOrderBy
+                                       If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using cmdSelect As New SqlCommand(strCmdText, scConnection)
                 cmdSelect.CommandTimeout = 30
                 cmdSelect.Parameters.AddWithValue("@StatusID", lngStatusID)
