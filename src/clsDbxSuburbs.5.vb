@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 														"[SuburbID], " & _
 														"[SuburbName] " & _
 														"FROM [xSuburbs] " & _
-														"ORDER BY " & strOrderBy
+														If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
 			Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 30
@@ -198,7 +198,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
       ' The sort is checked only after the WHERE text is built. Nothing has run yet, so a bad sort
       ' still fails before the query.
       CheckOrderBy(strOrderBy)
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
         cmdSelect.CommandTimeout = 30
@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
       End If
 
       CheckOrderBy(strOrderBy)
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
         cmdSelect.CommandTimeout = 30
@@ -365,7 +365,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 														"[SuburbName] " & _
 														"FROM [xSuburbs] "											& _
 														"WHERE [SuburbID] = @SuburbID " & _
-														"ORDER BY " & strOrderBy
+														If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
 			Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 30
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 														"[SuburbID], " & _
 														"[SuburbName] " & _
 														"FROM [xSuburbs] " & _
-														"ORDER BY " & strOrderBy
+														If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
 			Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 30
@@ -517,7 +517,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
       End If
 
       CheckOrderBy(strOrderBy)
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
         cmdSelect.CommandTimeout = 30
@@ -616,7 +616,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
       End If
 
       CheckOrderBy(strOrderBy)
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
         cmdSelect.CommandTimeout = 30
