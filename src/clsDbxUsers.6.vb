@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 			End If
 
 			' Add sort clause
-			strSQLFrom &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLFrom &= " ORDER BY " & strOrderBy
 
 			' Create command object
 			Using scmCommand As New SqlCommand(strSQLFrom, scConnection, stTransaction)
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 			End If
 
 			' Add sort clause
-			strSQLFrom &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLFrom &= " ORDER BY " & strOrderBy
 
 			' Create command object
 			Using scmCommand As New SqlCommand(strSQLFrom, scConnection, stTransaction)
@@ -389,7 +389,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 			Dim strSQLFrom As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
 
 			' Add sort clause
-			strSQLFrom &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLFrom &= " ORDER BY " & strOrderBy
 
 			' Create connection to database
 			Using scnConnection As New SqlConnection(g_strConnectionString)
@@ -505,7 +505,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 			End If
 
 			' Add sort clause
-			strSQLFrom &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLFrom &= " ORDER BY " & strOrderBy
 
 			' Create connection to database
 			Using scnConnection As New SqlConnection(g_strConnectionString)
@@ -632,7 +632,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 			End If
 
 			' Add sort clause
-			strSQLFrom &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLFrom &= " ORDER BY " & strOrderBy
 
 			' Create connection to database
 			Using scnConnection As New SqlConnection(g_strConnectionString)
@@ -716,7 +716,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 		Try
 
 			' Retrieve all record from database by primary key
-			Dim strSQLFrom As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] WHERE [UserID] = @UserID ORDER BY " & strOrderBy
+			Dim strSQLFrom As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers] WHERE [UserID] = @UserID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			' Create connection to database
 			Using scnConnection As New SqlConnection(g_strConnectionString)
@@ -790,7 +790,7 @@ Partial Friend NotInheritable Class clsDbxUsers
 			Dim strSQLFrom As String = "SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]"
 
 			' Add sort clause
-			strSQLFrom &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLFrom &= " ORDER BY " & strOrderBy
 
 			' Create command object
 			Using scmCommand As New SqlCommand(strSQLFrom, scConnection)
