@@ -489,10 +489,10 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
 
     Try
 
-      ' Only letters, digits, underscore, whitespace, square brackets, commas and dots pass, so
-      ' "[AddressTypeName] DESC, [AddressTypeID]" is accepted. Text containing a quote, semicolon,
-      ' dash or parenthesis is rejected before any SQL is built.
-      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      ' Only a comma-separated list of column names, each optionally followed by ASC or DESC,
+      ' passes, so "[AddressTypeName] DESC, [AddressTypeID]" is accepted. Text containing a quote,
+      ' semicolon, dash, parenthesis or further words is rejected before any SQL is built.
+      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
@@ -502,7 +502,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
              & "[AddressTypeName], " _
              & "[AddressTypeShow] " _
              & "FROM [xAddressTypes] " _
-             & "ORDER BY " & strOrderBy
+             & If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
       Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
         cnConnection.Open()
@@ -618,13 +618,13 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
 
       ' The check runs after the WHERE is built but before anything executes, so a rejected sort
       ' order never reaches the server.
-      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
       ' Sorting is applied after the filter, for example "WHERE [AddressTypeShow] =
       ' @AddressTypeShow ORDER BY [AddressTypeName]".
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
         cnConnection.Open()
@@ -748,13 +748,13 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
         strSQL &= " WHERE " & Join(lstrWhereClauses.ToArray(), " AND ")
       End If
 
-      ' The check has the same character rule as GetDataTableSort and runs before the command is
+      ' The check has the same rule as GetDataTableSort and runs before the command is
       ' created.
-      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
-      strSQL &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
       Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
         cnConnection.Open()
@@ -840,7 +840,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
     Try
 
       ' The sort text is checked first, so an invalid order fails before any connection is opened.
-      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 
@@ -849,7 +849,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
              & "[AddressTypeShow] " _
              & "FROM [xAddressTypes] " _
              & "WHERE [AddressTypeID] = @AddressTypeID " _
-             & "ORDER BY " & strOrderBy
+             & If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & strOrderBy)
 
       Using cnConnection As New SqlClient.SqlConnection(g_strConnectionString)
         cnConnection.Open()
