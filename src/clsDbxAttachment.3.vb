@@ -9,11 +9,11 @@ Partial Friend NotInheritable Class clsDbxAttachment
 
   ' Allows only column names, brackets, commas, dots and sort keywords in an ORDER BY clause
   Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-    ' The pattern admits only letters, digits, underscores, whitespace, square brackets, commas
-    ' and dots. So "[AttachmentFileName] DESC, AttachmentID" passes, while a semicolon, quote,
-    ' dash or parenthesis throws. Nothing and the empty string both pass unchanged and leave a
-    ' bare ORDER BY that SQL Server rejects, so callers must name at least one column.
-    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then _
+    ' The pattern admits only a comma-separated list of column names, each optionally followed
+    ' by ASC or DESC. So "[AttachmentFileName] DESC, AttachmentID" passes, while a semicolon,
+    ' quote, dash, parenthesis or further word throws. Nothing and the empty string both pass
+    ' unchanged, and the callers then leave out ORDER BY.
+    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then _
         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
     Return strOrderBy
@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
 
     Try
       ' Build SQL query
-      Dim strSql As String = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment] WHERE [AttachmentID] = @AttachmentID ORDER BY " & CheckOrderBy(strOrderBy)
+      Dim strSql As String = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment] WHERE [AttachmentID] = @AttachmentID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
       ' Set up connection and command object
       Using scConnection As New SqlConnection(g_strConnectionString)
@@ -112,8 +112,8 @@ Partial Friend NotInheritable Class clsDbxAttachment
     ' is opened.
     Try
       ' Build SQL query
-      Dim strSql As String = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment] ORDER BY " & _
-          CheckOrderBy(strOrderBy)
+      Dim strSql As String = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]" & _
+          If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
       ' Set up connection and command object
       Using scConnection As New SqlConnection(g_strConnectionString)
@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
       End If
       ' ORDER BY must follow the WHERE text, so it is appended only after all conditions are
       ' joined. Parameter names are checked before the sort clause.
-      strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
       ' Set up connection and command object
       Using scConnection As New SqlConnection(g_strConnectionString)
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class clsDbxAttachment
       If aSql.Count > 0 Then
         strSql &= " WHERE " & Join(aSql.ToArray, " AND ")
       End If
-      strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
       ' Set up connection and command object
       Using scConnection As New SqlConnection(g_strConnectionString)
@@ -417,11 +417,11 @@ Partial Friend NotInheritable Class clsDbxAttachment
   ' SELECT * FROM xAttachment WHERE [AttachmentID] = @AttachmentID ORDER BY...
   Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
                                         ByVal lngAttachmentID As Long) As clsDsxAttachment
-    ' One AttachmentID with a checked sort clause, which still must name at least one column.
+    ' One AttachmentID with a checked sort clause.
     Try
       ' Build SQL query
-      Dim strSql As String = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment] WHERE [AttachmentID] = @AttachmentID ORDER BY " & _
-          CheckOrderBy(strOrderBy)
+      Dim strSql As String = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment] WHERE [AttachmentID] = @AttachmentID" & _
+          If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
       ' Set up connection and command object
       Using scConnection As New SqlConnection(g_strConnectionString)
