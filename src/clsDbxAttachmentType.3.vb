@@ -1240,11 +1240,12 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
     ''' -----------------------------------------------------------------------------
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
-        ' The pattern accepts letters, digits, underscore, whitespace, square brackets, commas and
-        ' dots, and needs at least one character. For example "[AttachmentTypeDescription] DESC,
-        ' AttachmentTypeID" passes. A value with a quote, semicolon, parenthesis or hyphen fails.
-        ' An empty string fails too, and Nothing makes Regex.IsMatch throw ArgumentNullException.
-        If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+        ' The pattern accepts a comma-separated list of one or more column names, each optionally
+        ' followed by ASC or DESC. For example "[AttachmentTypeDescription] DESC,
+        ' AttachmentTypeID" passes. A value with a quote, semicolon, parenthesis, hyphen or further
+        ' word fails. An empty or blank string fails too, and Nothing makes Regex.IsMatch throw
+        ' ArgumentNullException.
+        If Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
         End If
 
