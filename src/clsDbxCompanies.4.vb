@@ -694,11 +694,11 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
     ' Sort clauses may only hold column names, brackets, commas, periods and sort keywords
     Private Shared Function IsSafeOrderBy(ByVal strOrderBy As String) As Boolean
-        ' The allowed characters are word characters (letters, digits, underscore), whitespace,
-        ' square brackets, commas and periods. For example, "[CompanyName] DESC, CompanyCode"
-        ' passes, while "CompanyName;" and "Name-1" fail on ';' and '-'. Parentheses and quotes
-        ' fail as well.
-        Return strOrderBy IsNot Nothing AndAlso Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$")
+        ' Only a comma-separated list of one or more column names passes, each optionally followed
+        ' by ASC or DESC. For example, "[CompanyName] DESC, CompanyCode" passes, while
+        ' "CompanyName;" and "Name-1" fail on ';' and '-'. Parentheses, quotes, further words and
+        ' an empty or blank clause fail as well.
+        Return strOrderBy IsNot Nothing AndAlso Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase)
     End Function
 
 End Class
