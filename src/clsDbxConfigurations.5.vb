@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 			' Build Select Statement
 			Dim strSQL As String = _
 			"SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] " & _
-				"FROM [xConfigurations] ORDER BY " & CheckOrderBy(strOrderBy)
+				"FROM [xConfigurations]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
 			' Retrieve Applicable Record
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 			Next
 			If (lstWhereClause.Count > 0) Then strSQL += " WHERE " + Join(lstWhereClause.ToArray, " AND ")
 			' ORDER BY has to follow the WHERE clause, so it is appended last.
-			strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
 
 			' Retrieve Applicable Record
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -432,7 +432,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 
 			Next
 			If (lstWhereClause.Count > 0) Then strSQL += " WHERE " + Join(lstWhereClause.ToArray, " AND ")
-			strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
 
 			' Retrieve Applicable Record
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -525,7 +525,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 			' Build Select Statement
 			Dim strSQL As String = _
 			"SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] " & _
-				"FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC ORDER BY " & CheckOrderBy(strOrderBy)
+				"FROM [xConfigurations] WHERE [ConfigurationKey] = @ConfigurationKey AND [ConfigurationPC] = @ConfigurationPC" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
 			' Retrieve Applicable Record
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -613,7 +613,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 			' Build Select Statement
 			Dim strSQL As String = _
 			"SELECT [ConfigurationKey], [ConfigurationPC], [ConfigurationValue] " & _
-				"FROM [xConfigurations] ORDER BY " & CheckOrderBy(strOrderBy)
+				"FROM [xConfigurations]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
 			' Retrieve Applicable Record
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -715,7 +715,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 				lstWhereClause.Add("[" + Param.ParameterName.Trim(New Char() {"@"c}) + "] = " & Param.ParameterName)
 			Next
 			If (lstWhereClause.Count > 0) Then strSQL += " WHERE " + Join(lstWhereClause.ToArray, " AND ")
-			strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
 
 			' Retrieve Applicable Record
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -829,7 +829,7 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 
 			Next
 			If (lstWhereClause.Count > 0) Then strSQL += " WHERE " + Join(lstWhereClause.ToArray, " AND ")
-			strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & CheckOrderBy(strOrderBy)
 
 			' Retrieve Applicable Record
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -866,12 +866,13 @@ Partial Friend NotInheritable Class clsDbxConfigurations
 	''' <param name="strOrderBy">String specifying sort fields</param>
 	''' <returns>The sort specification unchanged</returns>
 	Private Shared Function CheckOrderBy(strOrderBy As String) As String
-		' Allows only letters, digits, underscore, whitespace, square brackets, commas and
-		' periods. So "ConfigurationKey DESC, [ConfigurationPC]" passes, while quotes, semicolons,
-		' dashes and parentheses throw. An empty string matches and Nothing skips the test; both
-		' are returned unchanged. Every caller invokes this inside its Try, so the exception
-		' reaches callers wrapped in another ApplicationException.
-		If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$")) Then Throw (New ApplicationException("Invalid sort specification: " & strOrderBy))
+		' Allows only a comma-separated list of column names, each optionally followed by ASC or
+		' DESC. So "ConfigurationKey DESC, [ConfigurationPC]" passes, while quotes, semicolons,
+		' dashes, parentheses and further words throw. An empty string matches and Nothing skips
+		' the test; both are returned unchanged, and the callers then leave out ORDER BY. Every
+		' caller invokes this inside its Try, so the exception reaches callers wrapped in another
+		' ApplicationException.
+		If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase)) Then Throw (New ApplicationException("Invalid sort specification: " & strOrderBy))
 		Return strOrderBy
 	End Function
 
