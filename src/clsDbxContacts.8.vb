@@ -3,13 +3,13 @@ Partial Friend NotInheritable Class clsDbxContacts
     ''' <summary>
     ''' strOrderBy is pasted into the SQL text because ORDER BY cannot take a parameter, so every
     ''' sorted method calls this before it builds its query. "[ContactLastName] DESC,
-    ''' [ContactFirstName]" passes. Anything with a quote, semicolon, dash or parenthesis, such as
-    ''' "LEN(ContactCode)", throws.
+    ''' [ContactFirstName]" passes. Anything with a quote, semicolon, dash, parenthesis or further
+    ''' words, such as "LEN(ContactCode)", throws. A Nothing or blank strOrderBy leaves out ORDER BY.
     ''' </summary>
     Private Shared Sub CheckContactsOrderBy(strOrderBy As String)
 
         'only column names, brackets, commas and sort directions are allowed
-        If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
+        If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
 
     End Sub
 
@@ -45,7 +45,7 @@ Partial Friend NotInheritable Class clsDbxContacts
                                    ", [ContactPicture]" & _
                                    " FROM [xContacts]" & _
                                    " WHERE [ContactID] = @ContactID" & _
-                                   " ORDER BY " & strOrderBy
+                                   If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' The connection and transaction belong to the caller and are neither opened nor
             ' closed here. The command is enlisted in stTransaction so the read runs inside the
@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class clsDbxContacts
                                    ", [DepartmentID]" & _
                                    ", [ContactPicture]" & _
                                    " FROM [xContacts]" & _
-                                   " ORDER BY " & strOrderBy
+                                   If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -303,7 +303,7 @@ Partial Friend NotInheritable Class clsDbxContacts
             If lstWhere.Count > 0 Then strSQL = strSQL & " WHERE " & String.Join(" AND ", lstWhere.ToArray)
 
             ' ORDER BY is appended only after the optional WHERE, as SQL requires that order.
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -447,7 +447,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 
             If lstWhere.Count > 0 Then strSQL = strSQL & " WHERE " & String.Join(" AND ", lstWhere.ToArray)
 
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -795,7 +795,7 @@ Partial Friend NotInheritable Class clsDbxContacts
                                    ", [DepartmentID]" & _
                                    ", [ContactPicture]" & _
                                    " FROM [xContacts]" & _
-                                   " ORDER BY " & strOrderBy
+                                   If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 
@@ -937,7 +937,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 
             If lstWhere.Count > 0 Then strSQL = strSQL & " WHERE " & String.Join(" AND ", lstWhere.ToArray)
 
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 
