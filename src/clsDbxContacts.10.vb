@@ -96,14 +96,14 @@ Partial Friend NotInheritable Class clsDbxContacts
 			Next spParam
 
 			' Only column names, brackets, commas and sort directions are allowed in the sort order
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
 			' Add to SQL
 			If lstParams.Count > 0 Then SQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
-			' strOrderBy goes into the SQL text, not a parameter, so it must pass the character
-			' check above first. A value with quotes, semicolons, dashes or parentheses is
-			' rejected.
-			SQL &= " ORDER BY " & strOrderBy
+			' strOrderBy goes into the SQL text, not a parameter, so it must pass the column-list
+			' check above first. A value with quotes, semicolons, dashes, parentheses or further
+			' words is rejected, and a blank one leaves out ORDER BY.
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then SQL &= " ORDER BY " & strOrderBy
 
 			Using scmCommand As New SqlClient.SqlCommand(SQL, scConnection, stTransaction)
 				scmCommand.CommandTimeout = 30
