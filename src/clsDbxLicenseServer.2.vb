@@ -168,7 +168,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
             CheckOrderBy(strOrderBy)
             ' Example: strOrderBy "[LicenseServerDate] DESC, [LicenseServerKey]" gives "... FROM
             ' [xLicenseServer] ORDER BY [LicenseServerDate] DESC, [LicenseServerKey]".
-            Dim strSQL As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] FROM [xLicenseServer]" & " ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] FROM [xLicenseServer]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using sqlConnection As New SqlConnection(g_strConnectionString)
                 sqlConnection.Open()
                 Using sqlCommand As New SqlCommand(strSQL, sqlConnection)
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
             ' This check runs after the parameter loop, so a bad parameter name is reported before
             ' a bad sort clause.
             CheckOrderBy(strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using sqlConnection As New SqlConnection(g_strConnectionString)
                 sqlConnection.Open()
                 Using sqlCommand As New SqlCommand(strSQL, sqlConnection)
@@ -399,7 +399,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
                 strSQL &= " WHERE " & Join(arlParamStrings.ToArray, " AND ")
             End If
             CheckOrderBy(strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using sqlConnection As New SqlConnection(g_strConnectionString)
                 sqlConnection.Open()
                 Using sqlCommand As New SqlCommand(strSQL, sqlConnection)
@@ -473,7 +473,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
             Dim strSQL As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] FROM [xLicenseServer]" & _
                 " WHERE [LicenseServerKey] = " & _
                 "@LicenseServerKey" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using sqlConnection As New SqlConnection(g_strConnectionString)
                 sqlConnection.Open()
                 Using sqlCommand As New SqlCommand(strSQL, sqlConnection)
@@ -540,7 +540,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
         Try
             CheckOrderBy(strOrderBy)
             Dim strSQL As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] FROM [xLicenseServer]" & _
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
             Using sqlConnection As New SqlConnection(g_strConnectionString)
                 sqlConnection.Open()
                 Using sqlCommand As New SqlCommand(strSQL, sqlConnection)
@@ -647,7 +647,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
                 strSQL &= " WHERE " & Join(arlParamStrings.ToArray, " AND ")
             End If
             CheckOrderBy(strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using sqlConnection As New SqlConnection(g_strConnectionString)
                 sqlConnection.Open()
                 Using sqlCommand As New SqlCommand(strSQL, sqlConnection)
@@ -733,13 +733,13 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
     ''' Reject an ORDER BY clause holding anything but column names, ASC/DESC and commas.
     ''' </summary>
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
-        ' A null or empty strOrderBy passes this check. Otherwise only word characters, square
-        ' brackets, dots, whitespace and commas are allowed, so ASC and DESC pass as words.
-        ' Example: "[LicenseServerDate] DESC, LicenseServerKey" passes. "LicenseServerKey;" fails
-        ' on ';', and any quote, parenthesis or '-' also fails. \w also matches non-ASCII letters
-        ' and digits, and \s also matches line breaks.
+        ' A null or empty strOrderBy passes this check, and the callers then leave out ORDER BY.
+        ' Otherwise only a comma-separated list of column names, each optionally followed by ASC
+        ' or DESC, is allowed. Example: "[LicenseServerDate] DESC, LicenseServerKey" passes.
+        ' "LicenseServerKey;" fails on ';', and any quote, parenthesis, '-' or further word also
+        ' fails. \w also matches non-ASCII letters and digits, and \s also matches line breaks.
         If (Not String.IsNullOrEmpty(strOrderBy)) AndAlso _
-                (Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]*$")) Then
+                (Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase)) Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
     End Sub
