@@ -14,9 +14,9 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
     ''' </summary>
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal strLicenseServerKey As String)
         Try
-            Const strSELECT As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] FROM [xLicenseServer] WHERE [LicenseServerKey] = @LicenseServerKey ORDER BY "
+            Const strSELECT As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] FROM [xLicenseServer] WHERE [LicenseServerKey] = @LicenseServerKey"
             Dim strSQL As String = Nothing
-            strSQL = strSELECT & ValidateOrderBy(strOrderBy)
+            strSQL = strSELECT & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy(strOrderBy))
 
             Using cmdSelect As New SqlCommand(strSQL, scConnection)
                 cmdSelect.CommandTimeout = 30
@@ -63,9 +63,9 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
 
     Friend Shared Sub FillSort(ByVal dsDataSet As DataSet, ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction)
         Try
-            Const strSELECT As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] FROM [xLicenseServer] ORDER BY "
+            Const strSELECT As String = "SELECT [LicenseServerKey], [LicenseServerValue], [LicenseServerDate] FROM [xLicenseServer]"
             Dim strSQL As String = Nothing
-            strSQL = strSELECT & ValidateOrderBy(strOrderBy)
+            strSQL = strSELECT & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy(strOrderBy))
 
             Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdSelect.CommandTimeout = 30
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
             End If
 
             ' The sort is appended last because ORDER BY must follow the WHERE clause.
-            strSQL += " ORDER BY " & ValidateOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & ValidateOrderBy(strOrderBy)
 
             Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdSelect.CommandTimeout = 30
@@ -220,7 +220,7 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
             End If
 
             ' The sort is appended last because ORDER BY must follow the WHERE clause.
-            strSQL += " ORDER BY " & ValidateOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL += " ORDER BY " & ValidateOrderBy(strOrderBy)
 
             Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdSelect.CommandTimeout = 30
@@ -260,12 +260,12 @@ Partial Friend NotInheritable Class clsDbxLicenseServer
     End Sub
 
     Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
-        ' ORDER BY cannot take a parameter, so this text is pasted into the SQL. Only letters,
-        ' digits, underscore, whitespace, square brackets, commas and periods pass. For example,
-        ' "[LicenseServerDate] DESC, [LicenseServerKey]" is accepted, while text with a quote,
-        ' semicolon, dash or parenthesis is rejected. Null and empty skip the check and come back
-        ' as given.
-        If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+        ' ORDER BY cannot take a parameter, so this text is pasted into the SQL. Only a
+        ' comma-separated list of column names, each optionally followed by ASC or DESC, passes.
+        ' For example, "[LicenseServerDate] DESC, [LicenseServerKey]" is accepted, while text with
+        ' a quote, semicolon, dash, parenthesis or further word is rejected. Null and empty skip
+        ' the check and come back as given; the callers then leave out ORDER BY.
+        If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
         End If
         Return strOrderBy
