@@ -2,17 +2,18 @@ Partial Friend NotInheritable Class clsDbxLicenses
 
 #Region "Collection Classes"
     ''' <summary>
-    ''' Lets a sort expression through only if it has nothing but letters, digits, underscores,
-    ''' whitespace, square brackets, commas and periods. For example, "[LicenseDate] DESC,
-    ''' [LicenseKey]" passes, but quotes, semicolons, hyphens and parentheses make it throw. Nothing
-    ''' is returned unchanged, and an empty string also matches the pattern.
+    ''' Lets a sort expression through only if it is a comma-separated list of column names, each
+    ''' optionally followed by ASC or DESC. For example, "[LicenseDate] DESC, [LicenseKey]"
+    ''' passes, but quotes, semicolons, hyphens, parentheses and further words make it throw.
+    ''' Nothing is returned unchanged, and an empty string also matches the pattern; the callers
+    ''' leave out ORDER BY for either.
     ''' </summary>
     Private Shared Function SafeOrderBy(ByVal strOrderBy As System.String) As System.String
         If strOrderBy Is Nothing Then Return strOrderBy
         ' Every caller runs this inside its Try block, so this exception reaches the caller
         ' wrapped in a second ApplicationException that carries the calling method's message
         ' prefix.
-        If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+        If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
         Return strOrderBy
     End Function
 
@@ -194,7 +195,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
         Try
             Dim strSql As String
 
-            strSql = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses] ORDER BY " & SafeOrderBy(strOrderBy)
+            strSql = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & SafeOrderBy(strOrderBy))
 
             Using sqlCnxn As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
                 sqlCnxn.Open()
@@ -290,7 +291,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
 
             ' The ORDER BY must be appended after the WHERE clause for the statement to be valid
             ' SQL.
-            strSql &= " ORDER BY " & SafeOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & SafeOrderBy(strOrderBy)
 
             Using sqlCnxn As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
                 sqlCnxn.Open()
@@ -392,7 +393,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
             If lstWhereFields.Count > 0 Then strSql &= " WHERE " & Join(lstWhereFields.ToArray, " AND ")
 
             ' This goes after the WHERE clause for the same reason as in the other sorted methods.
-            strSql &= " ORDER BY " & SafeOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & SafeOrderBy(strOrderBy)
 
             Using sqlCnxn As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
                 sqlCnxn.Open()
@@ -468,7 +469,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
         Try
             Dim strSql As String
 
-            strSql = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses] WHERE [LicenseKey] = @LicenseKey ORDER BY " & SafeOrderBy(strOrderBy)
+            strSql = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses] WHERE [LicenseKey] = @LicenseKey" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & SafeOrderBy(strOrderBy))
 
             Using sqlCnxn As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
                 sqlCnxn.Open()
@@ -544,7 +545,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
         Try
             Dim strSql As String
 
-            strSql = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses] ORDER BY " & SafeOrderBy(strOrderBy)
+            strSql = "SELECT [LicenseKey], [LicenseValue], [LicenseDate] FROM [xLicenses]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & SafeOrderBy(strOrderBy))
 
             Using sqlCnxn As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
                 sqlCnxn.Open()
@@ -639,7 +640,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
 
             If lstWhereFields.Count > 0 Then strSql &= " WHERE " & Join(lstWhereFields.ToArray, " AND ")
 
-            strSql &= " ORDER BY " & SafeOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & SafeOrderBy(strOrderBy)
 
             Using sqlCnxn As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
                 sqlCnxn.Open()
@@ -742,7 +743,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
 
             If lstWhereFields.Count > 0 Then strSql &= " WHERE " & Join(lstWhereFields.ToArray, " AND ")
 
-            strSql &= " ORDER BY " & SafeOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & SafeOrderBy(strOrderBy)
 
             Using sqlCnxn As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
                 sqlCnxn.Open()
