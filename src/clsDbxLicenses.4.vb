@@ -5,14 +5,15 @@ Partial Friend NotInheritable Class clsDbxLicenses
 
     ''' <summary>
     ''' Checks a caller-supplied ORDER BY list before it is pasted into the SQL text, because sort
-    ''' columns cannot be sent as parameters. Only word characters, square brackets, dots,
-    ''' whitespace and commas pass. For example, "[LicenseDate] DESC, LicenseKey" is accepted, but
-    ''' anything containing quotes, semicolons, parentheses or hyphens is refused.
+    ''' columns cannot be sent as parameters. Only a comma-separated list of column names, each
+    ''' optionally followed by ASC or DESC, passes. For example, "[LicenseDate] DESC, LicenseKey"
+    ''' is accepted, but anything containing quotes, semicolons, parentheses, hyphens or further
+    ''' words is refused. Nothing or a blank list passes, and the callers leave out ORDER BY.
     ''' </summary>
     Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
 
         'Only allow column names, brackets, dots, commas and sort keywords
-        If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\.\s,]*$") Then
+        If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
             ' Every caller calls this inside its own Try. The caller therefore receives this
             ' exception wrapped in a second ApplicationException, with this one as InnerException.
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -91,7 +92,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
                       "[LicenseValue], " &
                       "[LicenseDate] " &
                  "FROM [xLicenses] " &
-                "ORDER BY " & ValidateOrderBy(strOrderBy)
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & ValidateOrderBy(strOrderBy))
 
             Using SqlCmd As New SqlCommand(strSQL, scConnection)
 
@@ -216,7 +217,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
                 strSQL &= " WHERE " & Join(aList.ToArray, " AND ")
             End If
             ' Must stay after the WHERE text, because SQL requires ORDER BY to follow WHERE.
-            strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
 
             Using SqlCmd As New SqlCommand(strSQL, scConnection)
 
@@ -351,7 +352,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
             If aList.Count > 0 Then
                 strSQL &= " WHERE " & Join(aList.ToArray, " AND ")
             End If
-            strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
 
             Using SqlCmd As New SqlCommand(strSQL, scConnection)
 
@@ -446,7 +447,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
                       "[LicenseDate] " & _
                  "FROM [xLicenses] " & _
                 "WHERE [LicenseKey] = @LicenseKey " & _
-                "ORDER BY " & ValidateOrderBy(strOrderBy)
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & ValidateOrderBy(strOrderBy))
 
             Using SqlCmd As New SqlCommand(strSQL, scConnection)
 
@@ -945,7 +946,7 @@ Partial Friend NotInheritable Class clsDbxLicenses
                       "[LicenseValue], " & _
                       "[LicenseDate] " & _
                  "FROM [xLicenses] " & _
-                "ORDER BY " & ValidateOrderBy(strOrderBy)
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", "ORDER BY " & ValidateOrderBy(strOrderBy))
 
             Using SqlCmd As New SqlCommand(strSQL, scConnection, stTransaction)
 
