@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
             End If
 
             ' Add the ORDER BY clause
-            strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             ' When scConnection has a pending local transaction, stTransaction must be that
             ' transaction or execution throws. Nothing is accepted only when no transaction is
@@ -209,7 +209,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
             End If
 
             ' Add the ORDER BY clause
-            strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSqlStatement, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 30
@@ -510,7 +510,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
             Dim strSqlStatement As String
 
             ' Generate the SQL statement
-            strSqlStatement = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] ORDER BY " & CheckOrderBy(strOrderBy)
+            strSqlStatement = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
             ' The ORDER BY text has already been checked when the statement was built, so a
             ' rejected sort throws before any connection is opened.
@@ -634,7 +634,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
             End If
 
             ' Add the ORDER BY clause
-            strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -765,7 +765,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
             End If
 
             ' Add the ORDER BY clause
-            strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -856,7 +856,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
             Dim strSqlStatement As String
 
             ' Generate the SQL statement
-            strSqlStatement = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] WHERE [PrivilegeID] = @PrivilegeID ORDER BY " & CheckOrderBy(strOrderBy)
+            strSqlStatement = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] WHERE [PrivilegeID] = @PrivilegeID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -942,7 +942,7 @@ Partial Friend NotInheritable Class clsDbxPrivileges
             Dim strSqlStatement As String
 
             ' Generate the SQL statement
-            strSqlStatement = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges] ORDER BY " & CheckOrderBy(strOrderBy)
+            strSqlStatement = "SELECT [PrivilegeID], [PrivilegeLevel], [PrivilegeDescription] FROM [xPrivileges]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
             ' The connection is not closed here, for the same reason as in Fill with a connection.
             Using cmdCommand As New SqlCommand(strSqlStatement, scConnection)
@@ -971,10 +971,11 @@ Partial Friend NotInheritable Class clsDbxPrivileges
     '''   commas, dots and sort keywords.
     ''' </summary>
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-        ' Accepts only word characters, whitespace, square brackets, dots and commas. For example,
-        ' "[PrivilegeLevel] DESC, PrivilegeID" passes, while any text with quotes, semicolons,
-        ' parentheses or hyphens throws. Nothing is returned without a check.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\]\.,]*$") Then
+        ' Accepts only a comma-separated list of column names, each optionally followed by ASC or
+        ' DESC. For example, "[PrivilegeLevel] DESC, PrivilegeID" passes, while any text with
+        ' quotes, semicolons, parentheses, hyphens or further words throws. Nothing is returned
+        ' without a check; the callers leave out ORDER BY for Nothing or blank text.
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
         ' The text is returned exactly as given, not rebuilt, so whatever matches the pattern goes
