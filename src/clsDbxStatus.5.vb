@@ -51,13 +51,13 @@ Partial Friend NotInheritable Class clsDbxStatus
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection, ByVal stTransaction As System.Data.SqlClient.SqlTransaction) As clsDtxStatus
 
         Try
-            ' The pattern allows only word characters, whitespace, square brackets, commas and
-            ' periods. So "[StatusName] DESC, StatusID" passes, while text with a quote,
-            ' semicolon, parenthesis or dash is refused. Appending "" turns Nothing into an empty
-            ' string, and the empty string also matches. An empty or Nothing sort therefore
-            ' reaches the server as a bare ORDER BY and fails there.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
-            Dim strSQL As String = "SELECT [StatusID], [StatusName] FROM [xStatus] ORDER BY " & strOrderBy
+            ' The pattern allows only a comma-separated list of column names, each optionally
+            ' followed by ASC or DESC. So "[StatusName] DESC, StatusID" passes, while text with a
+            ' quote, semicolon, parenthesis, dash or further word is refused. Appending "" turns
+            ' Nothing into an empty string, and the empty string also matches. An empty or
+            ' Nothing sort therefore leaves out ORDER BY.
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+            Dim strSQL As String = "SELECT [StatusID], [StatusName] FROM [xStatus]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmSelect As New System.Data.SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmSelect.CommandTimeout = 30
@@ -147,8 +147,8 @@ Partial Friend NotInheritable Class clsDbxStatus
             If aryWhere.Count > 0 Then strSQL &= " WHERE " & Join(aryWhere.ToArray, " AND ")
             ' The sort text is checked after the WHERE clause is built but before the command is
             ' created. A refused sort never reaches the server.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using cmSelect As New System.Data.SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmSelect.CommandTimeout = 30
                 cmSelect.Parameters.AddRange(aspParams)
@@ -237,8 +237,8 @@ Partial Friend NotInheritable Class clsDbxStatus
                 End If
             Next spThisParam
             If aryWhere.Count > 0 Then strSQL &= " WHERE " & Join(aryWhere.ToArray, " AND ")
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using cmSelect As New System.Data.SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmSelect.CommandTimeout = 30
                 cmSelect.Parameters.AddRange(aspParams)
@@ -297,8 +297,8 @@ Partial Friend NotInheritable Class clsDbxStatus
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection, ByVal stTransaction As System.Data.SqlClient.SqlTransaction, ByVal lngStatusID As Long) As clsDtxStatus
 
         Try
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
-            Dim strSQL As String = "SELECT [StatusID], [StatusName] FROM [xStatus] WHERE [StatusID] = @StatusID ORDER BY " & strOrderBy
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+            Dim strSQL As String = "SELECT [StatusID], [StatusName] FROM [xStatus] WHERE [StatusID] = @StatusID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmSelect As New System.Data.SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmSelect.CommandTimeout = 30
@@ -361,9 +361,9 @@ Partial Friend NotInheritable Class clsDbxStatus
 
         Try
             ' Same pattern as the other sort overloads: an empty or Nothing sort passes here and
-            ' is rejected by the server.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
-            Dim strSQL As String = "SELECT [StatusID], [StatusName] FROM [xStatus] ORDER BY " & strOrderBy
+            ' leaves out ORDER BY.
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+            Dim strSQL As String = "SELECT [StatusID], [StatusName] FROM [xStatus]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cmSelect As New System.Data.SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmSelect.CommandTimeout = 30
@@ -440,8 +440,8 @@ Partial Friend NotInheritable Class clsDbxStatus
                 aryWhere.Add("[" & spThisParam.ParameterName.Trim(Char.Parse("@")) & "] = " & spThisParam.ParameterName)
             Next spThisParam
             If aryWhere.Count > 0 Then strSQL &= " WHERE " & Join(aryWhere.ToArray, " AND ")
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using cmSelect As New System.Data.SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmSelect.CommandTimeout = 30
                 cmSelect.Parameters.AddRange(aspParams)
@@ -525,8 +525,8 @@ Partial Friend NotInheritable Class clsDbxStatus
                 End If
             Next spThisParam
             If aryWhere.Count > 0 Then strSQL &= " WHERE " & Join(aryWhere.ToArray, " AND ")
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             Using cmSelect As New System.Data.SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmSelect.CommandTimeout = 30
                 cmSelect.Parameters.AddRange(aspParams)
