@@ -123,17 +123,17 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 				End If
 			Next
 			If (sWhere.Count > 0) Then sSQL &= " WHERE " & Join(sWhere.ToArray(), " AND ")
-			' The sort text is concatenated into the SQL, so only word characters, whitespace,
-			' brackets, commas and dots are accepted. "SuburbName DESC" or "[SuburbName],
-			' [SuburbID]" pass. Anything with a quote, semicolon, dash or parenthesis does not.
+			' The sort text is concatenated into the SQL, so only a comma-separated list of column
+			' names, each optionally followed by ASC or DESC, is accepted. "SuburbName DESC" or
+			' "[SuburbName], [SuburbID]" pass. Anything with a quote, semicolon, dash, parenthesis
+			' or further word does not.
 			' The resulting ArgumentException still reaches the caller wrapped in an
 			' ApplicationException.
-			If (strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$")) Then
+			If (strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)) Then
 				Throw New System.ArgumentException("Invalid sort expression.", "strOrderBy")
 			End If
-			' A null or empty sort expression passes the check but leaves nothing after ORDER BY,
-			' so the server rejects the statement and the caller gets the wrapped error.
-			sSQL &= " ORDER BY " & strOrderBy
+			' A null or empty sort expression passes the check and leaves out ORDER BY.
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSQL &= " ORDER BY " & strOrderBy
 
 			'   Create & open connection...
 			Using cnCon As System.Data.SqlClient.SqlConnection = New System.Data.SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -247,10 +247,10 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 		Try
 
 			'   Get SQL command...
-			If (strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$")) Then
+			If (strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)) Then
 				Throw New System.ArgumentException("Invalid sort expression.", "strOrderBy")
 			End If
-			sSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs] WHERE [SuburbID] = @SuburbID ORDER BY " & strOrderBy
+			sSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs] WHERE [SuburbID] = @SuburbID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			'   Create & open connection...
 			Using cnCon As System.Data.SqlClient.SqlConnection = New System.Data.SqlClient.SqlConnection(mdlDeclarations.g_strConnectionString)
@@ -770,12 +770,11 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 		Try
 
 			'   Get SQL command...
-			If (strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$")) Then
+			If (strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)) Then
 				Throw New System.ArgumentException("Invalid sort expression.", "strOrderBy")
 			End If
-			' A null or empty strOrderBy leaves nothing after ORDER BY, so the statement fails at
-			' the server.
-			sSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs] ORDER BY " & strOrderBy
+			' A null or empty strOrderBy leaves out ORDER BY.
+			sSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			'   Create command that links to open connection...
 			Using scCmd = New System.Data.SqlClient.SqlCommand(sSQL, scConnection)
@@ -882,10 +881,10 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 			' The WHERE clause has to precede ORDER BY in the statement text, which this build
 			' order keeps.
 			If (sWhere.Count > 0) Then sSQL &= " WHERE " & Join(sWhere.ToArray(), " AND ")
-			If (strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$")) Then
+			If (strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)) Then
 				Throw New System.ArgumentException("Invalid sort expression.", "strOrderBy")
 			End If
-			sSQL &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then sSQL &= " ORDER BY " & strOrderBy
 
 			'   Create command that links to open connection...
 			Using scCmd = New System.Data.SqlClient.SqlCommand(sSQL, scConnection)
