@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 
             ' The sort text is concatenated because ORDER BY cannot take a column name as a
             ' parameter. ValidateOrderBy limits which characters can appear in it.
-            strSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs] ORDER BY " & ValidateOrderBy6(strOrderBy)
+            strSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy6(strOrderBy))
 
             Using oConnection As New SqlConnection(g_strConnectionString)
                 oConnection.Open()
@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the conditions
             ' have been joined.
-            strSQL &= " ORDER BY " & ValidateOrderBy6(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & ValidateOrderBy6(strOrderBy)
 
             Using oConnection As New SqlConnection(g_strConnectionString)
                 oConnection.Open()
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Appended after the WHERE clause so that the sort applies to the filtered rows.
-            strSQL &= " ORDER BY " & ValidateOrderBy6(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & ValidateOrderBy6(strOrderBy)
 
             Using oConnection As New SqlConnection(g_strConnectionString)
                 oConnection.Open()
@@ -418,7 +418,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 
             Dim strSQL As String
 
-            strSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs] WHERE [SuburbID] = @SuburbID ORDER BY " & ValidateOrderBy6(strOrderBy)
+            strSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs] WHERE [SuburbID] = @SuburbID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy6(strOrderBy))
 
             Using oConnection As New SqlConnection(g_strConnectionString)
                 oConnection.Open()
@@ -482,7 +482,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 
             Dim strSQL As String
 
-            strSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs] ORDER BY " & ValidateOrderBy6(strOrderBy)
+            strSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy6(strOrderBy))
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection)
                 cmdCommand.CommandTimeout = 30
@@ -558,7 +558,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
             Next
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            strSQL &= " ORDER BY " & ValidateOrderBy6(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & ValidateOrderBy6(strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection)
                 cmdCommand.CommandTimeout = 30
@@ -642,7 +642,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
             Next
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            strSQL &= " ORDER BY " & ValidateOrderBy6(strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & ValidateOrderBy6(strOrderBy)
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection)
                 cmdCommand.CommandTimeout = 30
@@ -701,7 +701,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 
             Dim strSQL As String
 
-            strSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs] WHERE [SuburbID] = @SuburbID ORDER BY " & ValidateOrderBy6(strOrderBy)
+            strSQL = "SELECT [SuburbID], [SuburbName] FROM [xSuburbs] WHERE [SuburbID] = @SuburbID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy6(strOrderBy))
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection)
                 cmdCommand.CommandTimeout = 30
@@ -727,11 +727,11 @@ Partial Friend NotInheritable Class clsDbxSuburbs
     Private Shared Function ValidateOrderBy6(ByVal strOrderBy As String) As String
         ' Null or empty input is returned as it is, without the pattern check.
         If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
-        ' The pattern admits only letters, digits, underscore, whitespace, square brackets, commas
-        ' and dots. "[SuburbName] DESC, SuburbID" passes, but any semicolon, quote, dash or
-        ' parenthesis is rejected before the text is added to the SQL. In .NET, \w and \s also
-        ' match non-ASCII letters and line breaks.
-        If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+        ' The pattern admits only a comma-separated list of column names, each optionally followed
+        ' by ASC or DESC. "[SuburbName] DESC, SuburbID" passes, but any semicolon, quote, dash,
+        ' parenthesis or further word is rejected before the text is added to the SQL. In .NET,
+        ' \w and \s also match non-ASCII letters and line breaks.
+        If Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
         Return strOrderBy
     End Function
 
