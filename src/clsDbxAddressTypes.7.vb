@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
       ' strOrderBy is appended as raw text, not as a parameter. It must already be valid ORDER BY
       ' syntax, such as "[AddressTypeName] ASC", and naming a column outside the three selected
       ' ones still works only if it exists in the table.
-      sbSQL = sbSQL & " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then sbSQL = sbSQL & " ORDER BY " & strOrderBy
 
       Using sccCommand As New SqlCommand(sbSQL, scConnection)
 
@@ -216,7 +216,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
         sbSQL = sbSQL & " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
-      sbSQL = sbSQL & " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then sbSQL = sbSQL & " ORDER BY " & strOrderBy
 
       Using sccCommand As New SqlCommand(sbSQL, scConnection)
 
@@ -283,7 +283,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
       Dim sbSQL As String
 
       sbSQL = "SELECT [AddressTypeID], [AddressTypeName], [AddressTypeShow] FROM [xAddressTypes] WHERE [AddressTypeID] = @AddressTypeID"
-      sbSQL = sbSQL & " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then sbSQL = sbSQL & " ORDER BY " & strOrderBy
 
       Using sccCommand As New SqlCommand(sbSQL, scConnection)
 
@@ -354,7 +354,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
       Dim sbSQL As String
 
       sbSQL = "SELECT [AddressTypeID], [AddressTypeName], [AddressTypeShow] FROM [xAddressTypes]"
-      sbSQL = sbSQL & " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then sbSQL = sbSQL & " ORDER BY " & strOrderBy
 
       Using sccCommand As New SqlCommand(sbSQL, scConnection, stTransaction)
 
@@ -448,7 +448,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
         sbSQL = sbSQL & " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
-      sbSQL = sbSQL & " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then sbSQL = sbSQL & " ORDER BY " & strOrderBy
 
       Using sccCommand As New SqlCommand(sbSQL, scConnection, stTransaction)
 
@@ -551,7 +551,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
         sbSQL = sbSQL & " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
-      sbSQL = sbSQL & " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then sbSQL = sbSQL & " ORDER BY " & strOrderBy
 
       Using sccCommand As New SqlCommand(sbSQL, scConnection, stTransaction)
 
