@@ -100,7 +100,7 @@ Partial Class frmItemAddEdit
         Me.btnWarranty = New Infragistics.Win.Misc.UltraButton()
         Me.UltraLabel6 = New Infragistics.Win.Misc.UltraLabel()
         Me.chkIsTaxable = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
-        Me.chkItemInactive = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.chkItemActive = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.btnItemLeadTime = New Infragistics.Win.Misc.UltraButton()
         Me.UltraLabel9 = New Infragistics.Win.Misc.UltraLabel()
         Me.cboItemLeadTime = New Infragistics.Win.UltraWinGrid.UltraCombo()
@@ -123,7 +123,7 @@ Partial Class frmItemAddEdit
         CType(Me.cboItemType, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.txtItemPrice, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.chkIsTaxable, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.chkItemInactive, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkItemActive, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.cboItemLeadTime, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.cboItemWarranty, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.epError, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -335,7 +335,7 @@ Partial Class frmItemAddEdit
         Me.Panel2.Controls.Add(Me.btnWarranty)
         Me.Panel2.Controls.Add(Me.UltraLabel6)
         Me.Panel2.Controls.Add(Me.chkIsTaxable)
-        Me.Panel2.Controls.Add(Me.chkItemInactive)
+        Me.Panel2.Controls.Add(Me.chkItemActive)
         Me.Panel2.Controls.Add(Me.btnItemLeadTime)
         Me.Panel2.Controls.Add(Me.UltraLabel9)
         Me.Panel2.Controls.Add(Me.cboItemLeadTime)
@@ -502,15 +502,15 @@ Partial Class frmItemAddEdit
         Me.chkIsTaxable.TabIndex = 12
         Me.chkIsTaxable.Text = "Is Taxable"
         '
-        'chkItemInactive
+        'chkItemActive
         '
-        Me.chkItemInactive.Checked = True
-        Me.chkItemInactive.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkItemInactive.Location = New System.Drawing.Point(5, 191)
-        Me.chkItemInactive.Name = "chkItemInactive"
-        Me.chkItemInactive.Size = New System.Drawing.Size(96, 20)
-        Me.chkItemInactive.TabIndex = 13
-        Me.chkItemInactive.Text = "Item Active"
+        Me.chkItemActive.Checked = True
+        Me.chkItemActive.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkItemActive.Location = New System.Drawing.Point(5, 191)
+        Me.chkItemActive.Name = "chkItemActive"
+        Me.chkItemActive.Size = New System.Drawing.Size(96, 20)
+        Me.chkItemActive.TabIndex = 13
+        Me.chkItemActive.Text = "Item Active"
         '
         'btnItemLeadTime
         '
@@ -730,7 +730,7 @@ Partial Class frmItemAddEdit
         CType(Me.cboItemType, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.txtItemPrice, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.chkIsTaxable, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.chkItemInactive, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkItemActive, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.cboItemLeadTime, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.cboItemWarranty, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.epError, System.ComponentModel.ISupportInitialize).EndInit()
@@ -747,7 +747,7 @@ Partial Class frmItemAddEdit
     Friend WithEvents UltraLabel9 As Infragistics.Win.Misc.UltraLabel
     Friend WithEvents cboItemSupplier As Infragistics.Win.UltraWinGrid.UltraCombo
     Friend WithEvents UltraLabel8 As Infragistics.Win.Misc.UltraLabel
-    Friend WithEvents chkItemInactive As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkItemActive As Infragistics.Win.UltraWinEditors.UltraCheckEditor
     Friend WithEvents txtItemNote As Infragistics.Win.UltraWinEditors.UltraTextEditor
     Friend WithEvents UltraLabel6 As Infragistics.Win.Misc.UltraLabel
     Friend WithEvents UltraLabel4 As Infragistics.Win.Misc.UltraLabel

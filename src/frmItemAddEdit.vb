@@ -102,7 +102,7 @@ Public Class frmItemAddEdit
             Else
                 cboItemType.Value = drowItem.ItemTypeID
             End If
-            chkItemInactive.Checked = drowItem.ItemIsActive
+            chkItemActive.Checked = drowItem.ItemIsActive
             chkIsTaxable.Checked = drowItem.ItemIsTaxable
             If drowItem.IsItemImageNull Then
                 pbProductImage.Image = Nothing
@@ -380,7 +380,7 @@ Public Class frmItemAddEdit
                                             txtItemDescription.Text, _
                                             txtItemPrice.Text, _
                                             txtItemNote.Text, _
-                                            chkItemInactive.Checked, _
+                                            chkItemActive.Checked, _
                                             cboItemSupplier.Value, _
                                             cboItemWarranty.Value, _
                                             cboItemLeadTime.Value, _
@@ -397,7 +397,7 @@ Public Class frmItemAddEdit
                                 txtItemDescription.Text, _
                                 txtItemPrice.Text, _
                                 txtItemNote.Text, _
-                                chkItemInactive.Checked, _
+                                chkItemActive.Checked, _
                                 cboItemSupplier.Value, _
                                 cboItemWarranty.Value, _
                                 cboItemLeadTime.Value, _
