@@ -28,11 +28,11 @@ Partial Class frmLeadTimeAddEdit
         Me.btnSaveExit = New Infragistics.Win.Misc.UltraButton()
         Me.txtLeadTimeDescription = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.UltraLabel2 = New Infragistics.Win.Misc.UltraLabel()
-        Me.chkLeadTimeInactive = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.chkLeadTimeActive = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox()
         Me.epError = New System.Windows.Forms.ErrorProvider(Me.components)
         CType(Me.txtLeadTimeDescription, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.chkLeadTimeInactive, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkLeadTimeActive, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.UltraGroupBox1.SuspendLayout()
         CType(Me.epError, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -73,25 +73,25 @@ Partial Class frmLeadTimeAddEdit
         Me.UltraLabel2.TabIndex = 0
         Me.UltraLabel2.Text = "Lead Time :"
         '
-        'chkLeadTimeInactive
+        'chkLeadTimeActive
         '
-        Me.chkLeadTimeInactive.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.chkLeadTimeActive.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.chkLeadTimeInactive.Checked = True
-        Me.chkLeadTimeInactive.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkLeadTimeInactive.Location = New System.Drawing.Point(86, 46)
-        Me.chkLeadTimeInactive.Name = "chkLeadTimeInactive"
-        Me.chkLeadTimeInactive.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.chkLeadTimeInactive.Size = New System.Drawing.Size(278, 20)
-        Me.chkLeadTimeInactive.TabIndex = 2
-        Me.chkLeadTimeInactive.Text = "Active"
+        Me.chkLeadTimeActive.Checked = True
+        Me.chkLeadTimeActive.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkLeadTimeActive.Location = New System.Drawing.Point(86, 46)
+        Me.chkLeadTimeActive.Name = "chkLeadTimeActive"
+        Me.chkLeadTimeActive.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.chkLeadTimeActive.Size = New System.Drawing.Size(278, 20)
+        Me.chkLeadTimeActive.TabIndex = 2
+        Me.chkLeadTimeActive.Text = "Active"
         '
         'UltraGroupBox1
         '
         Me.UltraGroupBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.UltraGroupBox1.Controls.Add(Me.chkLeadTimeInactive)
+        Me.UltraGroupBox1.Controls.Add(Me.chkLeadTimeActive)
         Me.UltraGroupBox1.Controls.Add(Me.txtLeadTimeDescription)
         Me.UltraGroupBox1.Controls.Add(Me.UltraLabel2)
         Me.UltraGroupBox1.Location = New System.Drawing.Point(12, 12)
@@ -120,7 +120,7 @@ Partial Class frmLeadTimeAddEdit
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Edit Lead Time"
         CType(Me.txtLeadTimeDescription, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.chkLeadTimeInactive, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkLeadTimeActive, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.UltraGroupBox1.ResumeLayout(False)
         Me.UltraGroupBox1.PerformLayout()
@@ -132,7 +132,7 @@ Partial Class frmLeadTimeAddEdit
     Friend WithEvents btnSaveExit As Infragistics.Win.Misc.UltraButton
     Friend WithEvents txtLeadTimeDescription As Infragistics.Win.UltraWinEditors.UltraTextEditor
     Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
-    Friend WithEvents chkLeadTimeInactive As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkLeadTimeActive As Infragistics.Win.UltraWinEditors.UltraCheckEditor
     Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
     Friend WithEvents epError As System.Windows.Forms.ErrorProvider
 End Class

@@ -23,7 +23,7 @@ Public Class frmLeadTimeAddEdit
         If lngLeadTimeID <> -1 Then
             drLeadTime = clsDbqLeadTime.GetDataRow(lngLeadTimeID)
             Me.txtLeadTimeDescription.Text = drLeadTime.LeadTimeDescription
-            Me.chkLeadTimeInactive.Checked = drLeadTime.LeadTimeIsActive
+            Me.chkLeadTimeActive.Checked = drLeadTime.LeadTimeIsActive
         End If
     End Sub
     Private Function ValidateForm() As Boolean
@@ -62,9 +62,9 @@ Public Class frmLeadTimeAddEdit
                 If m_lngLeadTimeID = -1 Then
                     ' The check box reads "Active" and starts checked. Its value is passed to
                     ' Insert and Update unchanged.
-                    clsDbqLeadTime.Insert(Me.txtLeadTimeDescription.Text, Me.chkLeadTimeInactive.Checked)
+                    clsDbqLeadTime.Insert(Me.txtLeadTimeDescription.Text, Me.chkLeadTimeActive.Checked)
                 Else
-                    clsDbqLeadTime.Update(m_lngLeadTimeID, Me.txtLeadTimeDescription.Text, Me.chkLeadTimeInactive.Checked)
+                    clsDbqLeadTime.Update(m_lngLeadTimeID, Me.txtLeadTimeDescription.Text, Me.chkLeadTimeActive.Checked)
                 End If
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             End If
