@@ -28,11 +28,11 @@ Partial Class frmReferralAddEdit
         Me.btnSaveExit = New Infragistics.Win.Misc.UltraButton()
         Me.txtReferralDescription = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.UltraLabel2 = New Infragistics.Win.Misc.UltraLabel()
-        Me.chkReferralInactive = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.chkReferralActive = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox()
         Me.epError = New System.Windows.Forms.ErrorProvider(Me.components)
         CType(Me.txtReferralDescription, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.chkReferralInactive, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkReferralActive, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.UltraGroupBox1.SuspendLayout()
         CType(Me.epError, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -75,25 +75,25 @@ Partial Class frmReferralAddEdit
         Me.UltraLabel2.TabIndex = 0
         Me.UltraLabel2.Text = "Referral :"
         '
-        'chkReferralInactive
+        'chkReferralActive
         '
-        Me.chkReferralInactive.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.chkReferralActive.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.chkReferralInactive.Checked = True
-        Me.chkReferralInactive.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkReferralInactive.Location = New System.Drawing.Point(73, 46)
-        Me.chkReferralInactive.Name = "chkReferralInactive"
-        Me.chkReferralInactive.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.chkReferralInactive.Size = New System.Drawing.Size(291, 20)
-        Me.chkReferralInactive.TabIndex = 2
-        Me.chkReferralInactive.Text = "Active"
+        Me.chkReferralActive.Checked = True
+        Me.chkReferralActive.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkReferralActive.Location = New System.Drawing.Point(73, 46)
+        Me.chkReferralActive.Name = "chkReferralActive"
+        Me.chkReferralActive.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.chkReferralActive.Size = New System.Drawing.Size(291, 20)
+        Me.chkReferralActive.TabIndex = 2
+        Me.chkReferralActive.Text = "Active"
         '
         'UltraGroupBox1
         '
         Me.UltraGroupBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.UltraGroupBox1.Controls.Add(Me.chkReferralInactive)
+        Me.UltraGroupBox1.Controls.Add(Me.chkReferralActive)
         Me.UltraGroupBox1.Controls.Add(Me.txtReferralDescription)
         Me.UltraGroupBox1.Controls.Add(Me.UltraLabel2)
         Me.UltraGroupBox1.Location = New System.Drawing.Point(12, 12)
@@ -124,7 +124,7 @@ Partial Class frmReferralAddEdit
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Add/Edit Referral"
         CType(Me.txtReferralDescription, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.chkReferralInactive, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkReferralActive, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.UltraGroupBox1.ResumeLayout(False)
         Me.UltraGroupBox1.PerformLayout()
@@ -137,7 +137,7 @@ Partial Class frmReferralAddEdit
     Friend WithEvents btnSaveExit As Infragistics.Win.Misc.UltraButton
     Friend WithEvents txtReferralDescription As Infragistics.Win.UltraWinEditors.UltraTextEditor
     Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
-    Friend WithEvents chkReferralInactive As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkReferralActive As Infragistics.Win.UltraWinEditors.UltraCheckEditor
     Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
     Friend WithEvents epError As System.Windows.Forms.ErrorProvider
 End Class

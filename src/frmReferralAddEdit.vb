@@ -13,7 +13,7 @@ Public Class frmReferralAddEdit
         If lngReferralID <> 0 Then
             drData = clsDbqReferral.GetDataRow(lngReferralID)
             txtReferralDescription.Text = drData.ReferralDescription
-            chkReferralInactive.Checked = drData.ReferralIsActive
+            chkReferralActive.Checked = drData.ReferralIsActive
         End If
     End Sub
 
@@ -61,9 +61,9 @@ Public Class frmReferralAddEdit
                 If g_lngReferralID = 0 Then '' New item
                     ' The new ID is stored back, so a later save updates this record instead of
                     ' inserting again.
-                    g_lngReferralID = clsDbqReferral.Insert(txtReferralDescription.Text, chkReferralInactive.Checked)
+                    g_lngReferralID = clsDbqReferral.Insert(txtReferralDescription.Text, chkReferralActive.Checked)
                 Else
-                    clsDbqReferral.Update(g_lngReferralID, txtReferralDescription.Text, chkReferralInactive.Checked)
+                    clsDbqReferral.Update(g_lngReferralID, txtReferralDescription.Text, chkReferralActive.Checked)
                 End If
                 ' Save has no DialogResult of its own, so the dialog closes only here, after
                 ' validation and the save both succeed.
