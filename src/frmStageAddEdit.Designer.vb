@@ -28,11 +28,11 @@ Partial Class frmStageAddEdit
         Me.btnSaveExit = New Infragistics.Win.Misc.UltraButton()
         Me.txtStageDescription = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.UltraLabel2 = New Infragistics.Win.Misc.UltraLabel()
-        Me.chkStageInactive = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.chkStageActive = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox()
         Me.epError = New System.Windows.Forms.ErrorProvider(Me.components)
         CType(Me.txtStageDescription, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.chkStageInactive, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkStageActive, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.UltraGroupBox1.SuspendLayout()
         CType(Me.epError, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -74,25 +74,25 @@ Partial Class frmStageAddEdit
         Me.UltraLabel2.TabIndex = 0
         Me.UltraLabel2.Text = "Stage :"
         '
-        'chkStageInactive
+        'chkStageActive
         '
-        Me.chkStageInactive.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.chkStageActive.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.chkStageInactive.Checked = True
-        Me.chkStageInactive.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkStageInactive.Location = New System.Drawing.Point(66, 46)
-        Me.chkStageInactive.Name = "chkStageInactive"
-        Me.chkStageInactive.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.chkStageInactive.Size = New System.Drawing.Size(298, 20)
-        Me.chkStageInactive.TabIndex = 2
-        Me.chkStageInactive.Text = "Active"
+        Me.chkStageActive.Checked = True
+        Me.chkStageActive.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkStageActive.Location = New System.Drawing.Point(66, 46)
+        Me.chkStageActive.Name = "chkStageActive"
+        Me.chkStageActive.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.chkStageActive.Size = New System.Drawing.Size(298, 20)
+        Me.chkStageActive.TabIndex = 2
+        Me.chkStageActive.Text = "Active"
         '
         'UltraGroupBox1
         '
         Me.UltraGroupBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.UltraGroupBox1.Controls.Add(Me.chkStageInactive)
+        Me.UltraGroupBox1.Controls.Add(Me.chkStageActive)
         Me.UltraGroupBox1.Controls.Add(Me.txtStageDescription)
         Me.UltraGroupBox1.Controls.Add(Me.UltraLabel2)
         Me.UltraGroupBox1.Location = New System.Drawing.Point(12, 12)
@@ -123,7 +123,7 @@ Partial Class frmStageAddEdit
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Add/Edit Stage"
         CType(Me.txtStageDescription, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.chkStageInactive, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkStageActive, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.UltraGroupBox1.ResumeLayout(False)
         Me.UltraGroupBox1.PerformLayout()
@@ -136,7 +136,7 @@ Partial Class frmStageAddEdit
     Friend WithEvents btnSaveExit As Infragistics.Win.Misc.UltraButton
     Friend WithEvents txtStageDescription As Infragistics.Win.UltraWinEditors.UltraTextEditor
     Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
-    Friend WithEvents chkStageInactive As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkStageActive As Infragistics.Win.UltraWinEditors.UltraCheckEditor
     Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
     Friend WithEvents epError As System.Windows.Forms.ErrorProvider
 

@@ -11,7 +11,7 @@ Public Class frmStageAddEdit
         If lngStageID <> 0 Then
             With clsDbqStage.GetDataRow(lngStageID)
                 txtStageDescription.Text = .StageDescription
-                chkStageInactive.Checked = .StageIsActive
+                chkStageActive.Checked = .StageIsActive
             End With
         End If
 
@@ -60,9 +60,9 @@ Public Class frmStageAddEdit
                 ' An ID of zero means the dialog was opened to add a stage. Any other value is the
                 ' stage being edited.
                 If ApplicationVariables.g_lngStageID = 0 Then
-                    clsDatabaseFunctions.StageInsert(txtStageDescription.Text, chkStageInactive.Checked)
+                    clsDatabaseFunctions.StageInsert(txtStageDescription.Text, chkStageActive.Checked)
                 Else
-                    clsDatabaseFunctions.StageUpdate(ApplicationVariables.g_lngStageID, txtStageDescription.Text, chkStageInactive.Checked)
+                    clsDatabaseFunctions.StageUpdate(ApplicationVariables.g_lngStageID, txtStageDescription.Text, chkStageActive.Checked)
                 End If
 
                 ' Setting the result closes the dialog. When validation fails it stays open with
