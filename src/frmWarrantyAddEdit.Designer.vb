@@ -28,11 +28,11 @@ Partial Class frmWarrantyAddEdit
         Me.btnSaveExit = New Infragistics.Win.Misc.UltraButton()
         Me.txtWarrantyDescription = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
         Me.UltraLabel2 = New Infragistics.Win.Misc.UltraLabel()
-        Me.chkWarrantyInactive = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.chkWarrantyActive = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
         Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox()
         Me.epError = New System.Windows.Forms.ErrorProvider(Me.components)
         CType(Me.txtWarrantyDescription, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.chkWarrantyInactive, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkWarrantyActive, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.UltraGroupBox1.SuspendLayout()
         CType(Me.epError, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -74,25 +74,25 @@ Partial Class frmWarrantyAddEdit
         Me.UltraLabel2.TabIndex = 0
         Me.UltraLabel2.Text = "Warranty :"
         '
-        'chkWarrantyInactive
+        'chkWarrantyActive
         '
-        Me.chkWarrantyInactive.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.chkWarrantyActive.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.chkWarrantyInactive.Checked = True
-        Me.chkWarrantyInactive.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.chkWarrantyInactive.Location = New System.Drawing.Point(85, 46)
-        Me.chkWarrantyInactive.Name = "chkWarrantyInactive"
-        Me.chkWarrantyInactive.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.chkWarrantyInactive.Size = New System.Drawing.Size(265, 20)
-        Me.chkWarrantyInactive.TabIndex = 2
-        Me.chkWarrantyInactive.Text = "Is Active"
+        Me.chkWarrantyActive.Checked = True
+        Me.chkWarrantyActive.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkWarrantyActive.Location = New System.Drawing.Point(85, 46)
+        Me.chkWarrantyActive.Name = "chkWarrantyActive"
+        Me.chkWarrantyActive.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.chkWarrantyActive.Size = New System.Drawing.Size(265, 20)
+        Me.chkWarrantyActive.TabIndex = 2
+        Me.chkWarrantyActive.Text = "Is Active"
         '
         'UltraGroupBox1
         '
         Me.UltraGroupBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
-        Me.UltraGroupBox1.Controls.Add(Me.chkWarrantyInactive)
+        Me.UltraGroupBox1.Controls.Add(Me.chkWarrantyActive)
         Me.UltraGroupBox1.Controls.Add(Me.txtWarrantyDescription)
         Me.UltraGroupBox1.Controls.Add(Me.UltraLabel2)
         Me.UltraGroupBox1.Location = New System.Drawing.Point(12, 12)
@@ -123,7 +123,7 @@ Partial Class frmWarrantyAddEdit
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Add/Edit Warranty"
         CType(Me.txtWarrantyDescription, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.chkWarrantyInactive, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkWarrantyActive, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.UltraGroupBox1.ResumeLayout(False)
         Me.UltraGroupBox1.PerformLayout()
@@ -135,7 +135,7 @@ Partial Class frmWarrantyAddEdit
     Friend WithEvents btnSaveExit As Infragistics.Win.Misc.UltraButton
     Friend WithEvents txtWarrantyDescription As Infragistics.Win.UltraWinEditors.UltraTextEditor
     Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
-    Friend WithEvents chkWarrantyInactive As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkWarrantyActive As Infragistics.Win.UltraWinEditors.UltraCheckEditor
     Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
     Friend WithEvents epError As System.Windows.Forms.ErrorProvider
 End Class

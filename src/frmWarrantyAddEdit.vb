@@ -30,7 +30,7 @@ Public Class frmWarrantyAddEdit
         If m_lngWarrantyID = -1 Then Exit Sub
         dr = clsDbqWarranty.GetDataRow(lngWarrantyID)
         txtWarrantyDescription.Text = dr.WarrantyDescription
-        chkWarrantyInactive.Checked = dr.WarrantyIsActive
+        chkWarrantyActive.Checked = dr.WarrantyIsActive
     End Sub
 
     Private Function ValidateForm() As Boolean
@@ -82,9 +82,9 @@ Public Class frmWarrantyAddEdit
                 If m_lngWarrantyID = -1 Then
                     ' The check box is captioned "Is Active", so Checked is passed as the active
                     ' flag.
-                    Call clsDbqWarranty.Insert(txtWarrantyDescription.Text, chkWarrantyInactive.Checked)
+                    Call clsDbqWarranty.Insert(txtWarrantyDescription.Text, chkWarrantyActive.Checked)
                 Else
-                    Call clsDbqWarranty.Update(m_lngWarrantyID, txtWarrantyDescription.Text, chkWarrantyInactive.Checked)
+                    Call clsDbqWarranty.Update(m_lngWarrantyID, txtWarrantyDescription.Text, chkWarrantyActive.Checked)
                 End If
 
                 ' Setting DialogResult closes the dialog. On failed validation or a save error it
