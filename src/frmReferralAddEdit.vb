@@ -20,7 +20,7 @@ Public Class frmReferralAddEdit
     Private Function ValidateForm() As Boolean
 
         Dim blnReturn As Boolean = True
-        Dim drPayment As clsDbqReferral.clsDrqReferral
+        Dim drReferral As clsDbqReferral.clsDrqReferral
 
         Try
 
@@ -31,11 +31,11 @@ Public Class frmReferralAddEdit
                 blnReturn = False
             Else
 
-                drPayment = clsDbqReferral.GetDataRow(New SqlClient.SqlParameter() {clsDbqReferral.ParamReferralDescription(txtReferralDescription.Text)})
+                drReferral = clsDbqReferral.GetDataRow(New SqlClient.SqlParameter() {clsDbqReferral.ParamReferralDescription(txtReferralDescription.Text)})
                 ' An existing match only counts as a duplicate when it belongs to another
                 ' referral, so saving an edit with its own description passes; for a new record
                 ' the ID is 0 and any match blocks it.
-                If Not drPayment Is Nothing AndAlso drPayment.ReferralID <> g_lngReferralID Then
+                If Not drReferral Is Nothing AndAlso drReferral.ReferralID <> g_lngReferralID Then
                     SetClearError(txtReferralDescription, "Referral description already exists.")
                     txtReferralDescription.Focus()
                     txtReferralDescription.SelectAll()
