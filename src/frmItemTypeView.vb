@@ -49,7 +49,7 @@ Public Class frmItemTypeView
         dg.DisplayLayout.Bands(0).Columns("ItemTypeName").Header.Caption = "Item Type"
     End Sub
 
-    Private Sub frmDepartmentView_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmItemTypeView_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         PopulateDG()
     End Sub
 
