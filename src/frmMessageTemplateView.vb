@@ -69,7 +69,7 @@ Public Class frmMessageTemplateView
         End If
     End Sub
 
-    Private Sub frmDepartmentView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMessageTemplateView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadTemplateType()
         PopulateDG()
         Me.dg.Focus()
