@@ -64,7 +64,7 @@ Public Class frmDatabaseConfiguration
 
 #Region "Event handlers"
 
-    Private Sub frmConfiguration_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub frmDatabaseConfiguration_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
         Try
             LoadDatabaseTab()
