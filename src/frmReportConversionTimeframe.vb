@@ -1,5 +1,5 @@
 Public Class frmReportConversionTimeframe
-    Private Sub frmReportQuote_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmReportConversionTimeframe_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Start defaults to a week before today.
         Me.dtPkStartDate.Value = DateAndTime.Today.AddDays(-7)
 
