@@ -27,7 +27,7 @@ Public Class frmConfigurationView
         dg.DisplayLayout.Bands(0).Columns(2).Width = 100
     End Sub
 
-    Private Sub frmConfigurations_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmConfigurationView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         PopulateDG(txtKey.Text, txtValue.Text, txtPC.Text)
         dg.Focus()
     End Sub
