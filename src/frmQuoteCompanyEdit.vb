@@ -32,7 +32,7 @@ Public Class frmQuoteCompanyEdit
     ''' that exists in its rows. For a new company only the combo is filled and the grids stay
     ''' empty.
     ''' </summary>
-    Private Sub frmCompanyEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmQuoteCompanyEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Populate Combo
         Call PopulateCompanyType()
         If m_lngCompanyID <> -1 Then
