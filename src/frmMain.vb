@@ -91,7 +91,7 @@ Public Class frmMain
 
 #Region " Form event handlers " ' -------------------------------------
 
-    Private Sub frmMainQuote_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Replaces the designer caption with the assembly title.
         Me.Text = My.Application.Info.Title
@@ -290,7 +290,7 @@ Public Class frmMain
 
 #End Region
 
-    Private Sub frmMainQuote_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub frmMain_Resize(sender As Object, e As EventArgs) Handles Me.Resize
 
     End Sub
 
