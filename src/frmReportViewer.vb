@@ -283,8 +283,8 @@ Public Class frmReportViewer
 
 #Region "Form Events"
 
-    'frmCrystalReportViewer_Load
-    Private Sub frmCrystalReportViewer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    'frmReportViewer_Load
+    Private Sub frmReportViewer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' Errors from binding or refreshing the viewer go to ExceptionHandler instead of leaving
         ' the form.
@@ -303,8 +303,8 @@ Public Class frmReportViewer
 
     End Sub
 
-    'frmCrystalReportViewer_FormClosing
-    Private Sub frmCrystalReportViewer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    'frmReportViewer_FormClosing
+    Private Sub frmReportViewer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The Nothing check stops a second dispose when ExportQuoteReportToDisk has already
         ' released the document.
         If m_rdReport IsNot Nothing Then m_rdReport.Dispose()
