@@ -173,7 +173,7 @@ Public Class UgSelectionPreserve
 #End Region
 
 #Region " Event Handlers "
-    Private Sub ugDisplay_AfterRowActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles m_ugGrid.AfterRowActivate
+    Private Sub m_ugGrid_AfterRowActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles m_ugGrid.AfterRowActivate
         Try
             ' Activations during Populate are ignored unless the ID is -1. When the active row or
             ' its ID cell cannot be read, the previous ID is kept.
