@@ -39,8 +39,8 @@ Public Class frmAttachmentTypeView
                 ' Cleared before the dialog; after OK, whatever value the dialog leaves here
                 ' becomes the reselected row.
                 g_lngAttachmentTypeID = 0
-                Using frmProduct As New frmAttachmentTypeEdit
-                    dlgResult = frmProduct.ShowDialog()
+                Using frmEdit As New frmAttachmentTypeEdit
+                    dlgResult = frmEdit.ShowDialog()
                 End Using
                 If dlgResult = Windows.Forms.DialogResult.OK Then
                     PopulateDG(txtType.Text)
@@ -51,8 +51,8 @@ Public Class frmAttachmentTypeView
                 If dg.ActiveRow Is Nothing Then Exit Sub
                 ' The edited ID comes from the selection tracker, not from the active row.
                 g_lngAttachmentTypeID = uspGrid.SelectedID
-                Using frmProduct As New frmAttachmentTypeEdit
-                    dlgResult = frmProduct.ShowDialog()
+                Using frmEdit As New frmAttachmentTypeEdit
+                    dlgResult = frmEdit.ShowDialog()
                 End Using
                 If dlgResult = Windows.Forms.DialogResult.OK Then
                     PopulateDG(txtType.Text)
