@@ -43,8 +43,8 @@ Partial Class frmReportQuoteByEmployee
         Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox()
         Me.cboEmployee = New Infragistics.Win.UltraWinGrid.UltraCombo()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.lblMonth = New System.Windows.Forms.Label()
-        Me.lblYear = New System.Windows.Forms.Label()
+        Me.lblStartDate = New System.Windows.Forms.Label()
+        Me.lblEndDate = New System.Windows.Forms.Label()
         Me.dtPkEndDate = New System.Windows.Forms.DateTimePicker()
         Me.dtPkStartDate = New System.Windows.Forms.DateTimePicker()
         Me.UltraExplorerBar1 = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar()
@@ -94,8 +94,8 @@ Partial Class frmReportQuoteByEmployee
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.UltraGroupBox1.Controls.Add(Me.cboEmployee)
         Me.UltraGroupBox1.Controls.Add(Me.Label1)
-        Me.UltraGroupBox1.Controls.Add(Me.lblMonth)
-        Me.UltraGroupBox1.Controls.Add(Me.lblYear)
+        Me.UltraGroupBox1.Controls.Add(Me.lblStartDate)
+        Me.UltraGroupBox1.Controls.Add(Me.lblEndDate)
         Me.UltraGroupBox1.Controls.Add(Me.dtPkEndDate)
         Me.UltraGroupBox1.Controls.Add(Me.dtPkStartDate)
         Me.UltraGroupBox1.Location = New System.Drawing.Point(3, 44)
@@ -176,23 +176,23 @@ Partial Class frmReportQuoteByEmployee
         Me.Label1.TabIndex = 4
         Me.Label1.Text = "Employee:"
         '
-        'lblMonth
+        'lblStartDate
         '
-        Me.lblMonth.AutoSize = True
-        Me.lblMonth.Location = New System.Drawing.Point(12, 22)
-        Me.lblMonth.Name = "lblMonth"
-        Me.lblMonth.Size = New System.Drawing.Size(58, 13)
-        Me.lblMonth.TabIndex = 0
-        Me.lblMonth.Text = "Start Date:"
+        Me.lblStartDate.AutoSize = True
+        Me.lblStartDate.Location = New System.Drawing.Point(12, 22)
+        Me.lblStartDate.Name = "lblStartDate"
+        Me.lblStartDate.Size = New System.Drawing.Size(58, 13)
+        Me.lblStartDate.TabIndex = 0
+        Me.lblStartDate.Text = "Start Date:"
         '
-        'lblYear
+        'lblEndDate
         '
-        Me.lblYear.AutoSize = True
-        Me.lblYear.Location = New System.Drawing.Point(337, 22)
-        Me.lblYear.Name = "lblYear"
-        Me.lblYear.Size = New System.Drawing.Size(55, 13)
-        Me.lblYear.TabIndex = 2
-        Me.lblYear.Text = "End Date:"
+        Me.lblEndDate.AutoSize = True
+        Me.lblEndDate.Location = New System.Drawing.Point(337, 22)
+        Me.lblEndDate.Name = "lblEndDate"
+        Me.lblEndDate.Size = New System.Drawing.Size(55, 13)
+        Me.lblEndDate.TabIndex = 2
+        Me.lblEndDate.Text = "End Date:"
         '
         'dtPkEndDate
         '
@@ -256,8 +256,8 @@ Partial Class frmReportQuoteByEmployee
     Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
     Friend WithEvents cboEmployee As Infragistics.Win.UltraWinGrid.UltraCombo
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents lblMonth As System.Windows.Forms.Label
-    Friend WithEvents lblYear As System.Windows.Forms.Label
+    Friend WithEvents lblStartDate As System.Windows.Forms.Label
+    Friend WithEvents lblEndDate As System.Windows.Forms.Label
     Friend WithEvents dtPkEndDate As System.Windows.Forms.DateTimePicker
     Friend WithEvents dtPkStartDate As System.Windows.Forms.DateTimePicker
 End Class
