@@ -29,8 +29,8 @@ Partial Class frmReportReferral
         Me.UltraLabel1 = New Infragistics.Win.Misc.UltraLabel()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox()
-        Me.lblMonth = New System.Windows.Forms.Label()
-        Me.lblYear = New System.Windows.Forms.Label()
+        Me.lblStartDate = New System.Windows.Forms.Label()
+        Me.lblEndDate = New System.Windows.Forms.Label()
         Me.dtPkEndDate = New System.Windows.Forms.DateTimePicker()
         Me.dtPkStartDate = New System.Windows.Forms.DateTimePicker()
         Me.UltraExplorerBar1 = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar()
@@ -77,8 +77,8 @@ Partial Class frmReportReferral
         '
         Me.UltraGroupBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.UltraGroupBox1.Controls.Add(Me.lblMonth)
-        Me.UltraGroupBox1.Controls.Add(Me.lblYear)
+        Me.UltraGroupBox1.Controls.Add(Me.lblStartDate)
+        Me.UltraGroupBox1.Controls.Add(Me.lblEndDate)
         Me.UltraGroupBox1.Controls.Add(Me.dtPkEndDate)
         Me.UltraGroupBox1.Controls.Add(Me.dtPkStartDate)
         Me.UltraGroupBox1.Location = New System.Drawing.Point(3, 44)
@@ -87,23 +87,23 @@ Partial Class frmReportReferral
         Me.UltraGroupBox1.TabIndex = 1
         Me.UltraGroupBox1.Text = "Filter"
         '
-        'lblMonth
+        'lblStartDate
         '
-        Me.lblMonth.AutoSize = True
-        Me.lblMonth.Location = New System.Drawing.Point(15, 34)
-        Me.lblMonth.Name = "lblMonth"
-        Me.lblMonth.Size = New System.Drawing.Size(58, 13)
-        Me.lblMonth.TabIndex = 0
-        Me.lblMonth.Text = "Start Date:"
+        Me.lblStartDate.AutoSize = True
+        Me.lblStartDate.Location = New System.Drawing.Point(15, 34)
+        Me.lblStartDate.Name = "lblStartDate"
+        Me.lblStartDate.Size = New System.Drawing.Size(58, 13)
+        Me.lblStartDate.TabIndex = 0
+        Me.lblStartDate.Text = "Start Date:"
         '
-        'lblYear
+        'lblEndDate
         '
-        Me.lblYear.AutoSize = True
-        Me.lblYear.Location = New System.Drawing.Point(340, 34)
-        Me.lblYear.Name = "lblYear"
-        Me.lblYear.Size = New System.Drawing.Size(55, 13)
-        Me.lblYear.TabIndex = 2
-        Me.lblYear.Text = "End Date:"
+        Me.lblEndDate.AutoSize = True
+        Me.lblEndDate.Location = New System.Drawing.Point(340, 34)
+        Me.lblEndDate.Name = "lblEndDate"
+        Me.lblEndDate.Size = New System.Drawing.Size(55, 13)
+        Me.lblEndDate.TabIndex = 2
+        Me.lblEndDate.Text = "End Date:"
         '
         'dtPkEndDate
         '
@@ -164,8 +164,8 @@ Partial Class frmReportReferral
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents UltraExplorerBar1 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar
     Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
-    Friend WithEvents lblMonth As Label
-    Friend WithEvents lblYear As Label
+    Friend WithEvents lblStartDate As Label
+    Friend WithEvents lblEndDate As Label
     Friend WithEvents dtPkEndDate As DateTimePicker
     Friend WithEvents dtPkStartDate As DateTimePicker
 End Class
