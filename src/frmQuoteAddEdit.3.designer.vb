@@ -27,7 +27,7 @@ Partial Class frmQuoteAddEdit
     Friend WithEvents btnPrevSection As Infragistics.Win.Misc.UltraButton
     Friend WithEvents btnNextSection As Infragistics.Win.Misc.UltraButton
     Friend WithEvents cboEstConversionDate As Infragistics.Win.UltraWinSchedule.UltraCalendarCombo
-    Friend WithEvents lblExtConversionDateLabel As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblEstConversionDateLabel As Infragistics.Win.Misc.UltraLabel
     Friend WithEvents cboActConversionDate As Infragistics.Win.UltraWinSchedule.UltraCalendarCombo
     Friend WithEvents lblActConversionDateLabel As Infragistics.Win.Misc.UltraLabel
     Friend WithEvents lblEstConversionRateLabel As Infragistics.Win.Misc.UltraLabel

@@ -288,7 +288,7 @@ Partial Class frmQuoteAddEdit
         Me.cboActConversionDate = New Infragistics.Win.UltraWinSchedule.UltraCalendarCombo()
         Me.lblActConversionDateLabel = New Infragistics.Win.Misc.UltraLabel()
         Me.cboEstConversionDate = New Infragistics.Win.UltraWinSchedule.UltraCalendarCombo()
-        Me.lblExtConversionDateLabel = New Infragistics.Win.Misc.UltraLabel()
+        Me.lblEstConversionDateLabel = New Infragistics.Win.Misc.UltraLabel()
         Me.btnStage = New Infragistics.Win.Misc.UltraButton()
         Me.btnReferral = New Infragistics.Win.Misc.UltraButton()
         Me.btnPayment = New Infragistics.Win.Misc.UltraButton()
@@ -1570,7 +1570,7 @@ Partial Class frmQuoteAddEdit
         Me.UltraGroupBox3.Controls.Add(Me.cboActConversionDate)
         Me.UltraGroupBox3.Controls.Add(Me.lblActConversionDateLabel)
         Me.UltraGroupBox3.Controls.Add(Me.cboEstConversionDate)
-        Me.UltraGroupBox3.Controls.Add(Me.lblExtConversionDateLabel)
+        Me.UltraGroupBox3.Controls.Add(Me.lblEstConversionDateLabel)
         Me.UltraGroupBox3.Controls.Add(Me.btnStage)
         Me.UltraGroupBox3.Controls.Add(Me.btnReferral)
         Me.UltraGroupBox3.Controls.Add(Me.btnPayment)
@@ -1718,14 +1718,14 @@ Partial Class frmQuoteAddEdit
         Me.cboEstConversionDate.TabIndex = 3
         Me.cboEstConversionDate.Value = New Date(2010, 5, 10, 0, 0, 0, 0)
         '
-        'lblExtConversionDateLabel
+        'lblEstConversionDateLabel
         '
-        Me.lblExtConversionDateLabel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.lblExtConversionDateLabel.Location = New System.Drawing.Point(10, 62)
-        Me.lblExtConversionDateLabel.Name = "lblExtConversionDateLabel"
-        Me.lblExtConversionDateLabel.Size = New System.Drawing.Size(90, 23)
-        Me.lblExtConversionDateLabel.TabIndex = 2
-        Me.lblExtConversionDateLabel.Text = "Est. Conv. Date:"
+        Me.lblEstConversionDateLabel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.lblEstConversionDateLabel.Location = New System.Drawing.Point(10, 62)
+        Me.lblEstConversionDateLabel.Name = "lblEstConversionDateLabel"
+        Me.lblEstConversionDateLabel.Size = New System.Drawing.Size(90, 23)
+        Me.lblEstConversionDateLabel.TabIndex = 2
+        Me.lblEstConversionDateLabel.Text = "Est. Conv. Date:"
         '
         'btnStage
         '
