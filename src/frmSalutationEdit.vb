@@ -12,8 +12,8 @@ Public Class frmSalutationEdit
 
         If lngSalutationID <> 0 Then
 
-            Dim S As clsDbxSalutation.clsDrxSalutation = clsDbxSalutation.GetDataRow(lngSalutationID)
-            With S
+            Dim drSalutation As clsDbxSalutation.clsDrxSalutation = clsDbxSalutation.GetDataRow(lngSalutationID)
+            With drSalutation
 
                 txtSalutation.Text = .SalutationName
 
