@@ -10,10 +10,10 @@ Public Class frmPrivilegeEdit
     Private Sub PopulateData(ByVal lngPrivilegeID As Long)
         If lngPrivilegeID = 0 Then Exit Sub
 
-        Dim PRecord As clsDbxPrivileges.clsDrxPrivileges = clsDbxPrivileges.GetDataRow(lngPrivilegeID)
+        Dim drPrivilege As clsDbxPrivileges.clsDrxPrivileges = clsDbxPrivileges.GetDataRow(lngPrivilegeID)
 
-        txtPrivilegeLevel.Text = PRecord.PrivilegeLevel
-        txtPrivilegeDescription.Text = PRecord.PrivilegeDescription
+        txtPrivilegeLevel.Text = drPrivilege.PrivilegeLevel
+        txtPrivilegeDescription.Text = drPrivilege.PrivilegeDescription
     End Sub
 
     Private Function ValidateForm() As Boolean
@@ -29,10 +29,10 @@ Public Class frmPrivilegeEdit
                 SetClearError(txtPrivilegeLevel)
             End If
 
-            Dim PRecord As clsDbxPrivileges.clsDrxPrivileges = clsDbxPrivileges.GetDataRow(clsDbxPrivileges.ParamPrivilegeDescription(txtPrivilegeDescription.Text))
+            Dim drPrivilege As clsDbxPrivileges.clsDrxPrivileges = clsDbxPrivileges.GetDataRow(clsDbxPrivileges.ParamPrivilegeDescription(txtPrivilegeDescription.Text))
             ' An existing description is an error only when it belongs to a different record, so
             ' an edit may keep its own description; when adding, with ID 0, any match is flagged.
-            If Not PRecord Is Nothing AndAlso PRecord.PrivilegeID <> g_lngPrivilegeID Then
+            If Not drPrivilege Is Nothing AndAlso drPrivilege.PrivilegeID <> g_lngPrivilegeID Then
                 SetClearError(txtPrivilegeDescription, strError:="Privilege description already exists.")
                 txtPrivilegeDescription.Focus()
                 txtPrivilegeDescription.SelectAll()
