@@ -278,8 +278,8 @@ Partial Public Class frmQuoteAddEdit
 
                         If dgItems.Rows.Count <> 0 Then
                             If dgItems.ActiveRow IsNot Nothing AndAlso dgItems.ActiveRow.Cells(0).Value IsNot Nothing Then
-                                Dim aff = MsgBox("Are you sure you want to delete this item?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Item")
-                                If aff = vbYes Then
+                                Dim msgResult = MsgBox("Are you sure you want to delete this item?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Item")
+                                If msgResult = vbYes Then
                                     ' Deletes by the preserved selection id, not by the active
                                     ' row's cell value, so both must refer to the same item.
                                     If Not clsDatabaseFunctions.QuoteItemDelete(uspItems.SelectedID) Then sStatus.ShowError("Failed to delete item.")
@@ -371,8 +371,8 @@ Partial Public Class frmQuoteAddEdit
                         Else
                             If dgFollowup.Rows.Count <> 0 Then
                                 If dgFollowup.ActiveRow IsNot Nothing AndAlso dgFollowup.ActiveRow.Cells(0).Value IsNot Nothing Then
-                                    Dim aff = MsgBox("Are you sure you want to delete this followup?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Followup")
-                                    If aff = vbYes Then
+                                    Dim msgResult = MsgBox("Are you sure you want to delete this followup?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Followup")
+                                    If msgResult = vbYes Then
                                         If Not clsDatabaseFunctions.QuoteFollowupDelete(uspFollowup.SelectedID) Then sStatus.ShowError("Failed to delete followup.")
                                         'Refresh Grid
                                         PopulateFollowupGrid(m_lngQuoteID)
