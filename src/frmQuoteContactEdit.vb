@@ -310,7 +310,7 @@ Public Class frmQuoteContactEdit
     End Sub
     Private Sub btnAddPicture_Click(sender As Object, e As EventArgs) Handles btnAddPicture.Click
         Try
-            Dim x As Byte()
+            Dim abytPicture As Byte()
             Using ofd As New Windows.Forms.OpenFileDialog
                 ofd.Title = "Add Picture"
                 ofd.InitialDirectory = "c:\"
@@ -319,14 +319,14 @@ Public Class frmQuoteContactEdit
                 ofd.RestoreDirectory = True
 
                 If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    x = clsGeneralMethods.ReadImageToByteArray(ofd.FileName)
+                    abytPicture = clsGeneralMethods.ReadImageToByteArray(ofd.FileName)
 
                     Try
-                        Dim ms As MemoryStream = New MemoryStream(x)
+                        Dim ms As MemoryStream = New MemoryStream(abytPicture)
                         Dim returnImage As Image = Image.FromStream(ms)
                         pbPicture.Image = returnImage
 
-                        g_abytContactPicture = x
+                        g_abytContactPicture = abytPicture
 
                         sStatus.ShowSuccess("Image loaded.")
 
