@@ -1,4 +1,4 @@
-' Tests of the catalogue jobs (issue 12) against the SQL Server stand-in (SqlServerFixture): catalogue items,
+' Tests of the catalogue jobs against the SQL Server stand-in (SqlServerFixture): catalogue items,
 ' companies with their trading names, addresses and contacts, one lookup list (departments, whose edit form
 ' checks both code and name for duplicates) and the users, each driven through the program's own forms; then
 ' the rules they rest on: the duplicate checks, the active/inactive filters, literal search text, and a

@@ -1,4 +1,4 @@
-' Tests of the quote jobs (issue 11) against the SQL Server stand-in (SqlServerFixture): a quote made through the
+' Tests of the quote jobs against the SQL Server stand-in (SqlServerFixture): a quote made through the
 ' program's quote form with two items picked from the catalogue, then the rules it rests on: the quote number,
 ' the section subtotals and the quote total, the revision numbers, and the copy with items.
 Imports System.Data.SqlClient
