@@ -16,25 +16,25 @@ Partial Friend NotInheritable Class clsDbxSalutation
 
 		Try
 			Dim strSQL As String
-			Dim strParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			strSQL = "SELECT [SalutationID], [SalutationName]" & _
 				" FROM [xSalutation]"
 
-			For Each strParam In aspParams
+			For Each spParam In aspParams
 				' The parameter name doubles as the column name, so it must be "@" followed by a
 				' column of xSalutation. This check runs before any SQL is sent.
-				If Not strParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & strParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Only a String value selects LIKE, so wildcards such as "Mr%" must be part of the
 				' value itself, and a string with no wildcard acts as an exact match. Nothing,
 				' DBNull and numeric values fall through to "=".
-				If TypeOf strParam.Value Is String Then
+				If TypeOf spParam.Value Is String Then
 					' Trim strips every leading and trailing '@'. For example, "@SalutationName"
 					' gives "[SalutationName] LIKE @SalutationName".
-					lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] LIKE " & strParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] = " & strParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -260,17 +260,17 @@ Partial Friend NotInheritable Class clsDbxSalutation
 
 		Try
 			Dim strSQL As String
-			Dim strParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			strSQL = "SELECT [SalutationID], [SalutationName]" & _
 			  " FROM [xSalutation]"
 
-			For Each strParam In aspParams
-				If Not strParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & strParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Unlike the Like variants, every value here is compared with =, strings included,
 				' so a "%" in a value is matched literally.
-				lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] = " & strParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
 			If lstWhere.Count > 0 Then
@@ -315,17 +315,17 @@ Partial Friend NotInheritable Class clsDbxSalutation
 
 		Try
 			Dim strSQL As String
-			Dim strParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			strSQL = "SELECT [SalutationID], [SalutationName]" & _
 			  " FROM [xSalutation]"
 
-			For Each strParam In aspParams
-				If Not strParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & strParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Equality only, as in the unsorted overload. The sort clause is validated once
 				' the WHERE clause is built.
-				lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] = " & strParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
 			If lstWhere.Count > 0 Then
@@ -368,18 +368,18 @@ Partial Friend NotInheritable Class clsDbxSalutation
 
 		Try
 			Dim strSQL As String
-			Dim strParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			strSQL = "SELECT [SalutationID], [SalutationName]" & _
 			  " FROM [xSalutation]"
 
-			For Each strParam In aspParams
-				If Not strParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & strParam.ParameterName)
-				If TypeOf strParam.Value Is String Then
-					lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] LIKE " & strParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				If TypeOf spParam.Value Is String Then
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] = " & strParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -425,18 +425,18 @@ Partial Friend NotInheritable Class clsDbxSalutation
 
 		Try
 			Dim strSQL As String
-			Dim strParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			strSQL = "SELECT [SalutationID], [SalutationName]" & _
 			  " FROM [xSalutation]"
 
-			For Each strParam In aspParams
-				If Not strParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & strParam.ParameterName)
-				If TypeOf strParam.Value Is String Then
-					lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] LIKE " & strParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				If TypeOf spParam.Value Is String Then
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] = " & strParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -605,17 +605,17 @@ Partial Friend NotInheritable Class clsDbxSalutation
 
 		Try
 			Dim strSQL As String
-			Dim strParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			strSQL = "SELECT [SalutationID], [SalutationName]" & _
 			  " FROM [xSalutation]"
 
-			For Each strParam In aspParams
-				If Not strParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & strParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Conditions use = only. When no parameters are given, every row in the table is
 				' loaded.
-				lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] = " & strParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
 			If lstWhere.Count > 0 Then
@@ -656,20 +656,20 @@ Partial Friend NotInheritable Class clsDbxSalutation
 
 		Try
 			Dim strSQL As String
-			Dim strParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			strSQL = "SELECT [SalutationID], [SalutationName]" & _
 			  " FROM [xSalutation]"
 
-			For Each strParam In aspParams
-				If Not strParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & strParam.ParameterName)
-				If TypeOf strParam.Value Is String Then
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				If TypeOf spParam.Value Is String Then
 					' Same LIKE-for-strings rule as GetDataSetLike, so a pattern can load several
 					' rows despite the method name.
-					lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] LIKE " & strParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] = " & strParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -772,17 +772,17 @@ Partial Friend NotInheritable Class clsDbxSalutation
 		GetDataRow = Nothing
 		Try
 			Dim strSQL As String
-			Dim strParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			strSQL = "SELECT [SalutationID], [SalutationName]" & _
 				" FROM [xSalutation]"
 
-			For Each strParam In aspParams
-				If Not strParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & strParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Equality only, unlike GetDataRowLike. With no parameters, this returns the first
 				' row of the whole table.
-				lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] = " & strParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
 			If lstWhere.Count > 0 Then
@@ -836,20 +836,20 @@ Partial Friend NotInheritable Class clsDbxSalutation
 		GetDataRowLike = Nothing
 		Try
 			Dim strSQL As String
-			Dim strParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			strSQL = "SELECT [SalutationID], [SalutationName]" & _
 				" FROM [xSalutation]"
 
-			For Each strParam In aspParams
-				If Not strParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & strParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' A String value becomes a LIKE pattern, and any other value is compared with =,
 				' as in the other Like methods.
-				If TypeOf strParam.Value Is String Then
-					lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] LIKE " & strParam.ParameterName)
+				If TypeOf spParam.Value Is String Then
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lstWhere.Add("[" & strParam.ParameterName.Trim("@"c) & "] = " & strParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
