@@ -13,25 +13,25 @@ Partial Friend NotInheritable Class clsDbxStates
     Try
       'build SQL statement
 
-      Dim x As SqlClient.SqlParameter
+      Dim spParam As SqlClient.SqlParameter
       Dim aWhere As New List(Of String)
       Dim strSql As String = "SELECT [StateID], [StateName] FROM [xStates]"
 
-      For Each x In aspParams
+      For Each spParam In aspParams
         ' The parameter name doubles as the column name, so "@StateName" filters on [StateName].
         ' This exception is raised inside the Try, so the general Catch below wraps it in a second
         ' ApplicationException.
-        If Not x.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & x.ParameterName)
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
         ' A String value selects LIKE, so % and _ in the value act as wildcards; "M%" matches
         ' every name starting with M. Any other value, DBNull included, uses "=". With ANSI_NULLS
         ' on, a DBNull value matches no rows.
-        If TypeOf x.Value Is String Then
-          aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] LIKE " & x.ParameterName)
+        If TypeOf spParam.Value Is String Then
+          aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] = " & x.ParameterName)
+          aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
-      Next x
+      Next spParam
 
       ' Conditions are joined with AND. With no parameters there is no WHERE clause and every row
       ' is returned.
@@ -174,16 +174,16 @@ Partial Friend NotInheritable Class clsDbxStates
     ' its own connection.
     Try
       'build SQL statement
-      Dim x As SqlClient.SqlParameter
+      Dim spParam As SqlClient.SqlParameter
       Dim aWhere As New List(Of String)
       Dim strSql As String = "SELECT [StateID], [StateName] FROM [xStates]"
 
-      For Each x In aspParams
-        If Not x.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & x.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         ' Every parameter is matched with "=", strings too, so % and _ in a string value are
         ' compared as literal characters.
-        aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] = " & x.ParameterName)
-      Next x
+        aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+      Next spParam
 
       If aWhere.Count > 0 Then strSql &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
@@ -214,19 +214,19 @@ Partial Friend NotInheritable Class clsDbxStates
     ' Same as the exact GetRecord, except that String values are matched with LIKE.
     Try
       'build SQL statement
-      Dim x As SqlClient.SqlParameter
+      Dim spParam As SqlClient.SqlParameter
       Dim aWhere As New List(Of String)
       Dim strSql As String = "SELECT [StateID], [StateName] FROM [xStates]"
 
-      For Each x In aspParams
-        If Not x.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & x.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-        If TypeOf x.Value Is String Then
-          aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] LIKE " & x.ParameterName)
+        If TypeOf spParam.Value Is String Then
+          aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] = " & x.ParameterName)
+          aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
-      Next x
+      Next spParam
 
       If aWhere.Count > 0 Then strSql &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
@@ -290,14 +290,14 @@ Partial Friend NotInheritable Class clsDbxStates
     GetDataRow = Nothing
     Try
       'build SQL statement
-      Dim x As SqlClient.SqlParameter
+      Dim spParam As SqlClient.SqlParameter
       Dim aWhere As New List(Of String)
       Dim strSql As String = "SELECT [StateID], [StateName] FROM [xStates]"
 
-      For Each x In aspParams
-        If Not x.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & x.ParameterName)
-        aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] = " & x.ParameterName)
-      Next x
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+        aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+      Next spParam
 
       If aWhere.Count > 0 Then strSql &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
@@ -327,19 +327,19 @@ Partial Friend NotInheritable Class clsDbxStates
     GetDataRowLike = Nothing
     Try
       'build SQL statement
-      Dim x As SqlClient.SqlParameter
+      Dim spParam As SqlClient.SqlParameter
       Dim aWhere As New List(Of String)
       Dim strSql As String = "SELECT [StateID], [StateName] FROM [xStates]"
 
-      For Each x In aspParams
-        If Not x.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & x.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-        If TypeOf x.Value Is String Then
-          aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] LIKE " & x.ParameterName)
+        If TypeOf spParam.Value Is String Then
+          aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] = " & x.ParameterName)
+          aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
-      Next x
+      Next spParam
 
       If aWhere.Count > 0 Then strSql &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
@@ -449,15 +449,15 @@ Partial Friend NotInheritable Class clsDbxStates
     ' Exact-match filter on the caller's connection. Returns an empty table when nothing matches.
     Try
       'build SQL statement
-      Dim x As SqlClient.SqlParameter
+      Dim spParam As SqlClient.SqlParameter
       Dim aWhere As New List(Of String)
       Dim strSql As String = "SELECT [StateID], [StateName] FROM [xStates]"
 
 
-      For Each x In aspParams
-        If Not x.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & x.ParameterName)
-        aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] = " & x.ParameterName)
-      Next x
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+        aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+      Next spParam
 
       If aWhere.Count > 0 Then strSql &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
@@ -482,14 +482,14 @@ Partial Friend NotInheritable Class clsDbxStates
   Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDbxStates.clsDtxStates
     Try
       'build SQL statement
-      Dim x As SqlClient.SqlParameter
+      Dim spParam As SqlClient.SqlParameter
       Dim aWhere As New List(Of String)
       Dim strSql As String = "SELECT [StateID], [StateName] FROM [xStates]"
 
-      For Each x In aspParams
-        If Not x.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & x.ParameterName)
-        aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] = " & x.ParameterName)
-      Next x
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+        aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+      Next spParam
 
       If aWhere.Count > 0 Then strSql &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
@@ -517,20 +517,20 @@ Partial Friend NotInheritable Class clsDbxStates
     ' Pattern-match filter on the caller's connection, unsorted.
     Try
       'build SQL statement
-      Dim x As SqlClient.SqlParameter
+      Dim spParam As SqlClient.SqlParameter
       Dim aWhere As New List(Of String)
       Dim strSql As String = "SELECT [StateID], [StateName] FROM [xStates]"
 
 
-      For Each x In aspParams
-        If Not x.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & x.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-        If TypeOf x.Value Is String Then
-          aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] LIKE " & x.ParameterName)
+        If TypeOf spParam.Value Is String Then
+          aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] = " & x.ParameterName)
+          aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
-      Next x
+      Next spParam
 
       If aWhere.Count > 0 Then strSql &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
@@ -556,19 +556,19 @@ Partial Friend NotInheritable Class clsDbxStates
     ' Pattern-match filter on the caller's connection, sorted by strOrderBy.
     Try
       'build SQL statement
-      Dim x As SqlClient.SqlParameter
+      Dim spParam As SqlClient.SqlParameter
       Dim aWhere As New List(Of String)
       Dim strSql As String = "SELECT [StateID], [StateName] FROM [xStates]"
 
-      For Each x In aspParams
-        If Not x.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & x.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-        If TypeOf x.Value Is String Then
-          aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] LIKE " & x.ParameterName)
+        If TypeOf spParam.Value Is String Then
+          aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          aWhere.Add("[" & x.ParameterName.Trim("@"c) & "] = " & x.ParameterName)
+          aWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
-      Next x
+      Next spParam
 
       If aWhere.Count > 0 Then strSql &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
