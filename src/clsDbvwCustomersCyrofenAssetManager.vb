@@ -26,7 +26,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 		' Nothing when the view is empty.
 		Try
 
-			Dim dtReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
+			Dim drReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
 
 			' Fill maps result columns to table columns by name, so this column list must match
 			' the names in InitClass. A renamed column here is added as an extra untyped column,
@@ -57,7 +57,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 							' Disposing a DataTable does not remove its rows, so the row keeps its
 							' values and stays attached to that table rather than to one of the
 							' caller's.
-							If dtTable.Rows.Count > 0 Then dtReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
+							If dtTable.Rows.Count > 0 Then drReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
 
 						End Using
 
@@ -69,7 +69,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			End Using
 
-			Return dtReturnValue
+			Return drReturnValue
 
 		Catch ex As Threading.ThreadAbortException
 
@@ -103,7 +103,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 		' GetDataRow. Returns the first matching row, or Nothing when none match.
 		Try
 
-			Dim dtReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
+			Dim drReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
 
 			Dim lstClauses As New List(Of String)
 
@@ -154,7 +154,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 							' With several matches, which one is first is not fixed, because the
 							' query has no ORDER BY.
-							If dtTable.Rows.Count > 0 Then dtReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
+							If dtTable.Rows.Count > 0 Then drReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
 
 						End Using
 
@@ -166,7 +166,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			End Using
 
-			Return dtReturnValue
+			Return drReturnValue
 
 		Catch ex As Threading.ThreadAbortException
 
@@ -198,7 +198,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 		' compared with LIKE. Any other value, including Nothing and DBNull.Value, still uses =.
 		Try
 
-			Dim dtReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
+			Dim drReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
 
 			Dim lstClauses As New List(Of String)
 
@@ -246,7 +246,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 							' The same first-row rule applies: the first LIKE match in server
 							' order, or Nothing when none match.
-							If dtTable.Rows.Count > 0 Then dtReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
+							If dtTable.Rows.Count > 0 Then drReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
 
 						End Using
 
@@ -258,7 +258,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			End Using
 
-			Return dtReturnValue
+			Return drReturnValue
 
 		Catch ex As Threading.ThreadAbortException
 
@@ -1240,7 +1240,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 		' overloads instead.
 		Try
 
-			Dim dtReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
+			Dim drReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
@@ -1256,7 +1256,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 						' Returns the first row, or Nothing when the view is empty; the server
 						' does not fix which row is first.
-						If dtTable.Rows.Count > 0 Then dtReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
+						If dtTable.Rows.Count > 0 Then drReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
 
 					End Using
 
@@ -1264,7 +1264,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			End Using
 
-			Return dtReturnValue
+			Return drReturnValue
 
 		Catch ex As Threading.ThreadAbortException
 
@@ -1292,7 +1292,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 		' afterwards and cannot be reused.
 		Try
 
-			Dim dtReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
+			Dim drReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
 
 			Dim lstClauses As New List(Of String)
 
@@ -1321,7 +1321,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 						sdaDataAdapater.Fill(dtTable)
 
 						' Returns the first match, or Nothing.
-						If dtTable.Rows.Count > 0 Then dtReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
+						If dtTable.Rows.Count > 0 Then drReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
 
 					End Using
 
@@ -1329,7 +1329,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			End Using
 
-			Return dtReturnValue
+			Return drReturnValue
 
 		Catch ex As Threading.ThreadAbortException
 
@@ -1357,7 +1357,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 		' LIKE filter on the caller's connection; returns the first match, or Nothing.
 		Try
 
-			Dim dtReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
+			Dim drReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
 
 			Dim lstClauses As New List(Of String)
 
@@ -1393,7 +1393,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 						sdaDataAdapater.Fill(dtTable)
 
-						If dtTable.Rows.Count > 0 Then dtReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
+						If dtTable.Rows.Count > 0 Then drReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
 
 					End Using
 
@@ -1401,7 +1401,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			End Using
 
-			Return dtReturnValue
+			Return drReturnValue
 
 		Catch ex As Threading.ThreadAbortException
 
@@ -2238,7 +2238,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 		' under its isolation level, so it sees that transaction's own uncommitted changes.
 		Try
 
-			Dim dtReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
+			Dim drReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
@@ -2255,7 +2255,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 						sdaDataAdapater.Fill(dtTable)
 
 						' Returns the first row, or Nothing when the view is empty.
-						If dtTable.Rows.Count > 0 Then dtReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
+						If dtTable.Rows.Count > 0 Then drReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
 
 					End Using
 
@@ -2263,7 +2263,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			End Using
 
-			Return dtReturnValue
+			Return drReturnValue
 
 		Catch ex As Threading.ThreadAbortException
 
@@ -2291,7 +2291,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 		' Equality filter inside the caller's transaction; returns the first match, or Nothing.
 		Try
 
-			Dim dtReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
+			Dim drReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
 
 			Dim lstClauses As New List(Of String)
 
@@ -2321,7 +2321,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 						sdaDataAdapater.Fill(dtTable)
 
-						If dtTable.Rows.Count > 0 Then dtReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
+						If dtTable.Rows.Count > 0 Then drReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
 
 					End Using
 
@@ -2329,7 +2329,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			End Using
 
-			Return dtReturnValue
+			Return drReturnValue
 
 		Catch ex As Threading.ThreadAbortException
 
@@ -2358,7 +2358,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 		' LIKE filter inside the caller's transaction; returns the first match, or Nothing.
 		Try
 
-			Dim dtReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
+			Dim drReturnValue As clsDrvwCustomersCyrofenAssetManager = Nothing
 
 			Dim lstClauses As New List(Of String)
 
@@ -2394,7 +2394,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 						sdaDataAdapater.Fill(dtTable)
 
-						If dtTable.Rows.Count > 0 Then dtReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
+						If dtTable.Rows.Count > 0 Then drReturnValue = DirectCast(dtTable.Rows(0), clsDrvwCustomersCyrofenAssetManager)
 
 					End Using
 
@@ -2402,7 +2402,7 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			End Using
 
-			Return dtReturnValue
+			Return drReturnValue
 
 		Catch ex As Threading.ThreadAbortException
 
