@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 		Dim sSQL As String
 		Dim sWhere As System.Collections.Generic.List(Of String) = New System.Collections.Generic.List(Of String)
 
-		Dim dtTable As clsDsxSuburbs
+		Dim dsxSuburbs As clsDsxSuburbs
 
 		Try
 
@@ -65,10 +65,10 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 					Using sdaDa = New System.Data.SqlClient.SqlDataAdapter(scCmd)
 
 						'   Create table & fill it...
-						dtTable = New clsDsxSuburbs()
+						dsxSuburbs = New clsDsxSuburbs()
 						' Naming the source table maps the result into the data set's xSuburbs
 						' table instead of a new table named "Table".
-						sdaDa.Fill(dtTable, "xSuburbs")
+						sdaDa.Fill(dsxSuburbs, "xSuburbs")
 
 					End Using
 
@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 			Throw New System.ApplicationException("clsDbxSuburbs.GetDataSet: Error retrieving data from table ""xSuburbs"": " & ex.Message, ex)
 		End Try
 
-		Return dtTable
+		Return dsxSuburbs
 
 	End Function
 
@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 		Dim sSQL As String
 		Dim sWhere As System.Collections.Generic.List(Of String) = New System.Collections.Generic.List(Of String)
 
-		Dim dtTable As clsDsxSuburbs
+		Dim dsxSuburbs As clsDsxSuburbs
 
 		Try
 
@@ -150,8 +150,8 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 					Using sdaDa = New System.Data.SqlClient.SqlDataAdapter(scCmd)
 
 						'   Create table & fill it...
-						dtTable = New clsDsxSuburbs()
-						sdaDa.Fill(dtTable, "xSuburbs")
+						dsxSuburbs = New clsDsxSuburbs()
+						sdaDa.Fill(dsxSuburbs, "xSuburbs")
 
 					End Using
 
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 			Throw New System.ApplicationException("clsDbxSuburbs.GetDataSet: Error retrieving data from table ""xSuburbs"": " & ex.Message, ex)
 		End Try
 
-		Return dtTable
+		Return dsxSuburbs
 
 	End Function
 
@@ -186,7 +186,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 
 		Dim sSQL As String
 
-		Dim dtTable As clsDsxSuburbs
+		Dim dsxSuburbs As clsDsxSuburbs
 
 		Try
 
@@ -210,8 +210,8 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 					Using sdaDa = New System.Data.SqlClient.SqlDataAdapter(scCmd)
 
 						'   Create table & fill it...
-						dtTable = New clsDsxSuburbs()
-						sdaDa.Fill(dtTable, "xSuburbs")
+						dsxSuburbs = New clsDsxSuburbs()
+						sdaDa.Fill(dsxSuburbs, "xSuburbs")
 
 					End Using
 
@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 			Throw New System.ApplicationException("clsDbxSuburbs.GetDataSet: Error retrieving data from table ""xSuburbs"": " & ex.Message, ex)
 		End Try
 
-		Return dtTable
+		Return dsxSuburbs
 
 	End Function
 
@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 
 		Dim sSQL As String
 
-		Dim dtTable As clsDsxSuburbs
+		Dim dsxSuburbs As clsDsxSuburbs
 
 		Try
 
@@ -267,8 +267,8 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 					Using sdaDa = New System.Data.SqlClient.SqlDataAdapter(scCmd)
 
 						'   Create table & fill it...
-						dtTable = New clsDsxSuburbs()
-						sdaDa.Fill(dtTable, "xSuburbs")
+						dsxSuburbs = New clsDsxSuburbs()
+						sdaDa.Fill(dsxSuburbs, "xSuburbs")
 
 					End Using
 
@@ -284,7 +284,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 			Throw New System.ApplicationException("clsDbxSuburbs.GetDataSet: Error retrieving data from table ""xSuburbs"": " & ex.Message, ex)
 		End Try
 
-		Return dtTable
+		Return dsxSuburbs
 
 	End Function
 
@@ -302,7 +302,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 
 		Dim sSQL As String
 
-		Dim dtTable As clsDsxSuburbs
+		Dim dsxSuburbs As clsDsxSuburbs
 
 		Try
 
@@ -324,8 +324,8 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 					Using sdaDa = New System.Data.SqlClient.SqlDataAdapter(scCmd)
 
 						'   Create table & fill it...
-						dtTable = New clsDsxSuburbs()
-						sdaDa.Fill(dtTable, "xSuburbs")
+						dsxSuburbs = New clsDsxSuburbs()
+						sdaDa.Fill(dsxSuburbs, "xSuburbs")
 
 					End Using
 
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 			Throw New System.ApplicationException("clsDbxSuburbs.GetRecord: Error retrieving data from table ""xSuburbs"": " & ex.Message, ex)
 		End Try
 
-		Return dtTable
+		Return dsxSuburbs
 
 	End Function
 
@@ -357,7 +357,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 		Dim sSQL As String
 		Dim sWhere As System.Collections.Generic.List(Of String) = New System.Collections.Generic.List(Of String)
 
-		Dim dtTable As clsDsxSuburbs
+		Dim dsxSuburbs As clsDsxSuburbs
 
 		Try
 
@@ -388,8 +388,8 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 					Using sdaDa = New System.Data.SqlClient.SqlDataAdapter(scCmd)
 
 						'   Create table & fill it...
-						dtTable = New clsDsxSuburbs()
-						sdaDa.Fill(dtTable, "xSuburbs")
+						dsxSuburbs = New clsDsxSuburbs()
+						sdaDa.Fill(dsxSuburbs, "xSuburbs")
 
 					End Using
 
@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 			Throw New System.ApplicationException("clsDbxSuburbs.GetRecord: Error retrieving data from table ""xSuburbs"": " & ex.Message, ex)
 		End Try
 
-		Return dtTable
+		Return dsxSuburbs
 
 	End Function
 
@@ -421,7 +421,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 		Dim sSQL As String
 		Dim sWhere As System.Collections.Generic.List(Of String) = New System.Collections.Generic.List(Of String)
 
-		Dim dtTable As clsDsxSuburbs
+		Dim dsxSuburbs As clsDsxSuburbs
 
 		Try
 
@@ -456,8 +456,8 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 					Using sdaDa = New System.Data.SqlClient.SqlDataAdapter(scCmd)
 
 						'   Create table & fill it...
-						dtTable = New clsDsxSuburbs()
-						sdaDa.Fill(dtTable, "xSuburbs")
+						dsxSuburbs = New clsDsxSuburbs()
+						sdaDa.Fill(dsxSuburbs, "xSuburbs")
 
 					End Using
 
@@ -473,7 +473,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 			Throw New System.ApplicationException("clsDbxSuburbs.GetRecord: Error retrieving data from table ""xSuburbs"": " & ex.Message, ex)
 		End Try
 
-		Return dtTable
+		Return dsxSuburbs
 
 	End Function
 
