@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
     ''' <remarks></remarks>
     Friend Shared Function GetDataTable(ByVal lngTradingNameID As Int64) As clsDtqTradingNames
 
-        Dim da As clsDtqTradingNames
+        Dim dtTradingNames As clsDtqTradingNames
 
         Try
             Dim strQuery As String = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames]" & _
@@ -34,8 +34,8 @@ Partial Friend NotInheritable Class clsDbqTradingNames
                     Using daSQL As New SqlDataAdapter(cmSQL)
                         ' A new table is created on every call, so callers never share an
                         ' instance.
-                        da = New clsDtqTradingNames
-                        daSQL.Fill(da)
+                        dtTradingNames = New clsDtqTradingNames
+                        daSQL.Fill(dtTradingNames)
                     End Using
                 End Using
                 cnSQL.Close()
@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         End Try
 
         ' Reached only after Fill succeeded, because every failure path above throws.
-        Return da
+        Return dtTradingNames
 
     End Function
 
@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
     ''' <remarks></remarks>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal lngTradingNameID As Int64) As clsDtqTradingNames
 
-        Dim da As clsDtqTradingNames
+        Dim dtTradingNames As clsDtqTradingNames
 
         Try
             ' ORDER BY cannot take a SQL parameter, so the validated sort text is concatenated
@@ -84,8 +84,8 @@ Partial Friend NotInheritable Class clsDbqTradingNames
                     cmSQL.CommandTimeout = 30
                     cmSQL.Parameters.AddWithValue("@TradingNameID", lngTradingNameID)
                     Using daSQL As New SqlDataAdapter(cmSQL)
-                        da = New clsDtqTradingNames
-                        daSQL.Fill(da)
+                        dtTradingNames = New clsDtqTradingNames
+                        daSQL.Fill(dtTradingNames)
                     End Using
                 End Using
                 cnSQL.Close()
@@ -99,7 +99,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
                                                ex)
         End Try
 
-        Return da
+        Return dtTradingNames
 
     End Function
 
