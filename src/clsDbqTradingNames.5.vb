@@ -73,12 +73,12 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 				' the SQL text above.
 				cmdSQL.Parameters.AddRange(aspParams)
 				Using adpData As New SqlDataAdapter(cmdSQL)
-					Dim tblTradingNames As New clsDsqTradingNames
+					Dim dsTradingNames As New clsDsqTradingNames
 					' The table name selects which table of the dataset receives the rows. Fill
 					' adds a new table if none of that name exists, which would leave the typed
 					' table empty.
-					adpData.Fill(tblTradingNames, "qTradingNames")
-					GetRecord = tblTradingNames
+					adpData.Fill(dsTradingNames, "qTradingNames")
+					GetRecord = dsTradingNames
 				End Using
 			End Using
 		Catch thrAbort As System.Threading.ThreadAbortException
@@ -132,9 +132,9 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 				cmdSQL.CommandTimeout = 30
 				cmdSQL.Parameters.AddRange(aspParams)
 				Using adpData As New SqlDataAdapter(cmdSQL)
-					Dim tblTradingNames As New clsDsqTradingNames
-					adpData.Fill(tblTradingNames, "qTradingNames")
-					GetRecordLike = tblTradingNames
+					Dim dsTradingNames As New clsDsqTradingNames
+					adpData.Fill(dsTradingNames, "qTradingNames")
+					GetRecordLike = dsTradingNames
 				End Using
 			End Using
 		Catch thrAbort As System.Threading.ThreadAbortException
@@ -682,10 +682,10 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 			Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSQL.CommandTimeout = 30
 				Using adpData As New SqlDataAdapter(cmdSQL)
-					Dim tblTradingNames As New clsDsqTradingNames
+					Dim dsTradingNames As New clsDsqTradingNames
 					' The same table name as in GetRecord, so the rows land in the typed table.
-					adpData.Fill(tblTradingNames, "qTradingNames")
-					GetDataSet = tblTradingNames
+					adpData.Fill(dsTradingNames, "qTradingNames")
+					GetDataSet = dsTradingNames
 				End Using
 			End Using
 		Catch thrAbort As System.Threading.ThreadAbortException
@@ -715,9 +715,9 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 			Using cmdSQL As New SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSQL.CommandTimeout = 30
 				Using adpData As New SqlDataAdapter(cmdSQL)
-					Dim tblTradingNames As New clsDsqTradingNames
-					adpData.Fill(tblTradingNames, "qTradingNames")
-					GetDataSetSort = tblTradingNames
+					Dim dsTradingNames As New clsDsqTradingNames
+					adpData.Fill(dsTradingNames, "qTradingNames")
+					GetDataSetSort = dsTradingNames
 				End Using
 			End Using
 		Catch thrAbort As System.Threading.ThreadAbortException
