@@ -30,10 +30,10 @@ Partial Friend NotInheritable Class clsDbxConfigurations
                 ' Fill opens scConnection if it is closed and closes it again afterwards, so the
                 ' caller's connection is left in the state it was passed in.
                 Using daAdapter As New SqlClient.SqlDataAdapter(cmdCommand)
-                    Dim mtTable As New clsDsxConfigurations
+                    Dim dsxConfigurations As New clsDsxConfigurations
 
-                    daAdapter.Fill(mtTable, "xConfigurations")
-                    Return mtTable
+                    daAdapter.Fill(dsxConfigurations, "xConfigurations")
+                    Return dsxConfigurations
                 End Using
             End Using
 
@@ -70,10 +70,10 @@ Partial Friend NotInheritable Class clsDbxConfigurations
                 cmdCommand.Parameters.AddWithValue("@ConfigurationPC", strConfigurationPC)
 
                 Using daAdapter As New SqlClient.SqlDataAdapter(cmdCommand)
-                    Dim mtTable As New clsDsxConfigurations
+                    Dim dsxConfigurations As New clsDsxConfigurations
 
-                    daAdapter.Fill(mtTable, "xConfigurations")
-                    Return mtTable
+                    daAdapter.Fill(dsxConfigurations, "xConfigurations")
+                    Return dsxConfigurations
                 End Using
             End Using
 
@@ -129,10 +129,10 @@ Partial Friend NotInheritable Class clsDbxConfigurations
                 cmdCommand.Parameters.AddRange(aspParams)
 
                 Using daAdapter As New SqlClient.SqlDataAdapter(cmdCommand)
-                    Dim mtTable As New clsDsxConfigurations
+                    Dim dsxConfigurations As New clsDsxConfigurations
 
-                    daAdapter.Fill(mtTable, "xConfigurations")
-                    Return mtTable
+                    daAdapter.Fill(dsxConfigurations, "xConfigurations")
+                    Return dsxConfigurations
                 End Using
             End Using
 
@@ -187,10 +187,10 @@ Partial Friend NotInheritable Class clsDbxConfigurations
                 cmdCommand.Parameters.AddRange(aspParams)
 
                 Using daAdapter As New SqlClient.SqlDataAdapter(cmdCommand)
-                    Dim mtTable As New clsDsxConfigurations
+                    Dim dsxConfigurations As New clsDsxConfigurations
 
-                    daAdapter.Fill(mtTable, "xConfigurations")
-                    Return mtTable
+                    daAdapter.Fill(dsxConfigurations, "xConfigurations")
+                    Return dsxConfigurations
                 End Using
             End Using
 
