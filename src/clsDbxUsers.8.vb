@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class clsDbxUsers
     Friend Overloads Shared Function LookupDataRowFromTable(ByVal dtTable As clsDbxUsers.clsDtxUsers,
                                                             ByVal ParamArray aspParams() As SqlParameter) _
                                                             As clsDbxUsers.clsDrxUsers
-        Dim aintRows As clsDbxUsers.clsDrxUsers()
+        Dim adrxRows As clsDbxUsers.clsDrxUsers()
         Dim strFilter As List(Of String) = New List(Of String)
         Dim strFilterArray As String()
 
@@ -52,12 +52,12 @@ Partial Friend NotInheritable Class clsDbxUsers
                 End If
             Next
             strFilterArray = strFilter.ToArray()
-            aintRows = CType(dtTable.Select(String.Join(" AND ", strFilterArray)),
+            adrxRows = CType(dtTable.Select(String.Join(" AND ", strFilterArray)),
                              clsDbxUsers.clsDrxUsers())
-            If aintRows Is Nothing OrElse aintRows.Length = 0 Then
+            If adrxRows Is Nothing OrElse adrxRows.Length = 0 Then
                 Return Nothing
             Else
-                Return aintRows(0)
+                Return adrxRows(0)
             End If
         Catch ex As System.Threading.ThreadAbortException
             Throw
@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class clsDbxUsers
                                                               As clsDbxUsers.clsDtxUsers
         Dim strFilter As List(Of String) = New List(Of String)
         Dim strFilterArray As String()
-        Dim aintRows As clsDbxUsers.clsDrxUsers()
+        Dim adrxRows As clsDbxUsers.clsDrxUsers()
         Dim dtNewTable As clsDbxUsers.clsDtxUsers
         Try
             dtNewTable = New clsDbxUsers.clsDtxUsers()
@@ -111,10 +111,10 @@ Partial Friend NotInheritable Class clsDbxUsers
                 End If
             Next
             strFilterArray = strFilter.ToArray()
-            aintRows = CType(dtTable.Select(String.Join(" AND ", strFilterArray)),
+            adrxRows = CType(dtTable.Select(String.Join(" AND ", strFilterArray)),
                              clsDbxUsers.clsDrxUsers())
-            If Not aintRows Is Nothing Then
-                For Each dr As clsDbxUsers.clsDrxUsers In aintRows
+            If Not adrxRows Is Nothing Then
+                For Each dr As clsDbxUsers.clsDrxUsers In adrxRows
                     dtNewTable.ImportRow(dr)
                 Next
             End If
