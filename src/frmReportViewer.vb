@@ -71,7 +71,7 @@ Public Class frmReportViewer
         If dsMain IsNot Nothing AndAlso dsMain.Tables.Count > 0 AndAlso dsMain.Tables(0).Rows.Count > 0 Then
 
             'get results
-            Dim dtResults As DataRow = dsMain.Tables(0).Rows(0)
+            Dim drResult As DataRow = dsMain.Tables(0).Rows(0)
 
             'declare and get new row
             Dim drNew As dsQuoteItemsReport.dtQuoteRow
@@ -86,7 +86,7 @@ Public Class frmReportViewer
                     ' Columns are matched by name, so each alias above must equal a column name in
                     ' dtQuote. Any column that is missing or fails conversion is silently left
                     ' unset.
-                    drNew(column.ColumnName) = dtResults(column.ColumnName)
+                    drNew(column.ColumnName) = drResult(column.ColumnName)
 
                 Catch ex As Exception
                     'handle error
@@ -131,7 +131,7 @@ Public Class frmReportViewer
         If dsMain IsNot Nothing AndAlso dsMain.Tables.Count > 0 AndAlso dsMain.Tables(0).Rows.Count > 0 Then
 
             'get results
-            For Each dtResults As DataRow In dsMain.Tables(0).Rows
+            For Each drResult As DataRow In dsMain.Tables(0).Rows
 
                 'declare and get new row
                 Dim drNew As dsQuoteItemsReport.dtItemRow
@@ -146,7 +146,7 @@ Public Class frmReportViewer
                         strColumnName = column.ColumnName
                         ' Same name matching as the quote data, so an item column missing from
                         ' dtItem or failing conversion is silently left empty.
-                        drNew(strColumnName) = dtResults(strColumnName)
+                        drNew(strColumnName) = drResult(strColumnName)
                     Catch ex As Exception
                         'handle error
                     End Try
