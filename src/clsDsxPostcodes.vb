@@ -18,10 +18,10 @@ Friend Class clsDsxPostcodes
 
         ' Removing a table or relation reruns InitVars, so dtxPostcodes does not keep pointing at
         ' a table that has left the set.
-        Dim schameChangedEventHandler As System.ComponentModel.CollectionChangeEventHandler = AddressOf SchemaChanged
+        Dim schemaChangedHandler As System.ComponentModel.CollectionChangeEventHandler = AddressOf SchemaChanged
 
-        AddHandler Tables.CollectionChanged, schameChangedEventHandler
-        AddHandler Relations.CollectionChanged, schameChangedEventHandler
+        AddHandler Tables.CollectionChanged, schemaChangedHandler
+        AddHandler Relations.CollectionChanged, schemaChangedHandler
 
         EndInit()
     End Sub
@@ -37,10 +37,10 @@ Friend Class clsDsxPostcodes
         If (IsBinarySerialized(info, context) = True) Then
             InitVars(False)
 
-            Dim schameChangedEventHandler2 As System.ComponentModel.CollectionChangeEventHandler = AddressOf SchemaChanged
+            Dim schemaChangedHandler1 As System.ComponentModel.CollectionChangeEventHandler = AddressOf SchemaChanged
 
-            AddHandler Tables.CollectionChanged, schameChangedEventHandler2
-            AddHandler Relations.CollectionChanged, schameChangedEventHandler2
+            AddHandler Tables.CollectionChanged, schemaChangedHandler1
+            AddHandler Relations.CollectionChanged, schemaChangedHandler1
 
             Return
         End If
@@ -75,9 +75,9 @@ Friend Class clsDsxPostcodes
         ' Row data is loaded only after the schema is in place.
         GetSerializationData(info, context)
 
-        Dim schameChangedEventHandler As System.ComponentModel.CollectionChangeEventHandler = AddressOf SchemaChanged
-        AddHandler Tables.CollectionChanged, schameChangedEventHandler
-        AddHandler Relations.CollectionChanged, schameChangedEventHandler
+        Dim schemaChangedHandler As System.ComponentModel.CollectionChangeEventHandler = AddressOf SchemaChanged
+        AddHandler Tables.CollectionChanged, schemaChangedHandler
+        AddHandler Relations.CollectionChanged, schemaChangedHandler
 
     End Sub
 
