@@ -111,16 +111,16 @@ Partial Friend NotInheritable Class clsDbqItemType
                 ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 		 Try
 			Dim asColList As New List(Of String)()
-			Dim aspParameter As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strSQL As String = "SELECT [ItemTypeID], [ItemTypeName] " & _
 					"FROM [qItemType]"
 
 			' Each parameter name without its "@" is taken as a column name, and all conditions
 			' are joined with AND. For example, @ItemTypeName gives "[ItemTypeName] =
 			' @ItemTypeName". With no parameters no WHERE clause is added and every row is loaded.
-			For Each aspParameter In aspParams
-				If Not aspParameter.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParameter.ParameterName)
-				asColList.Add("[" & aspParameter.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParameter.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				asColList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If asColList.Count > 0 Then
@@ -151,13 +151,13 @@ Partial Friend NotInheritable Class clsDbqItemType
 		 ' Same filter as the parameter Fill, with the validated sort added.
 		 Try
 			Dim asColList As New List(Of String)()
-			Dim aspParameter As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strSQL As String = "SELECT [ItemTypeID], [ItemTypeName] " & _
 					"FROM [qItemType]"
 
-			For Each aspParameter In aspParams
-				If Not aspParameter.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParameter.ParameterName)
-				asColList.Add("[" & aspParameter.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParameter.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				asColList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If asColList.Count > 0 Then
@@ -190,19 +190,19 @@ Partial Friend NotInheritable Class clsDbqItemType
                  ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 		 Try
 			Dim asColList As New List(Of String)()
-			Dim aspParameter As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strSQL As String = "SELECT [ItemTypeID], [ItemTypeName] " & _
 					"FROM [qItemType]"
 
-			For Each aspParameter In aspParams
-				If Not aspParameter.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParameter.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' String values are compared with LIKE, so wildcards in them take effect; pair
 				' this with LikeParamItemTypeName for a contains match. Values of other types use
 				' equality.
-				If TypeOf aspParameter.Value Is String Then
-					asColList.Add("[" & aspParameter.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParameter.ParameterName)
+				If TypeOf spParam.Value Is String Then
+					asColList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					asColList.Add("[" & aspParameter.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParameter.ParameterName)
+					asColList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -234,16 +234,16 @@ Partial Friend NotInheritable Class clsDbqItemType
 		 ' Combines the LIKE rules of FillLike with the validated sort.
 		 Try
 			Dim asColList As New List(Of String)()
-			Dim aspParameter As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strSQL As String = "SELECT [ItemTypeID], [ItemTypeName] " & _
 					"FROM [qItemType]"
 
-			For Each aspParameter In aspParams
-				If Not aspParameter.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParameter.ParameterName)
-				If TypeOf aspParameter.Value Is String Then
-					asColList.Add("[" & aspParameter.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParameter.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				If TypeOf spParam.Value Is String Then
+					asColList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					asColList.Add("[" & aspParameter.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParameter.ParameterName)
+					asColList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -370,7 +370,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 			 ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 		 Try
 			Dim asColList As New List(Of String)()
-			Dim aspParameter As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			' With no parameters no WHERE clause is added and every row in qItemType is deleted.
 			Dim strSQL As String = "DELETE FROM [qItemType]"
 
@@ -380,9 +380,9 @@ Partial Friend NotInheritable Class clsDbqItemType
 
 				' Parameter names are checked after the connection is open; an invalid name still
 				' closes it through Using.
-				For Each aspParameter In aspParams
-					If Not aspParameter.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParameter.ParameterName)
-					asColList.Add("[" & aspParameter.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParameter.ParameterName)
+				For Each spParam In aspParams
+					If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+					asColList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				Next
 
 				If asColList.Count > 0 Then
@@ -437,12 +437,12 @@ Partial Friend NotInheritable Class clsDbqItemType
 		 ' row is deleted.
 		 Try
 			Dim asColList As New List(Of String)()
-			Dim aspParameter As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strSQL As String = "DELETE FROM [qItemType]"
 
-			For Each aspParameter In aspParams
-				If Not aspParameter.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParameter.ParameterName)
-				asColList.Add("[" & aspParameter.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParameter.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				asColList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If asColList.Count > 0 Then
@@ -496,12 +496,12 @@ Partial Friend NotInheritable Class clsDbqItemType
 		 ' transaction. With no parameters every row is deleted.
 		 Try
 			Dim asColList As New List(Of String)()
-			Dim aspParameter As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strSQL As String = "DELETE FROM [qItemType]"
 
-			For Each aspParameter In aspParams
-				If Not aspParameter.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParameter.ParameterName)
-				asColList.Add("[" & aspParameter.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParameter.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				asColList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If asColList.Count > 0 Then
@@ -534,29 +534,29 @@ Partial Friend NotInheritable Class clsDbqItemType
 		Dim aasColList As New List(Of String)()
 
 		Try
-			For Each aspParameter As SqlClient.SqlParameter In aspParams
-				If Not aspParameter.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParameter.ParameterName)
+			For Each spParam As SqlClient.SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' String and Boolean must be tested before IsNumeric, because IsNumeric is true
 				' for numeric text and for Boolean values. Reordering would send "12" down the
 				' unquoted numeric branch.
-				If TypeOf (aspParameter.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 					' Quotes are doubled, so a value such as "O'Ring" becomes ItemTypeName =
 					' 'O''Ring' in the expression.
-					aasColList.Add(aspParameter.ParameterName.Substring(1) & " = '" & CType(aspParameter.Value, String).Replace("'", "''") & "'")
-				ElseIf TypeOf (aspParameter.Value) Is Boolean Then
-					aasColList.Add(aspParameter.ParameterName.Substring(1) & " = " & CStr(CType(aspParameter.Value, Boolean)))
-				ElseIf TypeOf (aspParameter.Value) Is DateTime Then
+					aasColList.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, String).Replace("'", "''") & "'")
+				ElseIf TypeOf (spParam.Value) Is Boolean Then
+					aasColList.Add(spParam.ParameterName.Substring(1) & " = " & CStr(CType(spParam.Value, Boolean)))
+				ElseIf TypeOf (spParam.Value) Is DateTime Then
 					' Dates go between # marks in invariant format, so the user's regional
 					' settings do not change the expression.
-					aasColList.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, aspParameter.ParameterName.Substring(1) & " = #{0}#", aspParameter.Value))
-				ElseIf IsNumeric(aspParameter.Value) Then
+					aasColList.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
+				ElseIf IsNumeric(spParam.Value) Then
 					' Invariant format keeps the decimal point, so 2.5 is written "2.5" and not
 					' "2,5".
-					aasColList.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, aspParameter.ParameterName.Substring(1) & " = {0}", aspParameter.Value))
-				ElseIf TypeOf (aspParameter.Value) Is Guid Then
-					aasColList.Add(aspParameter.ParameterName.Substring(1) & " = '" & CType(aspParameter.Value, Guid).ToString & "'")
+					aasColList.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+				ElseIf TypeOf (spParam.Value) Is Guid Then
+					aasColList.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, Guid).ToString & "'")
 				Else
-					Throw New ApplicationException("Cannot select by data type '" & aspParameter.Value.GetType.ToString & "' on field [" & aspParameter.ParameterName.Substring(1) & "]")
+					Throw New ApplicationException("Cannot select by data type '" & spParam.Value.GetType.ToString & "' on field [" & spParam.ParameterName.Substring(1) & "]")
 				End If
 			Next
 			Dim adrEntries() As clsDrqItemType = CType(dtTable.Select(String.Join(" AND ", aasColList.ToArray)), clsDrqItemType())
@@ -586,20 +586,20 @@ Partial Friend NotInheritable Class clsDbqItemType
 
 		Try
 			adtValue = New clsDtqItemType()
-			For Each aspParameter As SqlClient.SqlParameter In aspParams
-				If Not aspParameter.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParameter.ParameterName)
-				If TypeOf (aspParameter.Value) Is String Then
-					aasColList.Add(aspParameter.ParameterName.Substring(1) & " = '" & CType(aspParameter.Value, String).Replace("'", "''") & "'")
-				ElseIf TypeOf (aspParameter.Value) Is Boolean Then
-					aasColList.Add(aspParameter.ParameterName.Substring(1) & " = " & CStr(CType(aspParameter.Value, Boolean)))
-				ElseIf TypeOf (aspParameter.Value) Is DateTime Then
-					aasColList.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, aspParameter.ParameterName.Substring(1) & " = #{0}#", aspParameter.Value))
-				ElseIf IsNumeric(aspParameter.Value) Then
-					aasColList.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, aspParameter.ParameterName.Substring(1) & " = {0}", aspParameter.Value))
-				ElseIf TypeOf (aspParameter.Value) Is Guid Then
-					aasColList.Add(aspParameter.ParameterName.Substring(1) & " = '" & CType(aspParameter.Value, Guid).ToString & "'")
+			For Each spParam As SqlClient.SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				If TypeOf (spParam.Value) Is String Then
+					aasColList.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, String).Replace("'", "''") & "'")
+				ElseIf TypeOf (spParam.Value) Is Boolean Then
+					aasColList.Add(spParam.ParameterName.Substring(1) & " = " & CStr(CType(spParam.Value, Boolean)))
+				ElseIf TypeOf (spParam.Value) Is DateTime Then
+					aasColList.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
+				ElseIf IsNumeric(spParam.Value) Then
+					aasColList.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+				ElseIf TypeOf (spParam.Value) Is Guid Then
+					aasColList.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, Guid).ToString & "'")
 				Else
-					Throw New ApplicationException("Cannot select by data type '" & aspParameter.Value.GetType.ToString & "' on field [" & aspParameter.ParameterName.Substring(1) & "]")
+					Throw New ApplicationException("Cannot select by data type '" & spParam.Value.GetType.ToString & "' on field [" & spParam.ParameterName.Substring(1) & "]")
 				End If
 			Next
 
