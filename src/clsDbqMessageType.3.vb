@@ -22,17 +22,17 @@ Partial Friend NotInheritable Class clsDbqMessageType
             Dim astrWHERE As New List(Of String)
             Dim strSELECT As String = "SELECT [MessageTypeID], [Name] FROM [qMessageType]"
 
-            For Each aspParam As SqlParameter In aspParams
+            For Each spParam As SqlParameter In aspParams
                 ' This ApplicationException is raised inside the Try, so the caller receives it
                 ' wrapped in a second ApplicationException from the catch below.
-                If Not aspParam.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' The parameter name with its '@' removed is used as the column name, so "@Name"
                 ' produces "[Name] = @Name". A name that is not a column of qMessageType fails on
                 ' the server. Several parameters are joined with AND, and no parameters leave out
                 ' the WHERE clause and return every row.
-                astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             If astrWHERE.Count > 0 Then strSELECT &= " WHERE " & Join(astrWHERE.ToArray, " AND ")
 
@@ -80,18 +80,18 @@ Partial Friend NotInheritable Class clsDbqMessageType
             Dim astrWHERE As New List(Of String)
             Dim strSELECT As String = "SELECT [MessageTypeID], [Name] FROM [qMessageType]"
 
-            For Each aspParam As SqlParameter In aspParams
-                If Not aspParam.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam As SqlParameter In aspParams
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Only String values get LIKE, and no wildcards are added, so the caller must
                 ' include any % or _. Without them the match is effectively exact. Values of other
                 ' types use "=", including DBNull, and "= NULL" matches no rows under the default
                 ' ANSI_NULLS setting.
-                If TypeOf (aspParam.Value) Is String Then
-                    astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             If astrWHERE.Count > 0 Then strSELECT &= " WHERE " & Join(astrWHERE.ToArray, " AND ")
@@ -171,11 +171,11 @@ Partial Friend NotInheritable Class clsDbqMessageType
             Dim strSELECT As String = _
                 "SELECT [MessageTypeID], [Name] FROM [qMessageType]"
 
-            For Each aspParam As SqlParameter In aspParams
-                If Not aspParam.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam As SqlParameter In aspParams
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             If astrWHERE.Count > 0 Then strSELECT &= " WHERE " & Join(astrWHERE.ToArray, " AND ")
 
@@ -214,16 +214,16 @@ Partial Friend NotInheritable Class clsDbqMessageType
             Dim strSELECT As String = _
                 "SELECT [MessageTypeID], [Name] FROM [qMessageType]"
 
-            For Each aspParam As SqlParameter In aspParams
-                If Not aspParam.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam As SqlParameter In aspParams
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Same rule as GetRecordLike: only String values use LIKE with caller-supplied
                 ' wildcards, and everything else uses "=".
-                If TypeOf (aspParam.Value) Is String Then
-                    astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             If astrWHERE.Count > 0 Then strSELECT &= " WHERE " & Join(astrWHERE.ToArray, " AND ")
@@ -360,11 +360,11 @@ Partial Friend NotInheritable Class clsDbqMessageType
             Dim strSELECT As String = _
                 "SELECT [MessageTypeID], [Name] FROM [qMessageType]"
 
-            For Each aspParam As SqlParameter In aspParams
-                If Not aspParam.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam As SqlParameter In aspParams
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             If astrWHERE.Count > 0 Then strSELECT &= " WHERE " & Join(astrWHERE.ToArray, " AND ")
 
@@ -400,11 +400,11 @@ Partial Friend NotInheritable Class clsDbqMessageType
             Dim strSELECT As String = _
                 "SELECT [MessageTypeID], [Name] FROM [qMessageType]"
 
-            For Each aspParam As SqlParameter In aspParams
-                If Not aspParam.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam As SqlParameter In aspParams
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             If astrWHERE.Count > 0 Then strSELECT &= " WHERE " & Join(astrWHERE.ToArray, " AND ")
             ' ORDER BY has to follow WHERE in SQL, so it is appended only after the filter is
@@ -442,14 +442,14 @@ Partial Friend NotInheritable Class clsDbqMessageType
             Dim strSELECT As String = _
                 "SELECT [MessageTypeID], [Name] FROM [qMessageType]"
 
-            For Each aspParam As SqlParameter In aspParams
-                If Not aspParam.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam As SqlParameter In aspParams
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf (aspParam.Value) Is String Then
-                    astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             If astrWHERE.Count > 0 Then strSELECT &= " WHERE " & Join(astrWHERE.ToArray, " AND ")
@@ -485,14 +485,14 @@ Partial Friend NotInheritable Class clsDbqMessageType
             Dim strSELECT As String = _
                 "SELECT [MessageTypeID], [Name] FROM [qMessageType]"
 
-            For Each aspParam As SqlParameter In aspParams
-                If Not aspParam.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam As SqlParameter In aspParams
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf (aspParam.Value) Is String Then
-                    astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             If astrWHERE.Count > 0 Then strSELECT &= " WHERE " & Join(astrWHERE.ToArray, " AND ")
@@ -649,11 +649,11 @@ Partial Friend NotInheritable Class clsDbqMessageType
             Dim astrWHERE As New List(Of String)
             Dim strSELECT As String = "SELECT [MessageTypeID], [Name] FROM [qMessageType]"
 
-            For Each aspParam As SqlParameter In aspParams
-                If Not aspParam.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam As SqlParameter In aspParams
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                astrWHERE.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                astrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             If astrWHERE.Count > 0 Then strSELECT &= " WHERE " & Join(astrWHERE.ToArray, " AND ")
 
