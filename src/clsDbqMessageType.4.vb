@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqMessageType
 		Dim dsReturn As clsDsqMessageType
 		Dim strSQL As String
-		Dim aspParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstrWhere As New List(Of String)()
 
 		Try
@@ -37,12 +37,12 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[Name] " & _
 			"FROM [qMessageType]"
 
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 				' The same name is used as the SQL placeholder, so without the '@' the clause
 				' would read "[Name] = Name".
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Trim removes '@' from both ends of the name.
-				lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] = " + aspParam.ParameterName)
+				lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
 			Next
 			' Conditions are joined with AND. For example, @Name and @MessageTypeID give " WHERE
 			' [Name] = @Name AND [MessageTypeID] = @MessageTypeID".
@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 	Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqMessageType
 		Dim dsReturn As clsDsqMessageType
 		Dim strSQL As String
-		Dim aspParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstrWhere As New List(Of String)()
 
 		Try
@@ -97,14 +97,14 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[Name] " & _
 			"FROM [qMessageType]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Only a String value switches to LIKE; DBNull, numbers and other types compare
 				' with "=".
-				If TypeOf (aspParam.Value) Is String Then
-					lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] LIKE " + aspParam.ParameterName)
+				If TypeOf (spParam.Value) Is String Then
+					lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] LIKE " + spParam.ParameterName)
 				Else
-					lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] = " + aspParam.ParameterName)
+					lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
 				End If
 			Next
 			If lstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 	Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqMessageType
 		Dim dsReturn As clsDsqMessageType
 		Dim strSQL As String
-		Dim aspParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstrWhere As New List(Of String)()
 
 		Try
@@ -142,12 +142,12 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[Name] " & _
 			"FROM [qMessageType]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-				If TypeOf (aspParam.Value) Is String Then
-					lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] LIKE " + aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				If TypeOf (spParam.Value) Is String Then
+					lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] LIKE " + spParam.ParameterName)
 				Else
-					lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] = " + aspParam.ParameterName)
+					lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
 				End If
 			Next
 			If lstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
@@ -278,7 +278,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 	Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqMessageType
 		Dim dsReturn As clsDsqMessageType
 		Dim strSQL As String
-		Dim aspParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstrWhere As New List(Of String)()
 
 		Try
@@ -287,9 +287,9 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[Name] " & _
 			"FROM [qMessageType]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-				lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] = " + aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
 			Next
 			If lstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
 
@@ -316,7 +316,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 	Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsqMessageType
 		Dim dsReturn As clsDsqMessageType
 		Dim strSQL As String
-		Dim aspParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstrWhere As New List(Of String)()
 
 		Try
@@ -325,12 +325,12 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[Name] " & _
 			"FROM [qMessageType]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-				If TypeOf (aspParam.Value) Is String Then
-					lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] LIKE " + aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				If TypeOf (spParam.Value) Is String Then
+					lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] LIKE " + spParam.ParameterName)
 				Else
-					lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] = " + aspParam.ParameterName)
+					lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
 				End If
 			Next
 			If lstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
@@ -395,7 +395,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbqMessageType.clsDrqMessageType
 		Dim drReturn As clsDbqMessageType.clsDrqMessageType = Nothing
 		Dim strSQL As String
-		Dim aspParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstrWhere As New List(Of String)()
 
 		Try
@@ -404,9 +404,9 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[Name] " & _
 			"FROM [qMessageType]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-				lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] = " + aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
 			Next
 			If lstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
 
@@ -437,7 +437,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbqMessageType.clsDrqMessageType
 		Dim drReturn As clsDbqMessageType.clsDrqMessageType = Nothing
 		Dim strSQL As String
-		Dim aspParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstrWhere As New List(Of String)()
 
 		Try
@@ -446,12 +446,12 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[Name] " & _
 			"FROM [qMessageType]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-				If TypeOf (aspParam.Value) Is String Then
-					lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] LIKE " + aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				If TypeOf (spParam.Value) Is String Then
+					lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] LIKE " + spParam.ParameterName)
 				Else
-					lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] = " + aspParam.ParameterName)
+					lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
 				End If
 			Next
 			If lstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
@@ -579,7 +579,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbqMessageType.clsDtqMessageType
 		Dim dtReturn As clsDbqMessageType.clsDtqMessageType
 		Dim strSQL As String
-		Dim aspParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstrWhere As New List(Of String)()
 
 		Try
@@ -588,9 +588,9 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[Name] " & _
 			"FROM [qMessageType]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-				lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] = " + aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
 			Next
 			If lstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
 
@@ -617,7 +617,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbqMessageType.clsDtqMessageType
 		Dim dtReturn As clsDbqMessageType.clsDtqMessageType
 		Dim strSQL As String
-		Dim aspParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstrWhere As New List(Of String)()
 
 		Try
@@ -626,9 +626,9 @@ Partial Friend NotInheritable Class clsDbqMessageType
 				"[Name] " & _
 			"FROM [qMessageType]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-				lstrWhere.Add("[" + aspParam.ParameterName.Trim("@"c) + "] = " + aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				lstrWhere.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
 			Next
 			If lstrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
 
