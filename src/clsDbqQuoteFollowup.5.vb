@@ -188,19 +188,19 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereClause As New List(Of String)
             strSQL = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' The leading "@" is required because the same name serves as the placeholder in
                 ' the SQL and, once stripped, as the column name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
                     ' For example "@QuoteID" with value 12 adds "[QuoteID] = @QuoteID". Trim
                     ' strips "@" from both ends of the name.
-                    lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -245,15 +245,15 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereClause As New List(Of String)
             strSQL = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             If lstWhereClause.Count > 0 Then
@@ -296,22 +296,22 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereClause As New List(Of String)
             strSQL = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
                     ' The test is on the runtime type of Value, so a string passed as DBNull or as
                     ' another type is compared with "=" instead.
-                    If TypeOf aspParam.Value Is String Then
+                    If TypeOf spParam.Value Is String Then
                         ' For example "@QuoteFollowupPerson" with value "Sm%" adds
                         ' "[QuoteFollowupPerson] LIKE @QuoteFollowupPerson".
-                        lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                        lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                     Else
-                        lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                        lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                     End If
                 End If
             Next
@@ -351,18 +351,18 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereClause As New List(Of String)
             strSQL = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    If TypeOf aspParam.Value Is String Then
-                        lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                    If TypeOf spParam.Value Is String Then
+                        lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                     Else
-                        lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                        lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                     End If
                 End If
             Next
@@ -514,15 +514,15 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereClause As New List(Of String)
             strSQL = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -562,18 +562,18 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereClause As New List(Of String)
             strSQL = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    If TypeOf aspParam.Value Is String Then
-                        lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                    If TypeOf spParam.Value Is String Then
+                        lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                     Else
-                        lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                        lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                     End If
                 End If
             Next
@@ -668,15 +668,15 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereClause As New List(Of String)
             strSQL = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -727,18 +727,18 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereClause As New List(Of String)
             strSQL = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    If TypeOf aspParam.Value Is String Then
-                        lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                    If TypeOf spParam.Value Is String Then
+                        lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                     Else
-                        lstWhereClause.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                        lstWhereClause.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                     End If
                 End If
             Next
