@@ -20,34 +20,34 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
         ' connection may be closed, since SqlDataAdapter.Fill opens it and closes it again.
         Try
             Dim strSelectCmd As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereFields As New List(Of String)
 
             ' SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]
             strSelectCmd = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] " & _
             "FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' A name without "@" is rejected. The exception is caught by the general handler
                 ' below and wrapped, so the caller sees an ApplicationException with this message
                 ' as its inner exception.
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
                     ' If the parameter is a string then use LIKE otherwise =.
-                    If TypeOf aspParam.Value Is String Then
+                    If TypeOf spParam.Value Is String Then
                         ' The column name is the parameter name with "@" trimmed, so parameter
                         ' names must match column names. Example: "@QuoteFollowupNote" with value
                         ' "%price%" gives "[QuoteFollowupNote] LIKE @QuoteFollowupNote". Wildcards
                         ' must be in the value itself.
-                        lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] LIKE " & aspParam.ParameterName)
+                        lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] LIKE " & spParam.ParameterName)
                     Else
                         ' Nothing and DBNull.Value are not String, so they land here. "= NULL"
                         ' matches no row under the default ANSI_NULLS setting.
-                        lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & aspParam.ParameterName)
+                        lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & spParam.ParameterName)
                     End If
                 End If
-            Next aspParam
+            Next spParam
 
             ' With no parameters no WHERE is added, and every row is returned.
             If lstWhereFields.Count > 0 Then
@@ -91,25 +91,25 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
         ' parameters means no WHERE. ORDER BY is added last.
         Try
             Dim strSelectCmd As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereFields As New List(Of String)
 
             ' SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]
             strSelectCmd = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] " &
                            "FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
                     ' If the parameter is a string then use LIKE otherwise =.
-                    If TypeOf aspParam.Value Is String Then
-                        lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] LIKE " & aspParam.ParameterName)
+                    If TypeOf spParam.Value Is String Then
+                        lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] LIKE " & spParam.ParameterName)
                     Else
-                        lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & aspParam.ParameterName)
+                        lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & spParam.ParameterName)
                     End If
                 End If
-            Next aspParam
+            Next spParam
 
             If lstWhereFields.Count > 0 Then
                 strSelectCmd &= " WHERE " & Join(lstWhereFields.ToArray, " AND ")
@@ -256,22 +256,22 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
         ' value is matched literally.
         Try
             Dim strSelectCmd As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereFields As New List(Of String)
 
             ' SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]
             strSelectCmd = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] " & _
             "FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
                     ' Example: "@QuoteID" with value 12 gives "[QuoteID] = @QuoteID". A Nothing or
                     ' DBNull value matches no row.
-                    lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & aspParam.ParameterName)
+                    lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
 
             ' With no parameters every row is returned within the transaction.
             If lstWhereFields.Count > 0 Then
@@ -307,20 +307,20 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
         ' for Nothing or a blank value ORDER BY is left out.
         Try
             Dim strSelectCmd As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereFields As New List(Of String)
 
             ' SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]
             strSelectCmd = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] " & _
             "FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & aspParam.ParameterName)
+                    lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
 
             If lstWhereFields.Count > 0 Then
                 strSelectCmd &= " WHERE " & Join(lstWhereFields.ToArray, " AND ")
@@ -354,25 +354,25 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
         ' enlisted in stTransaction.
         Try
             Dim strSelectCmd As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereFields As New List(Of String)
 
             ' SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]
             strSelectCmd = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] " & _
             "FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
                     ' If the parameter is a string then use LIKE otherwise =.
-                    If TypeOf aspParam.Value Is String Then
-                        lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] LIKE " & aspParam.ParameterName)
+                    If TypeOf spParam.Value Is String Then
+                        lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] LIKE " & spParam.ParameterName)
                     Else
-                        lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & aspParam.ParameterName)
+                        lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & spParam.ParameterName)
                     End If
                 End If
-            Next aspParam
+            Next spParam
 
             If lstWhereFields.Count > 0 Then
                 strSelectCmd &= " WHERE " & Join(lstWhereFields.ToArray, " AND ")
@@ -406,25 +406,25 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
         ' verbatim; for Nothing or a blank value ORDER BY is left out.
         Try
             Dim strSelectCmd As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereFields As New List(Of String)
 
             ' SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] FROM [qQuoteFollowup]
             strSelectCmd = "SELECT [QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime] " &
             "FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
                     ' If the parameter is a string then use LIKE otherwise =.
-                    If TypeOf aspParam.Value Is String Then
-                        lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] LIKE " & aspParam.ParameterName)
+                    If TypeOf spParam.Value Is String Then
+                        lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] LIKE " & spParam.ParameterName)
                     Else
-                        lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & aspParam.ParameterName)
+                        lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & spParam.ParameterName)
                     End If
                 End If
-            Next aspParam
+            Next spParam
 
             If lstWhereFields.Count > 0 Then
                 strSelectCmd &= " WHERE " & Join(lstWhereFields.ToArray, " AND ")
@@ -509,7 +509,7 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
         ' g_strConnectionString and takes no part in any caller transaction.
         Try
             Dim strDeleteCmd As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereFields As New List(Of String)
 
             strDeleteCmd = "DELETE FROM [qQuoteFollowup]"
@@ -519,13 +519,13 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
                 ' still opens and then disposes a connection.
                 scConnection.Open()
 
-                For Each aspParam In aspParams
-                    If Not aspParam.ParameterName.StartsWith("@") Then
-                        Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                For Each spParam In aspParams
+                    If Not spParam.ParameterName.StartsWith("@") Then
+                        Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                     Else
-                        lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & aspParam.ParameterName)
+                        lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & spParam.ParameterName)
                     End If
-                Next aspParam
+                Next spParam
 
                 ' With no parameters there is no WHERE clause, and every row of qQuoteFollowup is
                 ' deleted.
@@ -583,18 +583,18 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
         ' = only.
         Try
             Dim strDeleteCmd As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereFields As New List(Of String)
 
             strDeleteCmd = "DELETE FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & aspParam.ParameterName)
+                    lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
 
             ' With no parameters every row of qQuoteFollowup is deleted.
             If lstWhereFields.Count > 0 Then
@@ -643,18 +643,18 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
         ' with = only, and nothing is committed here.
         Try
             Dim strDeleteCmd As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhereFields As New List(Of String)
 
             strDeleteCmd = "DELETE FROM [qQuoteFollowup]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lstWhereFields.Add("[" & (aspParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & aspParam.ParameterName)
+                    lstWhereFields.Add("[" & (spParam.ParameterName.Trim(New Char() {"@"c})) & "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
 
             ' With no parameters every row of qQuoteFollowup is deleted within the transaction,
             ' and a rollback by the caller undoes it.
