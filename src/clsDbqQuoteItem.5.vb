@@ -41,27 +41,27 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim listParams As New List(Of String)
 
             strSQL = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' The column name comes from the parameter name, so "@QuoteID" becomes "[QuoteID]
                 ' = @QuoteID". Each name must therefore be "@" followed by a column of qQuoteItem.
                 ' Trim strips every leading and trailing '@', not just one.
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     ' Only String values get LIKE, and the caller supplies any % or _ wildcards.
                     ' "Bolt%" matches descriptions starting with Bolt, while a value without
                     ' wildcards works as an exact comparison. Numbers, dates, Nothing and DBNull
                     ' fall through to "=".
-                    listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                    listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -207,19 +207,19 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim listParams As New List(Of String)
 
             strSQL = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Unlike the Like variants, strings here are compared with "=", so % and _ are
                 ' treated as literal characters.
-                listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
 
             If listParams.Count > 0 Then
@@ -249,17 +249,17 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim listParams As New List(Of String)
 
             strSQL = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
-                listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
 
             If listParams.Count > 0 Then
@@ -297,20 +297,20 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim listParams As New List(Of String)
 
             strSQL = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
-                If TypeOf aspParam.Value Is String Then
-                    listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -341,20 +341,20 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim listParams As New List(Of String)
 
             strSQL = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
-                If TypeOf aspParam.Value Is String Then
-                    listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -503,19 +503,19 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim listParams As New List(Of String)
 
             strSQL = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Strings are compared with "=" here; GetDataSetLike applies pattern matching
                 ' instead.
-                listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
 
             If listParams.Count > 0 Then
@@ -546,17 +546,17 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim listParams As New List(Of String)
 
             strSQL = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
-                listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
 
             If listParams.Count > 0 Then
@@ -593,20 +593,20 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim listParams As New List(Of String)
 
             strSQL = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
-                If TypeOf aspParam.Value Is String Then
-                    listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    listParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    listParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
 
