@@ -17,27 +17,27 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
     Try
       Dim strSelect As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim dsQuoteItem As clsDsqQuoteItem
       Dim lstParam As New List(Of String)
 
       strSelect = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-      For Each aspParam In aspParams
+      For Each spParam In aspParams
         ' The parameter name doubles as the column name, so it must start with '@'. The check runs
         ' before any query is sent.
-        If Not aspParam.ParameterName.StartsWith("@") Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+        If Not spParam.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        If TypeOf (aspParam.Value) Is String Then
+        If TypeOf (spParam.Value) Is String Then
           ' A string value turns the filter into a LIKE match, so the caller supplies any
           ' wildcards. For example, "@QuoteItemDescription" set to "Door%" matches every
           ' description starting with Door, and a value without % or _ matches only that text.
-          lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+          lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
         Else
           ' Every non-string value, DBNull included, is compared with =, which under the default
           ' ANSI_NULLS setting never matches a NULL column.
-          lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+          lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
 
@@ -170,20 +170,20 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
     Try
       Dim strSelect As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim dsQuoteItem As clsDsqQuoteItem
       Dim lstParam As New List(Of String)
 
       strSelect = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
         ' Trim strips '@' from both ends, so "@QuoteID" becomes "[QuoteID] = @QuoteID". Unlike the
         ' Like variants, strings are compared with = here too, so % and _ in a value match
         ' literally. A name that is not a column of qQuoteItem makes the server reject the query.
-        lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+        lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
       Next
 
       If lstParam.Count > 0 Then strSelect &= " WHERE " & Join(lstParam.ToArray, " AND ")
@@ -208,20 +208,20 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
     Try
       Dim strSelect As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim dsQuoteItem As clsDsqQuoteItem
       Dim lstParam As New List(Of String)
 
       strSelect = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        If TypeOf (aspParam.Value) Is String Then
-          lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+        If TypeOf (spParam.Value) Is String Then
+          lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
         Else
-          lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+          lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
 
@@ -283,16 +283,16 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
     Try
       Dim strSelect As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim lstParam As New List(Of String)
 
       strSelect = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+        lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
       Next
 
       If lstParam.Count > 0 Then strSelect &= " WHERE " & Join(lstParam.ToArray, " AND ")
@@ -326,19 +326,19 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
     Try
       Dim strSelect As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim lstParam As New List(Of String)
 
       strSelect = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        If TypeOf (aspParam.Value) Is String Then
-          lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+        If TypeOf (spParam.Value) Is String Then
+          lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
         Else
-          lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+          lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
 
@@ -455,16 +455,16 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
     Try
       Dim strSelect As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim lstParam As New List(Of String)
 
       strSelect = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+        lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
       Next
 
       If lstParam.Count > 0 Then strSelect &= " WHERE " & Join(lstParam.ToArray, " AND ")
@@ -493,16 +493,16 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
     Try
       Dim strSelect As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim lstParam As New List(Of String)
 
       strSelect = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+        lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
       Next
 
       If lstParam.Count > 0 Then strSelect &= " WHERE " & Join(lstParam.ToArray, " AND ")
@@ -533,19 +533,19 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
     Try
       Dim strSelect As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim lstParam As New List(Of String)
 
       strSelect = "SELECT [QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes] FROM [qQuoteItem]"
 
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        If TypeOf (aspParam.Value) Is String Then
-          lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+        If TypeOf (spParam.Value) Is String Then
+          lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
         Else
-          lstParam.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+          lstParam.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
 
