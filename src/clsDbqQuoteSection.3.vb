@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     Try ' to get the specified data row from the "qQuoteSection" table.
       Dim strSQL As String
       Dim asWheres As New List(Of String)
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
 
       ' Set the base SELECT statement to get all fields from the "qQuoteSection" table.
       strSQL = "SELECT " & _
@@ -45,16 +45,16 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                "FROM [qQuoteSection]"
 
       ' Add the WHERE statements.
-      For Each aspParam In aspParams
+      For Each spParam In aspParams
         ' Every parameter name must begin with '@'. The name serves both as the SQL placeholder
         ' and, once stripped, as the column to compare.
-        If aspParam.ParameterName.StartsWith("@") = False Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+        If spParam.ParameterName.StartsWith("@") = False Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         Else
           ' The column name is the parameter name with its '@' removed. For example, "@QuoteID"
           ' becomes "[QuoteID] = @QuoteID". A name that is not a column of qQuoteSection fails on
           ' the server and surfaces through the catch below.
-          asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+          asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
       ' All conditions are joined with AND, so a row must match every parameter. With no
@@ -110,7 +110,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     Try ' to get the specified data row from the "qQuoteSection" table.
       Dim strSQL As String
       Dim asWheres As New List(Of String)
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
 
       ' Set the base SELECT statement to get all fields from the "qQuoteSection" table.
       strSQL = "SELECT " & _
@@ -123,17 +123,17 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                "FROM [qQuoteSection]"
 
       ' Add the WHERE statements.
-      For Each aspParam In aspParams
-        If aspParam.ParameterName.StartsWith("@") = False Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If spParam.ParameterName.StartsWith("@") = False Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         Else
           ' Only String values are compared with LIKE, so the caller puts wildcards in the value;
           ' for example "AB%" matches codes starting with AB. Every other value type, numbers and
           ' booleans included, is compared with "=".
-          If TypeOf aspParam.Value Is String Then
-            asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+          If TypeOf spParam.Value Is String Then
+            asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
           Else
-            asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+            asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
           End If
         End If
       Next
@@ -320,7 +320,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
       Dim dt As clsDtqQuoteSection
       Dim strSQL As String
       Dim asWheres As New List(Of String)
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
 
       ' Set the base SELECT statement to get all fields from the "qQuoteSection" table.
       strSQL = "SELECT " & _
@@ -333,11 +333,11 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                "FROM [qQuoteSection]"
 
       ' Add the WHERE statements.
-      For Each aspParam In aspParams
-        If aspParam.ParameterName.StartsWith("@") = False Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If spParam.ParameterName.StartsWith("@") = False Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         Else
-          asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+          asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
       If asWheres.Count > 0 Then strSQL &= " WHERE " & Join(asWheres.ToArray, " AND ")
@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
       Dim dt As clsDtqQuoteSection
       Dim strSQL As String
       Dim asWheres As New List(Of String)
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
 
       ' Set the base SELECT statement to get all fields from the "qQuoteSection" table having fields that match the specified parameters.
       strSQL = "SELECT " & _
@@ -390,11 +390,11 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                "FROM [qQuoteSection]"
 
       ' Add the WHERE statements.
-      For Each aspParam In aspParams
-        If aspParam.ParameterName.StartsWith("@") = False Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If spParam.ParameterName.StartsWith("@") = False Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         Else
-          asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+          asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
       ' The WHERE clause has to be in place before the ORDER BY is appended, because SQL accepts
@@ -439,7 +439,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
       Dim dt As clsDtqQuoteSection
       Dim strSQL As String
       Dim asWheres As New List(Of String)
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
 
       ' Set the base SELECT statement to get all fields from the "qQuoteSection" table.
       strSQL = "SELECT " & _
@@ -452,14 +452,14 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                "FROM [qQuoteSection]"
 
       ' Add the WHERE statements.
-      For Each aspParam In aspParams
-        If aspParam.ParameterName.StartsWith("@") = False Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If spParam.ParameterName.StartsWith("@") = False Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         Else
-          If TypeOf aspParam.Value Is String Then
-            asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+          If TypeOf spParam.Value Is String Then
+            asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
           Else
-            asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+            asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
           End If
         End If
       Next
@@ -499,7 +499,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
       Dim dt As clsDtqQuoteSection
       Dim strSQL As String
       Dim asWheres As New List(Of String)
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
 
       ' Set the base SELECT statement to get all fields from the "qQuoteSection" table having fields that match the specified parameters.
       strSQL = "SELECT " & _
@@ -512,14 +512,14 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                "FROM [qQuoteSection]"
 
       ' Add the WHERE statements.
-      For Each aspParam In aspParams
-        If aspParam.ParameterName.StartsWith("@") = False Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If spParam.ParameterName.StartsWith("@") = False Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         Else
-          If TypeOf aspParam.Value Is String Then
-            asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+          If TypeOf spParam.Value Is String Then
+            asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
           Else
-            asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+            asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
           End If
         End If
       Next
@@ -751,7 +751,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
       Dim ds As clsDsqQuoteSection
       Dim strSQL As String
       Dim asWheres As New List(Of String)
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
 
       ' Set the base SELECT statement to get all fields from the "qQuoteSection" table.
       strSQL = "SELECT " & _
@@ -764,11 +764,11 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                "FROM [qQuoteSection]"
 
       ' Add the WHERE statements.
-      For Each aspParam In aspParams
-        If aspParam.ParameterName.StartsWith("@") = False Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If spParam.ParameterName.StartsWith("@") = False Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         Else
-          asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+          asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
       If asWheres.Count > 0 Then strSQL &= " WHERE " & Join(asWheres.ToArray, " AND ")
@@ -807,7 +807,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
       Dim ds As clsDsqQuoteSection
       Dim strSQL As String
       Dim asWheres As New List(Of String)
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
 
       ' Set the base SELECT statement to get all fields from the "qQuoteSection" table.
       strSQL = "SELECT " & _
@@ -820,11 +820,11 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
                "FROM [qQuoteSection]"
 
       ' Add the WHERE statements.
-      For Each aspParam In aspParams
-        If aspParam.ParameterName.StartsWith("@") = False Then
-          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If spParam.ParameterName.StartsWith("@") = False Then
+          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         Else
-          asWheres.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+          asWheres.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
       If asWheres.Count > 0 Then strSQL &= " WHERE " & Join(asWheres.ToArray, " AND ")
