@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
         Dim strSQL As String               ' The SQL string to be used for the SqlCommand
 
         ' The loop variable shadows nothing; it is read only to build the predicates.
-        Dim aspParam As SqlParameter         ' An iterator for the aspParams array
+        Dim spParam As SqlParameter         ' An iterator for the aspParams array
 
         ' Holds one predicate per parameter, in the order the parameters were passed.
         Dim alstrParams As New System.Collections.Generic.List(Of String)
@@ -33,18 +33,18 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Create a SQL SELECT string - get all rows matching the parameters...
             strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]"
             ' Add the WHERE predicate (if any) for each column specified as a omitted argument...
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' This exception is raised inside the Try, so the caller gets it wrapped by the
                 ' general catch below. The final message starts with the Fill prefix and ends with
                 ' this text.
-                If (Not aspParam.ParameterName.StartsWith("@")) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If (Not spParam.ParameterName.StartsWith("@")) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' The column name is taken from the parameter name. Trim strips '@' from both
                 ' ends, so "@QuoteID" gives "[QuoteID] = @QuoteID". Each parameter name must
                 ' therefore match a column of qQuoteSection, or the command fails with an invalid
                 ' column name.
-                alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             ' Add the WHERE clause to the SQL SELECT string, if necessary, by joining 
             ' the array (i.e. alstrParams) using the Microsoft.VisualBasic function Join(SourceArray(), Delimiter)...
@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
         Dim strSQL As String               ' The SQL string to be used for the SqlCommand
 
-        Dim aspParam As SqlParameter         ' An iterator for the aspParams array
+        Dim spParam As SqlParameter         ' An iterator for the aspParams array
 
         Dim alstrParams As New System.Collections.Generic.List(Of String)
 
@@ -106,11 +106,11 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Create a SQL SELECT string - get all rows matching the parameters...
             strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]"
             ' Add the WHERE predicate (if any) for each column specified as a omitted argument...
-            For Each aspParam In aspParams
-                If (Not aspParam.ParameterName.StartsWith("@")) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If (Not spParam.ParameterName.StartsWith("@")) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             ' Add the WHERE clause to the SQL SELECT string, if necessary, by joining 
             ' the array (i.e. alstrParams) using the Microsoft.VisualBasic function Join(SourceArray(), Delimiter)...
@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
         Dim strSQL As String               ' The SQL string to be used for the SqlCommand
 
-        Dim aspParam As SqlParameter         ' An iterator for the aspParams array
+        Dim spParam As SqlParameter         ' An iterator for the aspParams array
 
         Dim alstrParams As New System.Collections.Generic.List(Of String)
 
@@ -176,18 +176,18 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Create a SQL SELECT string - get all rows matching the parameters...
             strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]"
             ' Add the WHERE predicate (if any) for each column specified as a omitted argument...
-            For Each aspParam In aspParams
-                If (Not aspParam.ParameterName.StartsWith("@")) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If (Not spParam.ParameterName.StartsWith("@")) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' The choice depends on the runtime type of Value, not on SqlDbType. A parameter
                 ' declared NVarChar whose Value is Nothing or DBNull gets "=".
-                If (TypeOf (aspParam.Value) Is String) Then
+                If (TypeOf (spParam.Value) Is String) Then
                     ' The caller supplies any wildcards (% or _) inside the value. Without them,
                     ' LIKE matches only the whole value.
-                    alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                    alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' Add the WHERE clause to the SQL SELECT string, if necessary, by joining 
@@ -235,7 +235,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
         Dim strSQL As String               ' The SQL string to be used for the SqlCommand
 
-        Dim aspParam As SqlParameter         ' An iterator for the aspParams array
+        Dim spParam As SqlParameter         ' An iterator for the aspParams array
 
         Dim alstrParams As New System.Collections.Generic.List(Of String)
 
@@ -246,14 +246,14 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Create a SQL SELECT string - get all rows matching the parameters...
             strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]"
             ' Add the WHERE predicate (if any) for each column specified as a omitted argument...
-            For Each aspParam In aspParams
-                If (Not aspParam.ParameterName.StartsWith("@")) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If (Not spParam.ParameterName.StartsWith("@")) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If (TypeOf (aspParam.Value) Is String) Then
-                    alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If (TypeOf (spParam.Value) Is String) Then
+                    alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' Add the WHERE clause to the SQL SELECT string, if necessary, by joining 
@@ -497,7 +497,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
         Dim strSQL As String               ' The SQL string to be used for the SqlCommand
 
-        Dim aspParam As SqlParameter         ' An iterator for the aspParams array
+        Dim spParam As SqlParameter         ' An iterator for the aspParams array
 
         Dim alstrParams As New System.Collections.Generic.List(Of String)
 
@@ -508,13 +508,13 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Create a SQL SELECT string - get all rows matching the parameters...
             strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]"
             ' Add the WHERE predicate (if any) for each column specified as a omitted argument...
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' A name without '@' is rejected before any SQL runs. The error reaches the caller
                 ' wrapped, and the transaction itself is not touched here.
-                If (Not aspParam.ParameterName.StartsWith("@")) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If (Not spParam.ParameterName.StartsWith("@")) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             ' Add the WHERE clause to the SQL SELECT string, if necessary, by joining 
             ' the array (i.e. alstrParams) using the Microsoft.VisualBasic function Join(SourceArray(), Delimiter)...
@@ -560,7 +560,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
         Dim strSQL As String               ' The SQL string to be used for the SqlCommand
 
-        Dim aspParam As SqlParameter         ' An iterator for the aspParams array
+        Dim spParam As SqlParameter         ' An iterator for the aspParams array
 
         Dim alstrParams As New System.Collections.Generic.List(Of String)
 
@@ -571,11 +571,11 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Create a SQL SELECT string - get all rows matching the parameters...
             strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]"
             ' Add the WHERE predicate (if any) for each column specified as a omitted argument...
-            For Each aspParam In aspParams
-                If (Not aspParam.ParameterName.StartsWith("@")) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If (Not spParam.ParameterName.StartsWith("@")) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             ' Add the WHERE clause to the SQL SELECT string, if necessary, by joining 
             ' the array (i.e. alstrParams) using the Microsoft.VisualBasic function Join(SourceArray(), Delimiter)...
@@ -628,7 +628,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
         Dim strSQL As String               ' The SQL string to be used for the SqlCommand
 
-        Dim aspParam As SqlParameter         ' An iterator for the aspParams array
+        Dim spParam As SqlParameter         ' An iterator for the aspParams array
 
         Dim alstrParams As New System.Collections.Generic.List(Of String)
 
@@ -639,14 +639,14 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Create a SQL SELECT string - get all rows matching the parameters...
             strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]"
             ' Add the WHERE predicate (if any) for each column specified as a omitted argument...
-            For Each aspParam In aspParams
-                If (Not aspParam.ParameterName.StartsWith("@")) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If (Not spParam.ParameterName.StartsWith("@")) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If (TypeOf (aspParam.Value) Is String) Then
-                    alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If (TypeOf (spParam.Value) Is String) Then
+                    alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' Add the WHERE clause to the SQL SELECT string, if necessary, by joining 
@@ -693,7 +693,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 
         Dim strSQL As String               ' The SQL string to be used for the SqlCommand
 
-        Dim aspParam As SqlParameter         ' An iterator for the aspParams array
+        Dim spParam As SqlParameter         ' An iterator for the aspParams array
 
         Dim alstrParams As New System.Collections.Generic.List(Of String)
 
@@ -704,14 +704,14 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
             ' Create a SQL SELECT string - get all rows matching the parameters...
             strSQL = "SELECT [QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice] FROM [qQuoteSection]"
             ' Add the WHERE predicate (if any) for each column specified as a omitted argument...
-            For Each aspParam In aspParams
-                If (Not aspParam.ParameterName.StartsWith("@")) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If (Not spParam.ParameterName.StartsWith("@")) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If (TypeOf (aspParam.Value) Is String) Then
-                    alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If (TypeOf (spParam.Value) Is String) Then
+                    alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' Add the WHERE clause to the SQL SELECT string, if necessary, by joining 
@@ -867,7 +867,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
         ' *****************************************************************************************
         Dim strSQL As String             ' The SQL string to be used for the SqlCommand
 
-        Dim aspParam As SqlParameter         ' An iterator for the aspParams array
+        Dim spParam As SqlParameter         ' An iterator for the aspParams array
 
         Dim alstrParams As New System.Collections.Generic.List(Of String)
 
@@ -885,13 +885,13 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 #Region " Build SQL string and parameters to delete applicable rows... "
 
                 ' Add the WHERE predicate (if any) for each column specified as a omitted argument...
-                For Each aspParam In aspParams
-                    If (Not aspParam.ParameterName.StartsWith("@")) Then
-                        Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                For Each spParam In aspParams
+                    If (Not spParam.ParameterName.StartsWith("@")) Then
+                        Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                     End If
                     ' Same column-from-name rule as in Fill: "@QuoteID" gives "[QuoteID] =
                     ' @QuoteID".
-                    alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 Next
                 ' Add the WHERE clause to the SQL DELETE string, if necessary, by joining 
                 ' the array (i.e. alstrParams) using the Microsoft.VisualBasic function Join(SourceArray(), Delimiter)...
@@ -985,7 +985,7 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
         ' *****************************************************************************************
         Dim strSQL As String             ' The SQL string to be used for the SqlCommand
 
-        Dim aspParam As SqlParameter         ' An iterator for the aspParams array
+        Dim spParam As SqlParameter         ' An iterator for the aspParams array
 
         Dim alstrParams As New System.Collections.Generic.List(Of String)
 
@@ -996,12 +996,12 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 #Region " Build SQL string and parameters to delete applicable rows... "
 
             ' Add the WHERE predicate (if any) for each column specified as a omitted argument...
-            For Each aspParam In aspParams
-                If (Not aspParam.ParameterName.StartsWith("@")) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If (Not spParam.ParameterName.StartsWith("@")) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Each parameter name must match a column of qQuoteSection once '@' is trimmed.
-                alstrParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                alstrParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             ' Add the WHERE clause to the SQL DELETE string, if necessary, by joining 
             ' the array (i.e. alstrParams) using the Microsoft.VisualBasic function Join(SourceArray(), Delimiter)...
