@@ -14,26 +14,26 @@ Partial Friend NotInheritable Class clsDbqStage
         ' name of qStage with a leading '@'.
         Try
             Dim strSELECT As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim aWhereClauses As New List(Of String)
             strSELECT = "SELECT [StageID], [StageDescription], [StageIsActive]" & _
                 " FROM [qStage]"
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' The name does double duty: without its '@' it becomes the column name, and with
                 ' it, the placeholder. A name lacking '@' would put a bare column name on the
                 ' right side of the comparison, so it is rejected before any SQL is built. The
                 ' Catch below then wraps this exception.
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' String values get LIKE, so the caller supplies any wildcards, e.g. "%Won%" to
                 ' match anywhere in the text. Any other value, DBNull included, gets "=".
-                If TypeOf (aspParam.Value) Is String Then
+                If TypeOf (spParam.Value) Is String Then
                     ' For example, "@StageDescription" with the value "Open%" yields
                     ' "[StageDescription] LIKE @StageDescription".
-                    aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                    aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             If aWhereClauses.Count > 0 Then
@@ -196,16 +196,16 @@ Partial Friend NotInheritable Class clsDbqStage
         ' or _ in them is not treated as a wildcard.
         Try
             Dim strSELECT As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim aWhereClauses As New List(Of String)
             strSELECT = "SELECT [StageID], [StageDescription], [StageIsActive]" & _
                 " FROM [qStage]"
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' For example, "@StageIsActive" becomes "[StageIsActive] = @StageIsActive".
-                aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             If aWhereClauses.Count > 0 Then
                 strSELECT &= " WHERE " & Join(aWhereClauses.ToArray, " AND ")
@@ -238,15 +238,15 @@ Partial Friend NotInheritable Class clsDbqStage
         ' Equality filters as in GetDataSet, plus the checked sort, which goes after the WHERE.
         Try
             Dim strSELECT As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim aWhereClauses As New List(Of String)
             strSELECT = "SELECT [StageID], [StageDescription], [StageIsActive]" & _
                 " FROM [qStage]"
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             If aWhereClauses.Count > 0 Then
                 strSELECT &= " WHERE " & Join(aWhereClauses.ToArray, " AND ")
@@ -277,18 +277,18 @@ Partial Friend NotInheritable Class clsDbqStage
         ' String values are matched with LIKE and all other values with "="; results are unsorted.
         Try
             Dim strSELECT As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim aWhereClauses As New List(Of String)
             strSELECT = "SELECT [StageID], [StageDescription], [StageIsActive]" & _
                 " FROM [qStage]"
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf (aspParam.Value) Is String Then
-                    aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             If aWhereClauses.Count > 0 Then
@@ -321,18 +321,18 @@ Partial Friend NotInheritable Class clsDbqStage
         ' back sorted.
         Try
             Dim strSELECT As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim aWhereClauses As New List(Of String)
             strSELECT = "SELECT [StageID], [StageDescription], [StageIsActive]" & _
                 " FROM [qStage]"
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf (aspParam.Value) Is String Then
-                    aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             If aWhereClauses.Count > 0 Then
@@ -448,15 +448,15 @@ Partial Friend NotInheritable Class clsDbqStage
         ' returned, and no parameters means the whole table.
         Try
             Dim strSELECT As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim aWhereClauses As New List(Of String)
             strSELECT = "SELECT [StageID], [StageDescription], [StageIsActive]" & _
                 " FROM [qStage]"
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             If aWhereClauses.Count > 0 Then
                 strSELECT &= " WHERE " & Join(aWhereClauses.ToArray, " AND ")
@@ -485,18 +485,18 @@ Partial Friend NotInheritable Class clsDbqStage
         ' Strings use LIKE, so a pattern can match several rows, and all of them are returned.
         Try
             Dim strSELECT As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim aWhereClauses As New List(Of String)
             strSELECT = "SELECT [StageID], [StageDescription], [StageIsActive]" & _
                 " FROM [qStage]"
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf (aspParam.Value) Is String Then
-                    aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             If aWhereClauses.Count > 0 Then
@@ -573,16 +573,16 @@ Partial Friend NotInheritable Class clsDbqStage
         GetDataRow = Nothing
         Try
             Dim strSELECT As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim aWhereClauses As New List(Of String)
             strSELECT = "SELECT [StageID], [StageDescription], [StageIsActive]" & _
                 " FROM [qStage]"
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Each name minus its '@' must be a column; all clauses are joined with AND.
-                aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             If aWhereClauses.Count > 0 Then
                 strSELECT &= " WHERE " & Join(aWhereClauses.ToArray, " AND ")
@@ -623,20 +623,20 @@ Partial Friend NotInheritable Class clsDbqStage
         GetDataRowLike = Nothing
         Try
             Dim strSELECT As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim aWhereClauses As New List(Of String)
             strSELECT = "SELECT [StageID], [StageDescription], [StageIsActive]" & _
                 " FROM [qStage]"
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' A string value becomes a LIKE pattern, so several rows may match, and only the
                 ' first one returned is kept.
-                If TypeOf (aspParam.Value) Is String Then
-                    aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aWhereClauses.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    aWhereClauses.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             If aWhereClauses.Count > 0 Then
