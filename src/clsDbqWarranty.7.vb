@@ -19,25 +19,25 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strWhere As New List(Of String)
 
             strSelect = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] " & _
                         "FROM [qWarranty]"
 
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' The parameter name doubles as the column name: "@WarrantyDescription" selects
                 ' [WarrantyDescription]. Trim removes '@' from both ends. The check throws before
                 ' any SQL is sent.
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     ' Only String values become LIKE. The caller puts wildcards such as % in the
                     ' value. Numbers, Booleans and other non-string values use =.
-                    strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                    strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -92,20 +92,20 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strWhere As New List(Of String)
 
             strSelect = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] " & _
                         "FROM [qWarranty]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
-                    strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -326,18 +326,18 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strWhere As New List(Of String)
 
             strSelect = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] " & _
                         "FROM [qWarranty]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Unlike FillLike, every parameter is matched with =, strings included.
-                strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             If strWhere.Count > 0 Then
@@ -380,17 +380,17 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strWhere As New List(Of String)
 
             strSelect = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] " & _
                         "FROM [qWarranty]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             If strWhere.Count > 0 Then
@@ -434,20 +434,20 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strWhere As New List(Of String)
 
             strSelect = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] " & _
                         "FROM [qWarranty]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
-                    strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -490,20 +490,20 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strWhere As New List(Of String)
 
             strSelect = "SELECT [WarrantyID], [WarrantyDescription], [WarrantyIsActive] " & _
                         "FROM [qWarranty]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
-                    strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -646,7 +646,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
             Dim strDelete As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strWhere As New List(Of String)
 
             strDelete = "DELETE FROM [qWarranty]"
@@ -656,11 +656,11 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
                 ' Names are checked after the connection opens. A bad name throws inside the Using
                 ' block, which still closes the connection.
-                For Each aspParam In aspParams
-                    If Not aspParam.ParameterName.StartsWith("@") Then
-                        Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                For Each spParam In aspParams
+                    If Not spParam.ParameterName.StartsWith("@") Then
+                        Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                     End If
-                    strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 Next
 
                 If strWhere.Count > 0 Then
@@ -748,18 +748,18 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
             Dim strDelete As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strWhere As New List(Of String)
 
             strDelete = "DELETE FROM [qWarranty]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Every parameter is an exact match, strings included. LIKE is never used for
                 ' deletes.
-                strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             If strWhere.Count > 0 Then
@@ -842,16 +842,16 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
             Dim strDelete As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strWhere As New List(Of String)
 
             strDelete = "DELETE FROM [qWarranty]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                strWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                strWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             If strWhere.Count > 0 Then
@@ -900,7 +900,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Dim strFilterExp As String                     ' DataColumnName = Value
         Dim Filter As New List(Of String)
-        Dim aspParam As SqlParameter
+        Dim spParam As SqlParameter
         Dim drResults As clsDbqWarranty.clsDrqWarranty()
         Dim drReturn As clsDbqWarranty.clsDrqWarranty
 
@@ -910,53 +910,53 @@ Partial Friend NotInheritable Class clsDbqWarranty
             ' Assume everything is an equal match (no inequalities, no LIKEs)
             ' Assume everything is "AND"ed together (no "OR"ing)
             '
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' The same name rule as the SQL overloads applies, so one parameter array can
                 ' serve both. The leading character is dropped to get the column name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' String must be tested before IsNumeric, because IsNumeric also accepts numeric
                 ' text such as "42". Tested later, that text would be written without apostrophes
                 ' and compared as a number instead of as text.
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     '
                     ' Value is a String so qualify it with apostrophes in the filter expression
                     '
-                    Filter.Add(aspParam.ParameterName.Substring(1) & " = '" & CType(aspParam.Value, String).Replace("'", "''") & "'")
+                    Filter.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, String).Replace("'", "''") & "'")
 
-                ElseIf TypeOf aspParam.Value Is Boolean Then
+                ElseIf TypeOf spParam.Value Is Boolean Then
                     '
                     ' Value is a Boolean so Visual Basic conveniently delimits these for us
                     '
-                    Filter.Add(aspParam.ParameterName.Substring(1) & " = " & CBool(aspParam.Value))
+                    Filter.Add(spParam.ParameterName.Substring(1) & " = " & CBool(spParam.Value))
 
-                ElseIf TypeOf aspParam.Value Is DateTime Then
+                ElseIf TypeOf spParam.Value Is DateTime Then
                     '
                     ' Value is a DateTime so qualify it with hash signs in the filter expression
                     ' We must use the invariant US English format
                     '
-                    Filter.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, aspParam.ParameterName.Substring(1) & " = #{0}#", aspParam.Value))
+                    Filter.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 
-                ElseIf IsNumeric(aspParam.Value) Then
+                ElseIf IsNumeric(spParam.Value) Then
                     '
                     ' Value is numeric so it does not need delimiters in the filter expression
                     ' We must use the invariant US English format
                     '
-                    Filter.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, aspParam.ParameterName.Substring(1) & " = {0}", aspParam.Value))
+                    Filter.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
 
-                ElseIf TypeOf aspParam.Value Is Guid Then
+                ElseIf TypeOf spParam.Value Is Guid Then
                     '
                     ' Value is a GUID so qualify it with apostrophes in the filter expression
                     '
-                    Filter.Add(aspParam.ParameterName.Substring(1) & " = '" & aspParam.Value.ToString & "'")
+                    Filter.Add(spParam.ParameterName.Substring(1) & " = '" & spParam.Value.ToString & "'")
 
                 Else
                     ' Any other type ends here, including DBNull, so a row cannot be looked up by
                     ' a null column. A value of Nothing makes GetType throw instead. Either way
                     ' the caller gets the ApplicationException from the outer catch.
-                    Throw New ApplicationException("Cannot select by data type '" & aspParam.Value.GetType.ToString & "' on field [" & aspParam.ParameterName.Substring(1) & "]")
+                    Throw New ApplicationException("Cannot select by data type '" & spParam.Value.GetType.ToString & "' on field [" & spParam.ParameterName.Substring(1) & "]")
                 End If
             Next
             ' With no parameters the joined expression is empty, Select returns every row, and the
