@@ -109,20 +109,20 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
 				' The name is checked before the connection opens, so a malformed name fails
 				' without a round trip. The exception is thrown inside the Try and reaches the
 				' caller wrapped, for example "...GetDataRow: Error retrieving data ...: Parameter
 				' name missing leading '@'. Parameter: CompanyName".
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
 				' The parameter name is the column name: "@CompanyName" gives "[CompanyName] =
 				' @CompanyName". Trim removes '@' from both ends, and the name goes into the SQL
 				' text as written, so it must be exactly a column of the view. A parameter whose
 				' value is DBNull.Value is compared with =, which matches no NULL column under the
 				' default ANSI_NULLS setting.
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -204,23 +204,23 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
 				' The test looks at the runtime type of Value, not at SqlDbType. A VarChar
 				' parameter whose Value is DBNull.Value therefore takes the = branch.
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
 					' The value is used unchanged as the LIKE pattern, so the caller supplies any
 					' wildcards. "Smi%" matches "Smith" and "Smithers", while "Smith" with no
 					' wildcard matches only "Smith". The characters '%', '_' and '[' inside the
 					' value are read as pattern characters.
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -402,12 +402,12 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
 				' The same clause rule as GetDataRow: the name after '@' must be a view column.
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -473,11 +473,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -545,19 +545,19 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
 					' The pattern is used as given: "%Ltd" matches every company name ending in
 					' "Ltd".
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -624,17 +624,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -809,11 +809,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -877,11 +877,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -947,17 +947,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -1023,17 +1023,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -1099,12 +1099,12 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
 				' The equality clause is built from the parameter name, as in GetDataRow.
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -1167,18 +1167,18 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
 					' A String value is taken as a LIKE pattern; add '%' for a partial match.
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -1298,11 +1298,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -1363,17 +1363,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -1521,11 +1521,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -1580,11 +1580,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -1641,17 +1641,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -1709,17 +1709,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -1863,11 +1863,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -1922,11 +1922,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -1982,17 +1982,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -2049,17 +2049,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -2116,11 +2116,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -2174,17 +2174,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -2297,11 +2297,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -2364,17 +2364,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -2524,11 +2524,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -2584,11 +2584,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -2645,17 +2645,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -2714,17 +2714,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -2871,11 +2871,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -2931,11 +2931,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -2992,17 +2992,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -3060,17 +3060,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -3128,11 +3128,11 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+				lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -3187,17 +3187,17 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim strSQL As String = "SELECT [ContactFirstName], [ContactLastName], [CompanyName], [ContactEmail], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax] FROM [vwCustomersCyrofenAssetManager]"
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
 				Else
 
-					lstClauses.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+					lstClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				End If
 
@@ -3255,42 +3255,42 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 		Try
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
 				' This exception is thrown inside the Try, so it is wrapped with the
 				' LookupDataRowFromTable prefix.
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
 					' This builds a DataTable filter expression, not SQL. Single quotes are
 					' doubled so the value stays one literal: "Baker's" becomes ContactLastName =
 					' 'Baker''s'. Substring(1) drops only the leading '@' and the name is left
 					' unbracketed, so it must be a plain column name.
-					lstClauses.Add(aspParam.ParameterName.Substring(1) & " = '" & CStr(aspParam.Value).Replace("'", "''") & "'")
+					lstClauses.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
 
-				ElseIf TypeOf (aspParam.Value) Is Boolean Then
+				ElseIf TypeOf (spParam.Value) Is Boolean Then
 
 					' CStr(True) gives "True", so the clause reads Name = 'True'.
-					lstClauses.Add(aspParam.ParameterName.Substring(1) & " = '" & CStr(CBool(aspParam.Value)) & "'")
+					lstClauses.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
 
-				ElseIf TypeOf (aspParam.Value) Is Date Then
+				ElseIf TypeOf (spParam.Value) Is Date Then
 
-					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, aspParam.ParameterName.Substring(1) & " = #{0}#", aspParam.Value))
+					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 
-				ElseIf IsNumeric(aspParam.Value) Then
+				ElseIf IsNumeric(spParam.Value) Then
 
 					' InvariantCulture keeps '.' as the decimal separator whatever the user's
 					' locale: 1234.5 gives "Name = 1234.5", never "1234,5". Numeric strings never
 					' reach this branch, because the String test comes first.
-					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, aspParam.ParameterName.Substring(1) & " = {0}", aspParam.Value))
+					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
 
 				Else
 
 					' A Nothing value matches none of the branches. It fails at Value.GetType with
 					' a NullReferenceException, which the outer catch wraps. DBNull.Value reaches
 					' this line too, and the message then names System.DBNull.
-					Throw New ApplicationException("Cannot select by data type '" & aspParam.Value.GetType.ToString & "' on field [" & aspParam.ParameterName.Substring(1) & "]")
+					Throw New ApplicationException("Cannot select by data type '" & spParam.Value.GetType.ToString & "' on field [" & spParam.ParameterName.Substring(1) & "]")
 
 				End If
 
@@ -3334,31 +3334,31 @@ Friend NotInheritable Class clsDbvwCustomersCyrofenAssetManager
 
 			Dim dtReturnValue As New clsDtvwCustomersCyrofenAssetManager
 
-			For Each aspParam As SqlParameter In aspParams
+			For Each spParam As SqlParameter In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				If TypeOf (aspParam.Value) Is String Then
+				If TypeOf (spParam.Value) Is String Then
 
 					' Quotes are doubled as in LookupDataRowFromTable, so "Baker's" stays one
 					' literal.
-					lstClauses.Add(aspParam.ParameterName.Substring(1) & " = '" & CStr(aspParam.Value).Replace("'", "''") & "'")
+					lstClauses.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
 
-				ElseIf TypeOf (aspParam.Value) Is Boolean Then
+				ElseIf TypeOf (spParam.Value) Is Boolean Then
 
-					lstClauses.Add(aspParam.ParameterName.Substring(1) & " = '" & CStr(CBool(aspParam.Value)) & "'")
+					lstClauses.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
 
-				ElseIf TypeOf (aspParam.Value) Is Date Then
+				ElseIf TypeOf (spParam.Value) Is Date Then
 
-					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, aspParam.ParameterName.Substring(1) & " = #{0}#", aspParam.Value))
+					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 
-				ElseIf IsNumeric(aspParam.Value) Then
+				ElseIf IsNumeric(spParam.Value) Then
 
-					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, aspParam.ParameterName.Substring(1) & " = {0}", aspParam.Value))
+					lstClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
 
 				Else
 
-					Throw New ApplicationException("Cannot select by data type '" & aspParam.Value.GetType.ToString & "' on field [" & aspParam.ParameterName.Substring(1) & "]")
+					Throw New ApplicationException("Cannot select by data type '" & spParam.Value.GetType.ToString & "' on field [" & spParam.ParameterName.Substring(1) & "]")
 
 				End If
 
