@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class clsDbxAddresses
 
         Try
             Dim strSql As String
-            Dim asp As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim alstTemp As New List(Of String)
 
             strSql = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses]"
@@ -31,16 +31,16 @@ Partial Friend NotInheritable Class clsDbxAddresses
             ' = @SuburbID". Trim removes every leading and trailing '@', so the rest of the name
             ' must be a column of [xAddresses]. With no parameters, no WHERE clause is added and
             ' every row is read.
-            For Each asp In aspParams
+            For Each spParam In aspParams
                 ' Validate parameter prefix.
-                If Not asp.ParameterName.StartsWith("@"c) Then
+                If Not spParam.ParameterName.StartsWith("@"c) Then
                     ' This is thrown inside the Try, so the catch below wraps it again and adds
                     ' the method prefix to its message.
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & asp.ParameterName)
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Build up WHERE clause.
-                alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] = " & asp.ParameterName)
+                alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' Append WHERE clause.
@@ -101,22 +101,22 @@ Partial Friend NotInheritable Class clsDbxAddresses
 
         Try
             Dim strSql As String
-            Dim asp As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim alstTemp As New List(Of String)
 
             strSql = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses]"
 
-            For Each asp In aspParams
+            For Each spParam In aspParams
                 ' Validate parameter prefix.
-                If Not asp.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & asp.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Build up WHERE clause.
-                If TypeOf asp.Value Is String Then
-                    alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] LIKE " & asp.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] = " & asp.ParameterName)
+                    alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -283,21 +283,21 @@ Partial Friend NotInheritable Class clsDbxAddresses
     Friend Shared Function GetDataTable(ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxAddresses
         Try
             Dim strSql As String
-            Dim asp As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim alstTemp As New List(Of String)
 
             strSql = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses]"
 
             ' This builds the same equality filter as GetDataRow, but every matching row is kept
             ' instead of only the first.
-            For Each asp In aspParams
+            For Each spParam In aspParams
                 ' Validate parameter prefix.
-                If Not asp.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & asp.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Build up WHERE clause.
-                alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] = " & asp.ParameterName)
+                alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' Append WHERE clause.
@@ -339,21 +339,21 @@ Partial Friend NotInheritable Class clsDbxAddresses
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxAddresses
         Try
             Dim strSql As String
-            Dim asp As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim alstTemp As New List(Of String)
 
             strSql = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses]"
 
             ' Parameter names must be checked before the sort value is checked, so a bad name is
             ' reported first.
-            For Each asp In aspParams
+            For Each spParam In aspParams
                 ' Validate parameter prefix.
-                If Not asp.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & asp.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Build up WHERE clause.
-                alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] = " & asp.ParameterName)
+                alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' Append WHERE clause.
@@ -406,22 +406,22 @@ Partial Friend NotInheritable Class clsDbxAddresses
     Friend Shared Function GetDataTableLike(ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxAddresses
         Try
             Dim strSql As String
-            Dim asp As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim alstTemp As New List(Of String)
 
             strSql = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses]"
 
-            For Each asp In aspParams
+            For Each spParam In aspParams
                 ' Validate parameter prefix.
-                If Not asp.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & asp.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Build up WHERE clause.
-                If TypeOf asp.Value Is String Then
-                    alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] LIKE " & asp.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] = " & asp.ParameterName)
+                    alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -465,22 +465,22 @@ Partial Friend NotInheritable Class clsDbxAddresses
     Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxAddresses
         Try
             Dim strSql As String
-            Dim asp As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim alstTemp As New List(Of String)
 
             strSql = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses]"
 
-            For Each asp In aspParams
+            For Each spParam In aspParams
                 ' Validate parameter prefix.
-                If Not asp.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & asp.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Build up WHERE clause.
-                If TypeOf asp.Value Is String Then
-                    alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] LIKE " & asp.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] = " & asp.ParameterName)
+                    alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
@@ -687,19 +687,19 @@ Partial Friend NotInheritable Class clsDbxAddresses
     Friend Shared Function GetDataSet(ParamArray aspParams() As SqlClient.SqlParameter) As clsDsxAddresses
         Try
             Dim strSql As String
-            Dim asp As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim alstTemp As New List(Of String)
 
             strSql = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses]"
 
-            For Each asp In aspParams
+            For Each spParam In aspParams
                 ' Validate parameter prefix.
-                If Not asp.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & asp.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Build up WHERE clause.
-                alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] = " & asp.ParameterName)
+                alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' Append WHERE clause.
@@ -742,19 +742,19 @@ Partial Friend NotInheritable Class clsDbxAddresses
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlClient.SqlParameter) As clsDsxAddresses
         Try
             Dim strSql As String
-            Dim asp As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim alstTemp As New List(Of String)
 
             strSql = "SELECT [AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID], [AddressTypeID], [PostcodeID], [CountryID], [CompanyID] FROM [xAddresses]"
 
-            For Each asp In aspParams
+            For Each spParam In aspParams
                 ' Validate parameter prefix.
-                If Not asp.ParameterName.StartsWith("@"c) Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & asp.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@"c) Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Build up WHERE clause.
-                alstTemp.Add("[" & asp.ParameterName.Trim("@"c) & "] = " & asp.ParameterName)
+                alstTemp.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' Append WHERE clause.
