@@ -24,24 +24,24 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Try
 
 			Dim strSQL As String
-			Dim aspParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strParams As New Generic.List(Of String)
 			strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
 
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 				' This check runs before any SQL is built because the column name comes from the
 				' parameter name. The first bad name throws, and nothing is sent to the server. A
 				' Nothing entry in aspParams also fails here and comes back wrapped in the
 				' ApplicationException below.
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
 				' The column name is the parameter name with its '@' removed, so "@ForeignID"
 				' yields "[ForeignID] = @ForeignID". Every parameter name must match a column of
 				' xAttachment or the server rejects the query. Trim also strips any trailing '@'
 				' characters.
-				strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+				strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If strParams.Count > 0 Then
@@ -93,16 +93,16 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Try
 
 			Dim strSQL As String
-			Dim aspParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strParams As New Generic.List(Of String)
 			strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+				strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If strParams.Count > 0 Then
@@ -143,22 +143,22 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Try
 
 			Dim strSQL As String
-			Dim aspParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strParams As New Generic.List(Of String)
 			strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
 				' String values are matched with LIKE, so callers supply the wildcards. For
 				' example, "%.pdf" matches any name ending in ".pdf", and a value with no % or _
 				' behaves like equality. Any other value, including Nothing and DBNull, uses =.
-				If TypeOf (aspParam.Value) Is String Then
-					strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+				If TypeOf (spParam.Value) Is String Then
+					strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+					strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -195,19 +195,19 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Try
 
 			Dim strSQL As String
-			Dim aspParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strParams As New Generic.List(Of String)
 			strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				If TypeOf (aspParam.Value) Is String Then
-					strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+				If TypeOf (spParam.Value) Is String Then
+					strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+					strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -315,16 +315,16 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Try
 
 			Dim strSQL As String
-			Dim aspParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strParams As New Generic.List(Of String)
 			strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+				strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If strParams.Count > 0 Then
@@ -360,19 +360,19 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Try
 
 			Dim strSQL As String
-			Dim aspParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strParams As New Generic.List(Of String)
 			strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				If TypeOf (aspParam.Value) Is String Then
-					strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+				If TypeOf (spParam.Value) Is String Then
+					strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+					strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -485,16 +485,16 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Try
 
 			Dim strSQL As String
-			Dim aspParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strParams As New Generic.List(Of String)
 			strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+				strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If strParams.Count > 0 Then
@@ -533,16 +533,16 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Try
 
 			Dim strSQL As String
-			Dim aspParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strParams As New Generic.List(Of String)
 			strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+				strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If strParams.Count > 0 Then
@@ -582,19 +582,19 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Try
 
 			Dim strSQL As String
-			Dim aspParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strParams As New Generic.List(Of String)
 			strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				If TypeOf (aspParam.Value) Is String Then
-					strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+				If TypeOf (spParam.Value) Is String Then
+					strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+					strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -633,19 +633,19 @@ Partial Friend NotInheritable Class clsDbxAttachment
 		Try
 
 			Dim strSQL As String
-			Dim aspParam As SqlClient.SqlParameter
+			Dim spParam As SqlClient.SqlParameter
 			Dim strParams As New Generic.List(Of String)
 			strSQL = "SELECT [AttachmentID], [ForeignID], [AttachmentFileName], [AttachmentTypeID] FROM [xAttachment]"
 
-			For Each aspParam In aspParams
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+			For Each spParam In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				If TypeOf (aspParam.Value) Is String Then
-					strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+				If TypeOf (spParam.Value) Is String Then
+					strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					strParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+					strParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
