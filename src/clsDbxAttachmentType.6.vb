@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
             ' SqlParameter can belong to only one parameter collection at a time, so callers pass
             ' new parameter objects for each call rather than ones already added to another
             ' command.
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             ' Each entry holds one condition, and the entries are joined with AND. The column name
             ' is the parameter name with every leading and trailing '@' trimmed, so each parameter
             ' must be named after its column. For example "@AttachmentTypeDescription" becomes
@@ -85,31 +85,31 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[xAttachmentType]"
 
             ' Walk through parameter array.  
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
 
                 ' Verify that parameter conforms to convention: @ as leading char in 
                 ' parameter name.                 
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     ' This is raised inside the Try, so the general Catch below wraps it and adds
                     ' the method label. It fires on the first parameter that breaks the rule,
                     ' before any SQL is sent.
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. " & _
-                        "Parameter: " & aspParam.ParameterName)
+                        "Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Add parameters for missing values but not structure values.
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     ' Add a "like" parameter.
-                    astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] LIKE " & aspParam.ParameterName)
+                    astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] LIKE " & spParam.ParameterName)
                 Else
                     ' Add an "=" parameter.
-                    astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] = " & aspParam.ParameterName)
+                    astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] = " & spParam.ParameterName)
                 End If
 
-            Next aspParam
+            Next spParam
 
             ' Concatenate individual where clauses together.
             If astrWhere.Count > 0 Then
@@ -344,7 +344,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
         ' and every row is returned.
         Try
 
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim astrWhere As New List(Of String)
             Dim strSQLCmd As String
 
@@ -356,25 +356,25 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[xAttachmentType]"
 
             ' Walk through parameter array.  
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
 
                 ' Verify that parameter conforms to convention: @ as leading char in 
                 ' parameter name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     ' This is wrapped by the general Catch below, so the caller sees it after the
                     ' GetRecord label.
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. " & _
-                        "Parameter: " & aspParam.ParameterName)
+                        "Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Add parameters for missing values but not structure values.
                 ' Add an "=" parameter.
-                astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                    "] = " & aspParam.ParameterName)
+                astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                    "] = " & spParam.ParameterName)
 
 
-            Next aspParam
+            Next spParam
 
             ' Concatenate individual where clauses together.
             If astrWhere.Count > 0 Then
@@ -449,7 +449,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
         ' cannot be added to another collection while they stay there.
         Try
 
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim astrWhere As New List(Of String)
             Dim strSQLCmd As String
 
@@ -461,28 +461,28 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[xAttachmentType]"
 
             ' Walk through parameter array. 
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
 
                 ' Verify that parameter conforms to convention: @ as leading char in 
                 ' parameter name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. " & _
-                        "Parameter: " & aspParam.ParameterName)
+                        "Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Add parameters for missing values but not structure values.
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     ' Add a "like" parameter.
-                    astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] LIKE " & aspParam.ParameterName)
+                    astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] LIKE " & spParam.ParameterName)
                 Else
                     ' Add an "=" parameter.
-                    astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] = " & aspParam.ParameterName)
+                    astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] = " & spParam.ParameterName)
                 End If
 
-            Next aspParam
+            Next spParam
 
             ' Concatenate individual where clauses together.
             If astrWhere.Count > 0 Then
@@ -699,7 +699,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
         ' closed by the Using block, even when Fill throws.
         Try
 
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim astrWhere As New List(Of String)
             Dim strSQLCmd As String
 
@@ -711,23 +711,23 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[xAttachmentType]"
 
             ' Walk through parameter array.  
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
 
                 ' Verify that parameter conforms to convention: @ as leading char in 
                 ' parameter name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     ' The general Catch below wraps this in an ApplicationException. The
                     ' connection has not been opened yet when it is raised.
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. " & _
-                        "Parameter: " & aspParam.ParameterName)
+                        "Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Add parameters for missing values but not structure values.
-                astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] = " & aspParam.ParameterName)
+                astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] = " & spParam.ParameterName)
 
-            Next aspParam
+            Next spParam
 
             ' Concatenate individual where clauses together.
             If astrWhere.Count > 0 Then
@@ -808,7 +808,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
         ' sequence is checked after the parameter names and before the connection opens.
         Try
 
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim astrWhere As New List(Of String)
             Dim strSQLCmd As String
 
@@ -820,22 +820,22 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[xAttachmentType]"
 
             ' Walk through parameter array.  
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
 
                 ' Verify that parameter conforms to convention: @ as leading char in 
                 ' parameter name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     ' The general Catch below wraps this before the caller sees it.
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. " & _
-                        "Parameter: " & aspParam.ParameterName)
+                        "Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Add parameters for missing values but not structure values.
-                astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] = " & aspParam.ParameterName)
+                astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] = " & spParam.ParameterName)
 
-            Next aspParam
+            Next spParam
 
             ' Concatenate individual where clauses together.
             If astrWhere.Count > 0 Then
@@ -919,7 +919,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
         ' Fill.
         Try
 
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim astrWhere As New List(Of String)
             Dim strSQLCmd As String
 
@@ -931,29 +931,29 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[xAttachmentType]"
 
             ' Walk through parameter array.  
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
 
                 ' Verify that parameter conforms to convention: @ as leading char in 
                 ' parameter name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     ' The general Catch below wraps this before the caller sees it.
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. " & _
-                        "Parameter: " & aspParam.ParameterName)
+                        "Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Add parameters for missing values but not structure values.
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     ' Add a "like" parameter.
-                    astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] LIKE " & aspParam.ParameterName)
+                    astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] LIKE " & spParam.ParameterName)
                 Else
                     ' Add an "=" parameter.
-                    astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] = " & aspParam.ParameterName)
+                    astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] = " & spParam.ParameterName)
                 End If
 
-            Next aspParam
+            Next spParam
 
             ' Concatenate individual where clauses together.
             If astrWhere.Count > 0 Then
@@ -1033,7 +1033,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
         ' checked only after every parameter name has passed, and before the connection opens.
         Try
 
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim astrWhere As New List(Of String)
             Dim strSQLCmd As String
 
@@ -1045,29 +1045,29 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[xAttachmentType]"
 
             ' Walk through parameter array.  
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
 
                 ' Verify that parameter conforms to convention: @ as leading char in 
                 ' parameter name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     ' The general Catch below wraps this before the caller sees it.
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. " & _
-                        "Parameter: " & aspParam.ParameterName)
+                        "Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Add parameters for missing values but not structure values.
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     ' Add a "like" parameter.
-                    astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] LIKE " & aspParam.ParameterName)
+                    astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] LIKE " & spParam.ParameterName)
                 Else
                     ' Add an "=" parameter.
-                    astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] = " & aspParam.ParameterName)
+                    astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] = " & spParam.ParameterName)
                 End If
 
-            Next aspParam
+            Next spParam
 
             ' Concatenate individual where clauses together.
             If astrWhere.Count > 0 Then
@@ -1453,7 +1453,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
         ' parameters every row is read.
         Try
 
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim astrWhere As New List(Of String)
             Dim strSQLCmd As String
 
@@ -1465,22 +1465,22 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[xAttachmentType]"
 
             ' Walk through parameter array.  
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
 
                 ' Verify that parameter conforms to convention: @ as leading char in 
                 ' parameter name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     ' The general Catch below wraps this before the caller sees it.
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. " & _
-                        "Parameter: " & aspParam.ParameterName)
+                        "Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Add parameters for missing values but not structure values.
-                astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] = " & aspParam.ParameterName)
+                astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] = " & spParam.ParameterName)
 
-            Next aspParam
+            Next spParam
 
             ' Concatenate individual where clauses together.
             If astrWhere.Count > 0 Then
@@ -1553,7 +1553,7 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
         ' have a pending local transaction.
         Try
 
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim astrWhere As New List(Of String)
             Dim strSQLCmd As String
 
@@ -1565,22 +1565,22 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
                         "[xAttachmentType]"
 
             ' Walk through parameter array.  
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
 
                 ' Verify that parameter conforms to convention: @ as leading char in 
                 ' parameter name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     ' The general Catch below wraps this before the caller sees it.
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. " & _
-                        "Parameter: " & aspParam.ParameterName)
+                        "Parameter: " & spParam.ParameterName)
                 End If
 
                 ' Add parameters for missing values but not structure values.
-                astrWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & _
-                                  "] = " & aspParam.ParameterName)
+                astrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & _
+                                  "] = " & spParam.ParameterName)
 
-            Next aspParam
+            Next spParam
 
             ' Concatenate individual where clauses together.
             If astrWhere.Count > 0 Then
