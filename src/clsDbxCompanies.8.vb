@@ -41,26 +41,26 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim aliParams As New List(Of String)
 
             ' Set up SQL to select from the table
             strSQL = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite] FROM [xCompanies]"
 
             ' Add the ParamArray to the SQL statement
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Parameters must begin with a position character
                 ' because the parameter name will be used as the field name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
                 ' Trim removes '@' from both ends of the name, so "@CompanyName" becomes the
                 ' condition "[CompanyName] = @CompanyName".
-                aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                aliParams.Add("[" & spParam.ParameterName.Trim( _
                     New Char() {CChar("@")}) & "] = " & _
-                    aspParam.ParameterName)
+                    spParam.ParameterName)
             Next
 
             ' With no parameters the WHERE clause is left off and every row of the table is
@@ -110,7 +110,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim aliParams As New List(Of String)
 
 
@@ -118,17 +118,17 @@ Partial Friend NotInheritable Class clsDbxCompanies
             strSQL = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite] FROM [xCompanies]"
 
             ' Add the ParamArray to the SQL statement
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Parameters must begin with a position character
                 ' because the parameter name will be used as the field name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
-                aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                aliParams.Add("[" & spParam.ParameterName.Trim( _
                     New Char() {CChar("@")}) & "] = " & _
-                    aspParam.ParameterName)
+                    spParam.ParameterName)
             Next
 
             If aliParams.Count > 0 Then
@@ -170,34 +170,34 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim aliParams As New List(Of String)
 
             ' Set up SQL to select from the table
             strSQL = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite] FROM [xCompanies]"
 
             ' Add the ParamArray to the SQL statement
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Parameters must begin with a position character
                 ' because the parameter name will be used as the field name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
                 ' Only values whose runtime type is String take the LIKE branch. Numbers, dates,
                 ' booleans, DBNull and Nothing use equality. For example, @CompanyName = "Ab%" and
                 ' @CompanyIsActive = True give "[CompanyName] LIKE @CompanyName AND
                 ' [CompanyIsActive] = @CompanyIsActive".
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     ' A string value without '%' or '_' behaves as an exact match.
-                    aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                    aliParams.Add("[" & spParam.ParameterName.Trim( _
                         New Char() {CChar("@")}) & "] LIKE " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 Else
-                    aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                    aliParams.Add("[" & spParam.ParameterName.Trim( _
                         New Char() {CChar("@")}) & "] = " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
             Next
 
@@ -236,29 +236,29 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim aliParams As New List(Of String)
 
             ' Set up SQL to select from the table
             strSQL = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite] FROM [xCompanies]"
 
             ' Add the ParamArray to the SQL statement
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Parameters must begin with a position character
                 ' because the parameter name will be used as the field name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
-                    aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                If TypeOf spParam.Value Is String Then
+                    aliParams.Add("[" & spParam.ParameterName.Trim( _
                         New Char() {CChar("@")}) & "] LIKE " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 Else
-                    aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                    aliParams.Add("[" & spParam.ParameterName.Trim( _
                         New Char() {CChar("@")}) & "] = " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
             Next
 
@@ -443,24 +443,24 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim aliParams As New List(Of String)
 
             ' Set up SQL to select from the table
             strSQL = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite] FROM [xCompanies]"
 
             ' Add the ParamArray to the SQL statement
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Parameters must begin with a position character
                 ' because the parameter name will be used as the field name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
-                aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                aliParams.Add("[" & spParam.ParameterName.Trim( _
                     New Char() {CChar("@")}) & "] = " & _
-                    aspParam.ParameterName)
+                    spParam.ParameterName)
             Next
 
             If aliParams.Count > 0 Then
@@ -501,7 +501,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim aliParams As New List(Of String)
 
 
@@ -509,17 +509,17 @@ Partial Friend NotInheritable Class clsDbxCompanies
             strSQL = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite] FROM [xCompanies]"
 
             ' Add the ParamArray to the SQL statement
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Parameters must begin with a position character
                 ' because the parameter name will be used as the field name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
-                aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                aliParams.Add("[" & spParam.ParameterName.Trim( _
                     New Char() {CChar("@")}) & "] = " & _
-                    aspParam.ParameterName)
+                    spParam.ParameterName)
             Next
 
             If aliParams.Count > 0 Then
@@ -559,29 +559,29 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim aliParams As New List(Of String)
 
             ' Set up SQL to select from the table
             strSQL = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite] FROM [xCompanies]"
 
             ' Add the ParamArray to the SQL statement
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Parameters must begin with a position character
                 ' because the parameter name will be used as the field name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
-                    aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                If TypeOf spParam.Value Is String Then
+                    aliParams.Add("[" & spParam.ParameterName.Trim( _
                         New Char() {CChar("@")}) & "] LIKE " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 Else
-                    aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                    aliParams.Add("[" & spParam.ParameterName.Trim( _
                         New Char() {CChar("@")}) & "] = " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
             Next
 
@@ -622,29 +622,29 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim aliParams As New List(Of String)
 
             ' Set up SQL to select from the table
             strSQL = "SELECT [CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite] FROM [xCompanies]"
 
             ' Add the ParamArray to the SQL statement
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Parameters must begin with a position character
                 ' because the parameter name will be used as the field name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
-                    aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                If TypeOf spParam.Value Is String Then
+                    aliParams.Add("[" & spParam.ParameterName.Trim( _
                         New Char() {CChar("@")}) & "] LIKE " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 Else
-                    aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                    aliParams.Add("[" & spParam.ParameterName.Trim( _
                         New Char() {CChar("@")}) & "] = " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
             Next
 
@@ -765,7 +765,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim aliParams As New List(Of String)
 
             ' Set up SQL to delete from the table
@@ -778,19 +778,19 @@ Partial Friend NotInheritable Class clsDbxCompanies
                 dbxConnection.Open()
 
                 ' Add the ParamArray to the SQL statement
-                For Each aspParam In aspParams
+                For Each spParam In aspParams
                     ' Parameters must begin with a position character
                     ' because the parameter name will be used as the field name.
-                    If Not aspParam.ParameterName.StartsWith("@") Then
+                    If Not spParam.ParameterName.StartsWith("@") Then
                         ' Throwing here after the connection is open is still released, because
                         ' the Using block disposes the connection.
                         Throw New ApplicationException( _
                             "Parameter name missing leading '@'. Parameter: " & _
-                            aspParam.ParameterName)
+                            spParam.ParameterName)
                     End If
-                    aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                    aliParams.Add("[" & spParam.ParameterName.Trim( _
                         New Char() {CChar("@")}) & "] = " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 Next
 
                 ' With no parameters there is no WHERE clause, so the statement deletes every row
@@ -871,7 +871,7 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
         Try
             Dim strSQL As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim aliParams As New List(Of String)
 
             ' Set up SQL to delete from the table
@@ -879,17 +879,17 @@ Partial Friend NotInheritable Class clsDbxCompanies
 
 
             ' Add the ParamArray to the SQL statement
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Parameters must begin with a position character
                 ' because the parameter name will be used as the field name.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
-                        aspParam.ParameterName)
+                        spParam.ParameterName)
                 End If
-                aliParams.Add("[" & aspParam.ParameterName.Trim( _
+                aliParams.Add("[" & spParam.ParameterName.Trim( _
                     New Char() {CChar("@")}) & "] = " & _
-                    aspParam.ParameterName)
+                    spParam.ParameterName)
             Next
 
             ' The conditions combine with AND, so a row is deleted only when every given column
