@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 
 			' Query, from which columns can be added/removed/etc
 			Dim strQuery As String
-			Dim aspCurParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			' Build query
@@ -41,20 +41,20 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 			' instances are added to the command further down, and a SqlParameter can belong to
 			' only one command's collection. Passing an instance already attached to another
 			' command therefore makes AddRange throw.
-			For Each aspCurParam In aspParams
+			For Each spParam In aspParams
 				' Make sure each parameter begins with an AT symbol
-				If Not aspCurParam.ParameterName.StartsWith("@") Then
+				If Not spParam.ParameterName.StartsWith("@") Then
 					' This is thrown inside the Try, so the generic Catch below wraps it again.
 					' Callers see this message as the InnerException of an outer
 					' ApplicationException.
 					Throw New ApplicationException(
-						"Parameter name missing leading '@'. Parameter: " & aspCurParam.ParameterName)
+						"Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				Else
 					' The parameter name doubles as the column name: "@CompanyTypeName" produces
 					' "[CompanyTypeName] = @CompanyTypeName". A name that is not a column of
 					' xCompanyTypes passes this check and fails only when the query runs. Trim
 					' strips every leading and trailing '@', so "@@X" targets column [X].
-					lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] = " & aspCurParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -116,30 +116,30 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 
 			' Query, from which columns can be added/removed/etc
 			Dim strQuery As String
-			Dim aspCurParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstWhere As New List(Of String)
 
 			' Build query
 			strQuery = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] " &
 				"FROM [xCompanyTypes]"
 
-			For Each aspCurParam In aspParams
+			For Each spParam In aspParams
 				' Make sure each parameter begins with an AT symbol
-				If Not aspCurParam.ParameterName.StartsWith("@") Then
+				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException(
-						"Parameter name missing leading '@'. Parameter: " & aspCurParam.ParameterName)
+						"Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				Else
 					' Only String values switch the comparison to LIKE, so matching is controlled
 					' by wildcards in the value. For example "Ins%" matches names beginning with
 					' "Ins", and "_" matches any single character. A string with no wildcard
 					' behaves as an equality test. Numbers, booleans and DBNull keep "=".
-					If TypeOf aspCurParam.Value Is String Then
-						lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] LIKE " & aspCurParam.ParameterName)
+					If TypeOf spParam.Value Is String Then
+						lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 					Else
 						' With "=", a DBNull value matches no row, because NULL = NULL is not true
 						' in SQL Server under the default ANSI_NULLS setting. The same applies to
 						' every "=" criterion built from parameters in this class.
-						lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] = " & aspCurParam.ParameterName)
+						lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 					End If
 				End If
 			Next
@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 		' Uses the same parameter-name rules as GetRecord, but runs inside stTransaction.
 		Dim drxCompanyTypes As clsDbxCompanyTypes.clsDrxCompanyTypes = Nothing
 		Dim strQuery As String
-		Dim aspCurParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstWhere As New List(Of String)
 
 		Try
@@ -272,13 +272,13 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 			strQuery = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] " &
 				"FROM [xCompanyTypes]"
 
-			For Each aspCurParam In aspParams
+			For Each spParam In aspParams
 				' Make sure each parameter begins with an AT symbol
-				If Not aspCurParam.ParameterName.StartsWith("@") Then
+				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException(
-						"Parameter name missing leading '@'. Parameter: " & aspCurParam.ParameterName)
+						"Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				Else
-					lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] = " & aspCurParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 
 		Dim drxCompanyTypes As clsDbxCompanyTypes.clsDrxCompanyTypes = Nothing
 		Dim strQuery As String
-		Dim aspCurParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstWhere As New List(Of String)
 
 		Try
@@ -355,18 +355,18 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 			strQuery = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] " &
 				"FROM [xCompanyTypes]"
 
-			For Each aspCurParam In aspParams
+			For Each spParam In aspParams
 				' Make sure each parameter begins with an AT symbol
-				If Not aspCurParam.ParameterName.StartsWith("@") Then
+				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException(
-						"Parameter name missing leading '@'. Parameter: " & aspCurParam.ParameterName)
+						"Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				Else
 					' Same rule as GetRecordLike: String values use LIKE, every other value uses
 					' "=".
-					If TypeOf aspCurParam.Value Is String Then
-						lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] LIKE " & aspCurParam.ParameterName)
+					If TypeOf spParam.Value Is String Then
+						lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 					Else
-						lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] = " & aspCurParam.ParameterName)
+						lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 					End If
 				End If
 			Next
@@ -599,7 +599,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 
 		Dim dtxCompanyTypes As clsDbxCompanyTypes.clsDtxCompanyTypes
 		Dim strQuery As String
-		Dim aspCurParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstWhere As New List(Of String)
 
 		Try
@@ -609,13 +609,13 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 
 			' An empty ParamArray returns the whole table, the same as the overload without
 			' criteria.
-			For Each aspCurParam In aspParams
+			For Each spParam In aspParams
 				' Make sure each parameter begins with an AT symbol
-				If Not aspCurParam.ParameterName.StartsWith("@") Then
+				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException(
-						"Parameter name missing leading '@'. Parameter: " & aspCurParam.ParameterName)
+						"Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				Else
-					lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] = " & aspCurParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -673,7 +673,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 
 		Dim dtxCompanyTypes As clsDbxCompanyTypes.clsDtxCompanyTypes
 		Dim strQuery As String
-		Dim aspCurParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstWhere As New List(Of String)
 
 		Try
@@ -683,13 +683,13 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 
 			' Criteria here always use "=", even for String values. Use GetDataTableLikeSort for
 			' pattern matching.
-			For Each aspCurParam In aspParams
+			For Each spParam In aspParams
 				' Make sure each parameter begins with an AT symbol
-				If Not aspCurParam.ParameterName.StartsWith("@") Then
+				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException(
-						"Parameter name missing leading '@'. Parameter: " & aspCurParam.ParameterName)
+						"Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				Else
-					lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] = " & aspCurParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
@@ -750,7 +750,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 
 		Dim dtxCompanyTypes As clsDbxCompanyTypes.clsDtxCompanyTypes
 		Dim strQuery As String
-		Dim aspCurParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstWhere As New List(Of String)
 
 		Try
@@ -758,18 +758,18 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 			strQuery = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] " &
 				"FROM [xCompanyTypes]"
 
-			For Each aspCurParam In aspParams
+			For Each spParam In aspParams
 				' Make sure each parameter begins with an AT symbol
-				If Not aspCurParam.ParameterName.StartsWith("@") Then
+				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException(
-						"Parameter name missing leading '@'. Parameter: " & aspCurParam.ParameterName)
+						"Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				Else
 					' Choosing between LIKE and "=" depends on the runtime type of Value, not on
 					' the SqlDbType set on the parameter.
-					If TypeOf aspCurParam.Value Is String Then
-						lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] LIKE " & aspCurParam.ParameterName)
+					If TypeOf spParam.Value Is String Then
+						lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 					Else
-						lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] = " & aspCurParam.ParameterName)
+						lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 					End If
 				End If
 			Next
@@ -830,7 +830,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 		' names and the sort items must name columns of xCompanyTypes.
 		Dim dtxCompanyTypes As clsDbxCompanyTypes.clsDtxCompanyTypes
 		Dim strQuery As String
-		Dim aspCurParam As SqlParameter
+		Dim spParam As SqlParameter
 		Dim lstWhere As New List(Of String)
 
 		Try
@@ -838,16 +838,16 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 			strQuery = "SELECT [CompanyTypeID], [CompanyTypeName], [CompanyTypeShow] " &
 				"FROM [xCompanyTypes]"
 
-			For Each aspCurParam In aspParams
+			For Each spParam In aspParams
 				' Make sure each parameter begins with an AT symbol
-				If Not aspCurParam.ParameterName.StartsWith("@") Then
+				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException(
-						"Parameter name missing leading '@'. Parameter: " & aspCurParam.ParameterName)
+						"Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				Else
-					If TypeOf aspCurParam.Value Is String Then
-						lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] LIKE " & aspCurParam.ParameterName)
+					If TypeOf spParam.Value Is String Then
+						lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 					Else
-						lstWhere.Add("[" & aspCurParam.ParameterName.Trim("@"c) & "] = " & aspCurParam.ParameterName)
+						lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 					End If
 				End If
 			Next
