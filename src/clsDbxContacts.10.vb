@@ -426,7 +426,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 	''' table. dtTable is left unchanged, and no match gives an empty table, not Nothing.
 	''' </summary>
 	Friend Shared Function LookupDataTableFromTable(ByVal dtTable As clsDtxContacts, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtxContacts
-		Dim aspParam As SqlClient.SqlParameter
+		Dim spParam As SqlClient.SqlParameter
 		Dim drResult As clsDrxContacts
 		Dim drxResult() As clsDrxContacts
 		Dim dtResult As clsDtxContacts
@@ -440,26 +440,26 @@ Partial Friend NotInheritable Class clsDbxContacts
 			dtResult = New clsDtxContacts
 
 
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 
 				' Check 
-				If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
 				' Add the filter condition to listParams
-				If TypeOf (aspParam.Value) Is String Then
-					listParams.Add(aspParam.ParameterName.Substring(1) & " = '" & DirectCast(aspParam.Value, String).Replace("'", "''") & "'")
-				ElseIf TypeOf (aspParam.Value) Is Boolean Then
-					listParams.Add(aspParam.ParameterName.Substring(1) & " = " & CStr(CBool(aspParam.Value)))
-				ElseIf TypeOf (aspParam.Value) Is Date Then
-					listParams.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, aspParam.ParameterName.Substring(1) & " = #{0}#", aspParam.Value))
-				ElseIf IsNumeric(aspParam.Value) Then
-					listParams.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, aspParam.ParameterName.Substring(1) & " = {0}", aspParam.Value))
-				ElseIf TypeOf (aspParam.Value) Is Guid Then
-					listParams.Add(aspParam.ParameterName.Substring(1) & " = '" & aspParam.Value.ToString & "'")
+				If TypeOf (spParam.Value) Is String Then
+					listParams.Add(spParam.ParameterName.Substring(1) & " = '" & DirectCast(spParam.Value, String).Replace("'", "''") & "'")
+				ElseIf TypeOf (spParam.Value) Is Boolean Then
+					listParams.Add(spParam.ParameterName.Substring(1) & " = " & CStr(CBool(spParam.Value)))
+				ElseIf TypeOf (spParam.Value) Is Date Then
+					listParams.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
+				ElseIf IsNumeric(spParam.Value) Then
+					listParams.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+				ElseIf TypeOf (spParam.Value) Is Guid Then
+					listParams.Add(spParam.ParameterName.Substring(1) & " = '" & spParam.Value.ToString & "'")
 				Else
-					Throw New ApplicationException("Cannot select by data type '" & aspParam.Value.GetType.ToString & "' on field [" & aspParam.ParameterName.Substring(1) & "]")
+					Throw New ApplicationException("Cannot select by data type '" & spParam.Value.GetType.ToString & "' on field [" & spParam.ParameterName.Substring(1) & "]")
 				End If
-			Next aspParam
+			Next spParam
 
 			' Select
 			drxResult = CType(dtTable.Select(String.Join(" AND ", listParams.ToArray)), clsDrxContacts())
