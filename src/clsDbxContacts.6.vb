@@ -119,24 +119,24 @@ Partial Friend NotInheritable Class clsDbxContacts
                         ) As clsDbxContacts.clsDtxContacts
         Try
             Dim strSql As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Exact-match filter: each parameter adds one equality test on the column of the same
             ' name.
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Names without "@" are refused before any SQL is built. The name serves both as
                 ' the placeholder and, once stripped, as the column.
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' The parameter name doubles as the column name, so "@ContactLastName" becomes
                 ' "[ContactLastName] = @ContactLastName". Trim removes every leading and trailing
                 ' "@". The rest of the name must be an xContacts column, or SQL Server rejects the
                 ' statement when Fill runs.
-                lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             ' With an empty ParamArray no WHERE clause is added, so the call returns every row of
             ' xContacts. Several parameters are combined with AND, so a row must satisfy all of
@@ -176,18 +176,18 @@ Partial Friend NotInheritable Class clsDbxContacts
                         ) As clsDbxContacts.clsDtxContacts
         Try
             Dim strSql As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Same filter building as GetDataTable with parameters, followed by the validated
             ' sort.
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             If lstWhere.Count > 0 Then
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
@@ -223,24 +223,24 @@ Partial Friend NotInheritable Class clsDbxContacts
                         ) As clsDbxContacts.clsDtxContacts
         Try
             Dim strSql As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Pattern-match variant: the comparison chosen depends on each parameter's value type,
             ' not on the column.
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Only String values are compared with LIKE, so the caller supplies any % or _
                 ' wildcards. A string without wildcards matches like equality. Every other value
                 ' type, including DBNull, is compared with "=".
-                If TypeOf aspParam.Value Is String Then
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             If lstWhere.Count > 0 Then
@@ -275,20 +275,20 @@ Partial Friend NotInheritable Class clsDbxContacts
                         ) As clsDbxContacts.clsDtxContacts
         Try
             Dim strSql As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Same pattern-match filter as GetDataTableLike, followed by the validated sort.
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             If lstWhere.Count > 0 Then
@@ -431,18 +431,18 @@ Partial Friend NotInheritable Class clsDbxContacts
     Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDsxContacts
         Try
             Dim strSql As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Exact-match filter into the dataset. The name-to-column mapping is the same as in
             ' the table overloads, and an unknown column fails at Fill.
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             If lstWhere.Count > 0 Then
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
@@ -471,17 +471,17 @@ Partial Friend NotInheritable Class clsDbxContacts
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDsxContacts
         Try
             Dim strSql As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Exact-match filter into the dataset, followed by the validated sort.
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
             Next
             If lstWhere.Count > 0 Then
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
@@ -512,21 +512,21 @@ Partial Friend NotInheritable Class clsDbxContacts
     Friend Shared Function GetDataSetLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDsxContacts
         Try
             Dim strSql As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Pattern-match filter into the dataset: String values use LIKE, all other values use
             ' "=".
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             If lstWhere.Count > 0 Then
@@ -556,20 +556,20 @@ Partial Friend NotInheritable Class clsDbxContacts
     Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDsxContacts
         Try
             Dim strSql As String
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Pattern-match filter into the dataset, followed by the validated sort.
             strSql = "SELECT [ContactID], [ContactCode], [ContactPosition], [ContactFirstName], [ContactLastName], [ContactInitials], [ContactPhone1], [ContactPhone2], [ContactMobile], [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
             Next
             If lstWhere.Count > 0 Then
