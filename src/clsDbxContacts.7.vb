@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class clsDbxContacts
         Try
             ' Declare Local Variables.
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Get SELECT Statement.
@@ -72,18 +72,18 @@ Partial Friend NotInheritable Class clsDbxContacts
                         "[ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
             ' Add Parameters to SQL Statement.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
                     ' This throw sits inside the Try, so callers get it as the wrapped
                     ' ApplicationException from the handler below, not as this message alone.
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' The parameter name doubles as the column name, so "@CompanyID" becomes
                 ' "[CompanyID] = @CompanyID". Trim removes every leading and trailing '@'. The
                 ' rest of the name must match a column of xContacts exactly, or the server rejects
                 ' the statement.
-                lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
-            Next aspParam
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            Next spParam
 
             ' Append WHERE Clause to SELECT Statement.
             If lstWhere.Count > 0 Then
@@ -128,7 +128,7 @@ Partial Friend NotInheritable Class clsDbxContacts
         Try
             ' Declare Local Variables.
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Get SELECT Statement.
@@ -137,22 +137,22 @@ Partial Friend NotInheritable Class clsDbxContacts
                         "[ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
             ' Add Parameters to SQL Statement.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Only String values are pattern matched, so the caller puts wildcards in the
                 ' value itself: "Sm%" finds values starting with Sm. A string without wildcards
                 ' behaves like an equality test. Numbers, booleans, DBNull and Nothing fall
                 ' through to '='.
-                If TypeOf aspParam.Value Is String Then
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' A DBNull value compared with '=' matches no rows under SQL Server's default
                     ' ANSI_NULLS setting.
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
 
             ' Append WHERE Clause to SELECT Statement.
             If lstWhere.Count > 0 Then
@@ -249,7 +249,7 @@ Partial Friend NotInheritable Class clsDbxContacts
         Try
             ' Declare Local Variables.
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Get SELECT Statement.
@@ -258,12 +258,12 @@ Partial Friend NotInheritable Class clsDbxContacts
                         "[ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
             ' Add Parameters to SQL Statement.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
-            Next aspParam
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            Next spParam
 
             ' Append WHERE Clause to SELECT Statement.
             If lstWhere.Count > 0 Then
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbxContacts
         Try
             ' Declare Local Variables.
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Get SELECT Statement.
@@ -327,18 +327,18 @@ Partial Friend NotInheritable Class clsDbxContacts
                         "[ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
             ' Add Parameters to SQL Statement.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' String values get LIKE, so the caller supplies any wildcards. All other values
                 ' get '='.
-                If TypeOf aspParam.Value Is String Then
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
 
             ' Append WHERE Clause to SELECT Statement.
             If lstWhere.Count > 0 Then
@@ -537,7 +537,7 @@ Partial Friend NotInheritable Class clsDbxContacts
         Try
             ' Declare Local Variables.
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Get SELECT Statement.
@@ -546,14 +546,14 @@ Partial Friend NotInheritable Class clsDbxContacts
                         "[ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
             ' Add Parameters to SQL Statement.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' "@DepartmentID" becomes "[DepartmentID] = @DepartmentID". The name must match a
                 ' column exactly.
-                lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
-            Next aspParam
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            Next spParam
 
             ' Append WHERE Clause to SELECT Statement.
             If lstWhere.Count > 0 Then
@@ -602,7 +602,7 @@ Partial Friend NotInheritable Class clsDbxContacts
         Try
             ' Declare Local Variables.
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Get SELECT Statement.
@@ -611,12 +611,12 @@ Partial Friend NotInheritable Class clsDbxContacts
                         "[ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
             ' Add Parameters to SQL Statement.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
-            Next aspParam
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            Next spParam
 
             ' Append WHERE Clause to SELECT Statement.
             If lstWhere.Count > 0 Then
@@ -673,7 +673,7 @@ Partial Friend NotInheritable Class clsDbxContacts
         Try
             ' Declare Local Variables.
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Get SELECT Statement.
@@ -682,20 +682,20 @@ Partial Friend NotInheritable Class clsDbxContacts
                         "[ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
             ' Add Parameters to SQL Statement.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Pattern matching is chosen only by the runtime type of Value. An Integer holding
                 ' digits still gets '='.
-                If TypeOf aspParam.Value Is String Then
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' DBNull or Nothing here produces "= @Name", which matches no rows under the
                     ' default ANSI_NULLS setting.
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
 
             ' Append WHERE Clause to SELECT Statement.
             If lstWhere.Count > 0 Then
@@ -745,7 +745,7 @@ Partial Friend NotInheritable Class clsDbxContacts
         Try
             ' Declare Local Variables.
             Dim strSelect As String
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim lstWhere As New List(Of String)
 
             ' Get SELECT Statement.
@@ -754,17 +754,17 @@ Partial Friend NotInheritable Class clsDbxContacts
                         "[ContactEmail], [ContactNote], [ContactIsActive], [SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
 
             ' Add Parameters to SQL Statement.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' String values use LIKE; any wildcards come from the value the caller passes.
-                If TypeOf aspParam.Value Is String Then
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf spParam.Value Is String Then
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lstWhere.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
 
             ' Append WHERE Clause to SELECT Statement.
             If lstWhere.Count > 0 Then
