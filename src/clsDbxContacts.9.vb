@@ -28,27 +28,27 @@ Partial Friend NotInheritable Class clsDbxContacts
                          "[SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
             ' One condition per parameter, kept in the order the parameters were given.
             Dim aList As New List(Of String)
-            For Each aspParam As SqlClient.SqlParameter In aspParams
+            For Each spParam As SqlClient.SqlParameter In aspParams
 
                 ' Checked before Substring(1), which also keeps an empty parameter name from
                 ' reaching that call.
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Validating Substring(1) rejects a name with a second leading '@' or a trailing
                 ' '@'. The Trim below therefore always yields exactly the validated column name.
-                If Not IsContactColumn(aspParam.ParameterName.Substring(1)) Then
-                    Throw New ApplicationException("Unknown column for parameter: " & aspParam.ParameterName)
+                If Not IsContactColumn(spParam.ParameterName.Substring(1)) Then
+                    Throw New ApplicationException("Unknown column for parameter: " & spParam.ParameterName)
                 End If
                 ' A String value is compared with LIKE, so the caller supplies the wildcards.
                 ' "Sm%" finds every value starting with Sm, while "Smith" with no wildcard matches
                 ' only Smith, and any % or _ inside the value is read as a wildcard. Every other
                 ' type, DBNull included, goes to the = branch, and under the default ANSI_NULLS
                 ' setting = NULL matches no row.
-                If TypeOf (aspParam.Value) Is String Then
-                    aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
 
             Next
@@ -114,18 +114,18 @@ Partial Friend NotInheritable Class clsDbxContacts
                          " [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], " & _
                          "[SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
             Dim aList As New List(Of String)
-            For Each aspParam As SqlClient.SqlParameter In aspParams
+            For Each spParam As SqlClient.SqlParameter In aspParams
 
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If Not IsContactColumn(aspParam.ParameterName.Substring(1)) Then
-                    Throw New ApplicationException("Unknown column for parameter: " & aspParam.ParameterName)
+                If Not IsContactColumn(spParam.ParameterName.Substring(1)) Then
+                    Throw New ApplicationException("Unknown column for parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf (aspParam.Value) Is String Then
-                    aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
 
             Next
@@ -342,17 +342,17 @@ Partial Friend NotInheritable Class clsDbxContacts
             ' Every parameter is compared with =, strings included, so % and _ in a value are
             ' matched literally and no partial match is possible. The FillLike overloads give
             ' pattern matching.
-            For Each aspParam As SqlClient.SqlParameter In aspParams
+            For Each spParam As SqlClient.SqlParameter In aspParams
 
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If Not IsContactColumn(aspParam.ParameterName.Substring(1)) Then
-                    Throw New ApplicationException("Unknown column for parameter: " & aspParam.ParameterName)
+                If Not IsContactColumn(spParam.ParameterName.Substring(1)) Then
+                    Throw New ApplicationException("Unknown column for parameter: " & spParam.ParameterName)
                 End If
                 ' Trimming the '@' gives the name validated above, so the bracketed identifier is
                 ' always one of the whitelisted columns.
-                aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 
             Next
             If aList.Count > 0 Then strSQL &= " WHERE " & Join(aList.ToArray(), " AND ")
@@ -398,15 +398,15 @@ Partial Friend NotInheritable Class clsDbxContacts
                          " [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], " & _
                          "[SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
             Dim aList As New List(Of String)
-            For Each aspParam As SqlClient.SqlParameter In aspParams
+            For Each spParam As SqlClient.SqlParameter In aspParams
 
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If Not IsContactColumn(aspParam.ParameterName.Substring(1)) Then
-                    Throw New ApplicationException("Unknown column for parameter: " & aspParam.ParameterName)
+                If Not IsContactColumn(spParam.ParameterName.Substring(1)) Then
+                    Throw New ApplicationException("Unknown column for parameter: " & spParam.ParameterName)
                 End If
-                aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 
             Next
             If aList.Count > 0 Then strSQL &= " WHERE " & Join(aList.ToArray(), " AND ")
@@ -452,18 +452,18 @@ Partial Friend NotInheritable Class clsDbxContacts
                          " [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], " & _
                          "[SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
             Dim aList As New List(Of String)
-            For Each aspParam As SqlClient.SqlParameter In aspParams
+            For Each spParam As SqlClient.SqlParameter In aspParams
 
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If Not IsContactColumn(aspParam.ParameterName.Substring(1)) Then
-                    Throw New ApplicationException("Unknown column for parameter: " & aspParam.ParameterName)
+                If Not IsContactColumn(spParam.ParameterName.Substring(1)) Then
+                    Throw New ApplicationException("Unknown column for parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf (aspParam.Value) Is String Then
-                    aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
 
             Next
@@ -509,18 +509,18 @@ Partial Friend NotInheritable Class clsDbxContacts
                          " [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], " & _
                          "[SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
             Dim aList As New List(Of String)
-            For Each aspParam As SqlClient.SqlParameter In aspParams
+            For Each spParam As SqlClient.SqlParameter In aspParams
 
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If Not IsContactColumn(aspParam.ParameterName.Substring(1)) Then
-                    Throw New ApplicationException("Unknown column for parameter: " & aspParam.ParameterName)
+                If Not IsContactColumn(spParam.ParameterName.Substring(1)) Then
+                    Throw New ApplicationException("Unknown column for parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf (aspParam.Value) Is String Then
-                    aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                    aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
                 End If
 
             Next
@@ -721,15 +721,15 @@ Partial Friend NotInheritable Class clsDbxContacts
                          " [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], " & _
                          "[SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
             Dim aList As New List(Of String)
-            For Each aspParam As SqlClient.SqlParameter In aspParams
+            For Each spParam As SqlClient.SqlParameter In aspParams
 
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If Not IsContactColumn(aspParam.ParameterName.Substring(1)) Then
-                    Throw New ApplicationException("Unknown column for parameter: " & aspParam.ParameterName)
+                If Not IsContactColumn(spParam.ParameterName.Substring(1)) Then
+                    Throw New ApplicationException("Unknown column for parameter: " & spParam.ParameterName)
                 End If
-                aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 
             Next
             If aList.Count > 0 Then strSQL &= " WHERE " & Join(aList.ToArray(), " AND ")
@@ -776,15 +776,15 @@ Partial Friend NotInheritable Class clsDbxContacts
                          " [ContactFax], [ContactEmail], [ContactNote], [ContactIsActive], " & _
                          "[SalutationID], [CompanyID], [DepartmentID], [ContactPicture] FROM [xContacts]"
             Dim aList As New List(Of String)
-            For Each aspParam As SqlClient.SqlParameter In aspParams
+            For Each spParam As SqlClient.SqlParameter In aspParams
 
-                If Not aspParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                If Not IsContactColumn(aspParam.ParameterName.Substring(1)) Then
-                    Throw New ApplicationException("Unknown column for parameter: " & aspParam.ParameterName)
+                If Not IsContactColumn(spParam.ParameterName.Substring(1)) Then
+                    Throw New ApplicationException("Unknown column for parameter: " & spParam.ParameterName)
                 End If
-                aList.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+                aList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 
             Next
             If aList.Count > 0 Then strSQL &= " WHERE " & Join(aList.ToArray(), " AND ")
