@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 		Try
 			' Declare variables
 			Dim strSQL As String
-			Dim aspParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstParams As New List(Of String)
 
 			' Create the SQL statement that will serve to fill the table
@@ -23,27 +23,27 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			"FROM [xDepartment]"
 
 			' Dynamically construct a filter for the select statement
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 
 				' The name is checked before any SQL is built. This ApplicationException is caught
 				' by the general catch below and wrapped again, so callers see it as the inner
 				' exception.
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
 				' Only the type of Value chooses between LIKE and =. DBNull and numeric values
 				' take the = branch. Under SQL Server's default ANSI_NULLS setting, "= NULL"
 				' matches no row.
-				If TypeOf aspParam.Value Is String Then
+				If TypeOf spParam.Value Is String Then
 					' The column name is the parameter name with its '@' trimmed, so
 					' "@DepartmentCode" yields "[DepartmentCode] LIKE @DepartmentCode". Each
 					' parameter name must therefore match a column name. String values use LIKE,
 					' so % and _ in the value act as wildcards, and a value without them matches
 					' exactly.
-					lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 
 			Next
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 		Try
 			' Declare variables
 			Dim strSQL As String
-			Dim aspParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstParams As New List(Of String)
 
 			' Create the SQL statement that will serve to fill the table
@@ -101,16 +101,16 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			"FROM [xDepartment]"
 
 			' Dynamically construct a filter for the select statement
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				If TypeOf aspParam.Value Is String Then
-					lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+				If TypeOf spParam.Value Is String Then
+					lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 
 			Next
@@ -291,7 +291,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 		Try
 			' Declare variables
 			Dim strSQL As String
-			Dim aspParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstParams As New List(Of String)
 
 			' Create the SQL statement that will serve to fill the table
@@ -302,15 +302,15 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			"FROM [xDepartment]"
 
 			' Dynamically construct a filter for the select statement
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
 				' Unlike FillLike, every value here is compared with =, strings included, so % and
 				' _ in a value are matched literally.
-				lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray(), " AND ")
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 		Try
 			' Declare variables
 			Dim strSQL As String
-			Dim aspParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstParams As New List(Of String)
 
 			' Create the SQL statement that will serve to fill the table
@@ -354,15 +354,15 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			"FROM [xDepartment]"
 
 			' Dynamically construct a filter for the select statement
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
 				' Every value is compared with =, strings included, so % and _ in a value are
 				' matched literally.
-				lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
 
 			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray(), " AND ")
@@ -397,7 +397,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 		Try
 			' Declare variables
 			Dim strSQL As String
-			Dim aspParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstParams As New List(Of String)
 
 			' Create the SQL statement that will serve to fill the table
@@ -408,16 +408,16 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			"FROM [xDepartment]"
 
 			' Dynamically construct a filter for the select statement
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				If TypeOf aspParam.Value Is String Then
-					lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+				If TypeOf spParam.Value Is String Then
+					lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 
 			Next
@@ -453,7 +453,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 		Try
 			' Declare variables
 			Dim strSQL As String
-			Dim aspParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstParams As New List(Of String)
 
 			' Create the SQL statement that will serve to fill the table
@@ -464,16 +464,16 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			"FROM [xDepartment]"
 
 			' Dynamically construct a filter for the select statement
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				If TypeOf aspParam.Value Is String Then
-					lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & aspParam.ParameterName)
+				If TypeOf spParam.Value Is String Then
+					lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 
 			Next
@@ -578,7 +578,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 		Try
 			' Declare variables
 			Dim strSQL As String
-			Dim aspParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstParams As New List(Of String)
 
 			' Create the SQL statement that will serve to delete the records
@@ -592,13 +592,13 @@ Partial Friend NotInheritable Class clsDbxDepartment
 				scConnection.Open()
 
 				' Dynamically construct a filter for the delete statement
-				For Each aspParam In aspParams
+				For Each spParam In aspParams
 
-					If Not aspParam.ParameterName.StartsWith("@") Then
-						Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+					If Not spParam.ParameterName.StartsWith("@") Then
+						Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 					End If
 
-					lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 
 				Next
 
@@ -662,7 +662,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 		Try
 			' Declare variables
 			Dim strSQL As String
-			Dim aspParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstParams As New List(Of String)
 
 			' Create the SQL statement that will serve to delete the records
@@ -670,13 +670,13 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			"FROM [xDepartment]"
 
 			' Dynamically construct a filter for the delete statement
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -735,7 +735,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
 		Try
 			' Declare variables
 			Dim strSQL As String
-			Dim aspParam As SqlParameter
+			Dim spParam As SqlParameter
 			Dim lstParams As New List(Of String)
 
 			' Create the SQL statement that will serve to delete the records
@@ -743,13 +743,13 @@ Partial Friend NotInheritable Class clsDbxDepartment
 			"FROM [xDepartment]"
 
 			' Dynamically construct a filter for the delete statement
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 
-				If Not aspParam.ParameterName.StartsWith("@") Then
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				lstParams.Add("[" & aspParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & aspParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 
 			Next
 
@@ -790,43 +790,43 @@ Partial Friend NotInheritable Class clsDbxDepartment
 		' also accepts Boolean. Dates and numbers use the invariant culture, so the filter parser
 		' reads 1.5 as "1.5" and not "1,5" under any user culture.
 		Try
-			Dim aspParam As SqlParameter
+			Dim spParam As SqlParameter
 			' With no parameters the filter is empty and Select returns every row, so the first
 			' row of the table is returned. When several rows match, only the first is returned.
 			' When none match, the result is Nothing.
 			Dim drxRows() As clsDbxDepartment.clsDrxDepartment
 
 			' For all incoming parameters
-			For Each aspParam In aspParams
+			For Each spParam In aspParams
 
 				' Make sure the param name starts with @
-				If Not aspParam.ParameterName.StartsWith("@") Then
+				If Not spParam.ParameterName.StartsWith("@") Then
 					' This ApplicationException is caught below and wrapped again, with this
 					' message kept as the inner exception.
-					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
 				' Construct criteria based on the value type.
-				If TypeOf aspParam.Value Is String Then
+				If TypeOf spParam.Value Is String Then
 					' Add criteria for a string.
-					lstCriteria.Add(aspParam.ParameterName.Substring(1) & " = '" & CStr(aspParam.Value).Replace("'", "''") & "'")
-				ElseIf TypeOf aspParam.Value Is Boolean Then
+					lstCriteria.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
+				ElseIf TypeOf spParam.Value Is Boolean Then
 					' Add criteria for a boolean.
-					lstCriteria.Add(aspParam.ParameterName.Substring(1) & " = " & CStr(CBool(aspParam.Value)))
-				ElseIf TypeOf aspParam.Value Is Date Then
+					lstCriteria.Add(spParam.ParameterName.Substring(1) & " = " & CStr(CBool(spParam.Value)))
+				ElseIf TypeOf spParam.Value Is Date Then
 					' Add criteria for a date.
-					lstCriteria.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, aspParam.ParameterName.Substring(1) & " = #{0}#", aspParam.Value))
-				ElseIf IsNumeric(aspParam.Value) Then
+					lstCriteria.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
+				ElseIf IsNumeric(spParam.Value) Then
 					' Add criteria for numbers
-					lstCriteria.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, aspParam.ParameterName.Substring(1) & " = {0}", aspParam.Value))
-				ElseIf TypeOf aspParam.Value Is Guid Then
+					lstCriteria.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+				ElseIf TypeOf spParam.Value Is Guid Then
 					' Add criteria for Guids
-					lstCriteria.Add(aspParam.ParameterName.Substring(1) & " = '" & aspParam.Value.ToString() & "'")
+					lstCriteria.Add(spParam.ParameterName.Substring(1) & " = '" & spParam.Value.ToString() & "'")
 				Else
 					' Nothing and DBNull both end up here. DBNull is reported as "System.DBNull".
 					' Nothing makes GetType throw a NullReferenceException, which the catch below
 					' wraps.
-					Throw New ApplicationException("Cannot select by data type '" & aspParam.Value.GetType.ToString & "' on field [" & aspParam.ParameterName.Substring(1) & "]")
+					Throw New ApplicationException("Cannot select by data type '" & spParam.Value.GetType.ToString & "' on field [" & spParam.ParameterName.Substring(1) & "]")
 				End If
 
 			Next
