@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbxDepartment
                                                     ByVal ParamArray aspParams As SqlParameter()) As clsDtxDepartment
 
         Dim lstCriteria As New List(Of String)
-        Dim aspParam As SqlParameter
+        Dim spParam As SqlParameter
         Dim adrTables As clsDrxDepartment()
         Dim drTable As clsDrxDepartment
         Dim dtFiltered As clsDtxDepartment
@@ -28,43 +28,43 @@ Partial Friend NotInheritable Class clsDbxDepartment
             ' Every parameter must be named with a leading '@'. Each one adds one equality test,
             ' and all tests are combined with AND. With no parameters the filter is an empty
             ' string, which Select treats as matching every row.
-            For Each aspParam In aspParams
-                If (Not aspParam.ParameterName.StartsWith("@")) Then
+            For Each spParam In aspParams
+                If (Not spParam.ParameterName.StartsWith("@")) Then
                     Throw New ApplicationException("Parameter name missing leading '@'." &
                                                    " Parameter: " &
-                                                   aspParam.ParameterName)
+                                                   spParam.ParameterName)
                 End If
 
                 ' String is tested before IsNumeric because IsNumeric is True for text such as
                 ' "12". Such a value must stay a quoted text comparison, not a numeric one.
-                If (TypeOf aspParam.Value Is String) Then
+                If (TypeOf spParam.Value Is String) Then
                     ' Substring(1) drops the leading '@' so the parameter name doubles as the
                     ' column name: "@DepartmentCode" gives DepartmentCode = '...'. Embedded quotes
                     ' are doubled for the filter syntax, so "Dept's" becomes 'Dept''s'.
-                    lstCriteria.Add(aspParam.ParameterName.Substring(1) &
+                    lstCriteria.Add(spParam.ParameterName.Substring(1) &
                                     " = '" &
-                                    CType(aspParam.Value, String).Replace("'", "''") & "'")
-                ElseIf (TypeOf aspParam.Value Is Boolean) Then
-                    lstCriteria.Add(aspParam.ParameterName.Substring(1) & " = '" & CBool(aspParam.Value) & "'")
-                ElseIf (TypeOf aspParam.Value Is DateTime) Then
+                                    CType(spParam.Value, String).Replace("'", "''") & "'")
+                ElseIf (TypeOf spParam.Value Is Boolean) Then
+                    lstCriteria.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
+                ElseIf (TypeOf spParam.Value Is DateTime) Then
                     ' Dates use the filter's #...# literal with the invariant format. The
                     ' expression then parses the same way whatever the user's regional settings
                     ' are.
                     lstCriteria.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat,
-                                        aspParam.ParameterName.Substring(1) & " = #{0}#", aspParam.Value))
-                ElseIf (IsNumeric(aspParam.Value)) Then
+                                        spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
+                ElseIf (IsNumeric(spParam.Value)) Then
 
                     ' The invariant format keeps a period as the decimal separator (1234.5, not
                     ' 1234,5). A comma would be misread by the filter parser.
                     lstCriteria.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat,
-                                        aspParam.ParameterName.Substring(1) & " = {0}", aspParam.Value))
-                ElseIf (TypeOf aspParam.Value Is System.Guid) Then
-                    lstCriteria.Add(aspParam.ParameterName.Substring(1) & " = '" & aspParam.Value.ToString & "'")
+                                        spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                ElseIf (TypeOf spParam.Value Is System.Guid) Then
+                    lstCriteria.Add(spParam.ParameterName.Substring(1) & " = '" & spParam.Value.ToString & "'")
                 Else
                     Throw New ApplicationException("Cannot select by data type '" &
-                                                   aspParam.Value.GetType.ToString &
+                                                   spParam.Value.GetType.ToString &
                                                    "' on field [" &
-                                                   aspParam.ParameterName.Substring(1) &
+                                                   spParam.ParameterName.Substring(1) &
                                                    "]")
                 End If
             Next
