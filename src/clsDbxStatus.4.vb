@@ -19,26 +19,26 @@ Partial Friend NotInheritable Class clsDbxStatus
                                                 ByVal ParamArray aspParams() As SqlParameter) As clsDbxStatus.clsDtxStatus
         Try
             Dim aList As New List(Of String)
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             ' Fill matches result columns to the typed table's columns by name, so a renamed
             ' column here or in the typed table changes where the data lands.
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]"
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' The same name becomes both the column and the placeholder, so "@StatusName"
                 ' yields "[StatusName] LIKE @StatusName". This exception is raised inside the Try,
                 ' so callers receive it wrapped in a second ApplicationException by the catch
                 ' below.
-                If Not aspParam.ParameterName.StartsWith("@") Then _
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+                If Not spParam.ParameterName.StartsWith("@") Then _
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' Only a String value switches the comparison to LIKE; numbers, dates, Nothing and
                 ' DBNull.Value all fall through to '='.
-                If TypeOf (aspParam.Value) Is String Then
+                If TypeOf (spParam.Value) Is String Then
                     ' Trim removes '@' from both ends of the name. The value is sent unchanged, so
                     ' any '%' or '_' wildcard must already be in it: "Op%" matches every name
                     ' starting with "Op", while "Open" matches only "Open".
-                    aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                    aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' With no parameters the WHERE clause is left out and every row is returned. Several
@@ -180,16 +180,16 @@ Partial Friend NotInheritable Class clsDbxStatus
     Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxStatus
         Try
             Dim aList As New List(Of String)
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]"
             ' Same '@' rule as above: the trimmed name is the column, the full name is the
             ' placeholder.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then _
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then _
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' Unlike the Like variants, String values are also compared with '=', so '%' and
                 ' '_' in a value are matched literally.
-                aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
             Using cmdSelect As New SqlCommand(strCmdText, scConnection)
@@ -217,14 +217,14 @@ Partial Friend NotInheritable Class clsDbxStatus
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsxStatus
         Try
             Dim aList As New List(Of String)
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]"
             ' Same exact-match filter as the parameter form of GetDataSet, with ORDER BY following
             ' the WHERE clause.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then _
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-                aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then _
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+                aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
             ' ORDER BY must come after WHERE in the statement, so it is appended only after the
@@ -255,16 +255,16 @@ Partial Friend NotInheritable Class clsDbxStatus
                                           ByVal ParamArray aspParams() As SqlParameter) As clsDsxStatus
         Try
             Dim aList As New List(Of String)
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]"
             ' Same rule as GetDataTableLikeSort: String values use LIKE, everything else '='.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then _
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-                If TypeOf (aspParam.Value) Is String Then
-                    aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then _
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
@@ -294,16 +294,16 @@ Partial Friend NotInheritable Class clsDbxStatus
                                               ByVal ParamArray aspParams() As SqlParameter) As clsDsxStatus
         Try
             Dim aList As New List(Of String)
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]"
             ' Pattern filter as in GetDataSetLike, sorted by the caller's column list.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then _
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-                If TypeOf (aspParam.Value) Is String Then
-                    aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then _
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
@@ -414,14 +414,14 @@ Partial Friend NotInheritable Class clsDbxStatus
                                      ByVal ParamArray aspParams() As SqlParameter) As clsDsxStatus
         Try
             Dim aList As New List(Of String)
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]"
             ' Exact-match filter as in the parameter form of GetDataSet; String values use '='
             ' here.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then _
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-                aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then _
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+                aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
             Using cmdSelect As New SqlCommand(strCmdText, scConnection)
@@ -449,16 +449,16 @@ Partial Friend NotInheritable Class clsDbxStatus
                                           ByVal ParamArray aspParams() As SqlParameter) As clsDsxStatus
         Try
             Dim aList As New List(Of String)
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]"
             ' String values use LIKE and everything else '=', as in GetDataSetLike.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then _
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-                If TypeOf (aspParam.Value) Is String Then
-                    aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then _
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
@@ -530,14 +530,14 @@ Partial Friend NotInheritable Class clsDbxStatus
         Dim drTable As clsDbxStatus.clsDrxStatus = Nothing
         Try
             Dim aList As New List(Of String)
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]"
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then _
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then _
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' Exact match for every value, including strings. When several rows match, all but
                 ' the first are dropped.
-                aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
             Using cmdSelect As New SqlCommand(strCmdText, scConnection, stTransaction)
@@ -574,17 +574,17 @@ Partial Friend NotInheritable Class clsDbxStatus
         Try
             ' Parameter names follow the same '@' rule as the other filtered methods.
             Dim aList As New List(Of String)
-            Dim aspParam As SqlParameter
+            Dim spParam As SqlParameter
             Dim strCmdText As String = "SELECT [StatusID], [StatusName] FROM [xStatus]"
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then _
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then _
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' String values use LIKE here, so a pattern such as "Op%" returns the first row
                 ' whose name matches it.
-                If TypeOf (aspParam.Value) Is String Then
-                    aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                If TypeOf (spParam.Value) Is String Then
+                    aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    aList.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    aList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             If aList.Count > 0 Then strCmdText &= " WHERE " & Join(aList.ToArray, " AND ")
