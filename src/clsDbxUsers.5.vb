@@ -54,25 +54,25 @@ Partial Friend NotInheritable Class clsDbxUsers
     ' holds.
     Try
       Dim strSql As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim strWhereExpressions As New List(Of String)
       Dim strNewWhereExpression As String
 
       strSql = <![CDATA[SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]]]>.Value()
 
       ' Build WHERE expressions
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         ' String values are compared with LIKE, so callers add their own % or _ wildcards. A
         ' string with no wildcards matches much like equality.
-        If TypeOf (aspParam.Value) Is String Then
+        If TypeOf (spParam.Value) Is String Then
           ' The column name is the parameter name with '@' trimmed from both ends, so "@UserName"
           ' filters on [UserName]. Parameter names must therefore equal column names.
-          strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] LIKE " & aspParam.ParameterName
+          strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] LIKE " & spParam.ParameterName
         Else
           ' Non-string values, including DBNull.Value, use "=". With ANSI_NULLS on, "= NULL"
           ' matches no rows.
-          strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] = " & aspParam.ParameterName
+          strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] = " & spParam.ParameterName
         End If
         strWhereExpressions.Add(strNewWhereExpression)
       Next
@@ -145,16 +145,16 @@ Partial Friend NotInheritable Class clsDbxUsers
                                     ByVal ParamArray aspParams() As SqlParameter) As clsDrxUsers
     Try
       Dim strSql As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim strWhereExpressions As New List(Of String)
       Dim strNewWhereExpression As String
 
       strSql = <![CDATA[SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]]]>.Value()
 
       ' Build WHERE expressions
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-        strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] = " & aspParam.ParameterName
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+        strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] = " & spParam.ParameterName
         strWhereExpressions.Add(strNewWhereExpression)
       Next
 
@@ -189,21 +189,21 @@ Partial Friend NotInheritable Class clsDbxUsers
                                         ByVal ParamArray aspParams() As SqlParameter) As clsDrxUsers
     Try
       Dim strSql As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim strWhereExpressions As New List(Of String)
       Dim strNewWhereExpression As String
 
       strSql = <![CDATA[SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]]]>.Value()
 
       ' Build WHERE expressions
-      For Each aspParam In aspParams
+      For Each spParam In aspParams
         ' Same filter rules as GetRecordLike. Only the first matching row is returned, or Nothing
         ' if none match.
-        If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-        If TypeOf (aspParam.Value) Is String Then
-          strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] LIKE " & aspParam.ParameterName
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+        If TypeOf (spParam.Value) Is String Then
+          strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] LIKE " & spParam.ParameterName
         Else
-          strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] = " & aspParam.ParameterName
+          strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] = " & spParam.ParameterName
         End If
         strWhereExpressions.Add(strNewWhereExpression)
       Next
@@ -323,16 +323,16 @@ Partial Friend NotInheritable Class clsDbxUsers
                                       ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
     Try
       Dim strSql As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim strWhereExpressions As New List(Of String)
       Dim strNewWhereExpression As String
 
       strSql = <![CDATA[SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]]]>.Value()
 
       ' Build WHERE expressions
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-        strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] = " & aspParam.ParameterName
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+        strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] = " & spParam.ParameterName
         strWhereExpressions.Add(strNewWhereExpression)
       Next
 
@@ -359,16 +359,16 @@ Partial Friend NotInheritable Class clsDbxUsers
                                           ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
     Try
       Dim strSql As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim strWhereExpressions As New List(Of String)
       Dim strNewWhereExpression As String
 
       strSql = <![CDATA[SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]]]>.Value()
 
       ' Build WHERE expressions
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-        strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] = " & aspParam.ParameterName
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+        strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] = " & spParam.ParameterName
         strWhereExpressions.Add(strNewWhereExpression)
       Next
 
@@ -399,19 +399,19 @@ Partial Friend NotInheritable Class clsDbxUsers
                                           ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
     Try
       Dim strSql As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim strWhereExpressions As New List(Of String)
       Dim strNewWhereExpression As String
 
       strSql = <![CDATA[SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]]]>.Value()
 
       ' Build WHERE expressions
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-        If TypeOf (aspParam.Value) Is String Then
-          strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] LIKE " & aspParam.ParameterName
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+        If TypeOf (spParam.Value) Is String Then
+          strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] LIKE " & spParam.ParameterName
         Else
-          strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] = " & aspParam.ParameterName
+          strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] = " & spParam.ParameterName
         End If
         strWhereExpressions.Add(strNewWhereExpression)
       Next
@@ -442,19 +442,19 @@ Partial Friend NotInheritable Class clsDbxUsers
                                               ByVal ParamArray aspParams() As SqlParameter) As clsDtxUsers
     Try
       Dim strSql As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim strWhereExpressions As New List(Of String)
       Dim strNewWhereExpression As String
 
       strSql = <![CDATA[SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]]]>.Value()
 
       ' Build WHERE expressions
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-        If TypeOf (aspParam.Value) Is String Then
-          strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] LIKE " & aspParam.ParameterName
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+        If TypeOf (spParam.Value) Is String Then
+          strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] LIKE " & spParam.ParameterName
         Else
-          strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] = " & aspParam.ParameterName
+          strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] = " & spParam.ParameterName
         End If
         strWhereExpressions.Add(strNewWhereExpression)
       Next
@@ -587,16 +587,16 @@ Partial Friend NotInheritable Class clsDbxUsers
                                     ByVal ParamArray aspParams() As SqlParameter) As clsDsxUsers
     Try
       Dim strSql As String
-      Dim aspParam As SqlParameter
+      Dim spParam As SqlParameter
       Dim strWhereExpressions As New List(Of String)
       Dim strNewWhereExpression As String
 
       strSql = <![CDATA[SELECT [UserID], [UserName], [UserPassword], [UserIsActive], [PrivilegeID] FROM [xUsers]]]>.Value()
 
       ' Build WHERE expressions
-      For Each aspParam In aspParams
-        If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
-        strNewWhereExpression = "[" & aspParam.ParameterName.Trim(New Char() {"@"}) & "] = " & aspParam.ParameterName
+      For Each spParam In aspParams
+        If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+        strNewWhereExpression = "[" & spParam.ParameterName.Trim(New Char() {"@"}) & "] = " & spParam.ParameterName
         strWhereExpressions.Add(strNewWhereExpression)
       Next
 
