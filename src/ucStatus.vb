@@ -3,7 +3,7 @@ Public Class ucStatus
     Private m_cSuccessColor As Color = Color.Green
 
     Private m_intFlashCount As Integer = 5
-    Private m_blnErrorFlashCounter As Integer
+    Private m_intErrorFlashCounter As Integer
     Private m_blnErrorShown As Boolean
 
     <System.ComponentModel.Category("Appearance")> _
@@ -68,7 +68,7 @@ Public Class ucStatus
         ' Each flash takes two ticks, one hidden and one shown. With the default 5 and the 250 ms
         ' timer interval, that is 10 ticks, about 2.5 seconds. Zero or a negative count gives no
         ' flashing.
-        m_blnErrorFlashCounter = m_intFlashCount * 2
+        m_intErrorFlashCounter = m_intFlashCount * 2
         m_blnErrorShown = True
     End Sub
 
@@ -76,7 +76,7 @@ Public Class ucStatus
         lblMessage.Text = strMessage
         lblMessage.ForeColor = m_cSuccessColor
         lblMessage.Visible = True
-        m_blnErrorFlashCounter = 0
+        m_intErrorFlashCounter = 0
         m_blnErrorShown = False
     End Sub
 
@@ -84,17 +84,17 @@ Public Class ucStatus
         lblMessage.Text = String.Empty
         ' This forces the label visible in case a flash had it hidden when cleared.
         lblMessage.Visible = True
-        m_blnErrorFlashCounter = 0
+        m_intErrorFlashCounter = 0
         m_blnErrorShown = False
     End Sub
 
     Private Sub timErrorTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timErrorTimer.Tick
         If m_blnErrorShown Then
-            If m_blnErrorFlashCounter > 0 Then
-                m_blnErrorFlashCounter -= 1
+            If m_intErrorFlashCounter > 0 Then
+                m_intErrorFlashCounter -= 1
                 ' Visibility follows the parity after the decrement. Odd counts show the label and
                 ' even counts hide it, so the tick that reaches 0 leaves it hidden.
-                lblMessage.Visible = ((m_blnErrorFlashCounter Mod 2) = 1)
+                lblMessage.Visible = ((m_intErrorFlashCounter Mod 2) = 1)
             Else
                 ' This restores the label that was hidden on the last countdown tick, so a
                 ' finished error stays on screen.
