@@ -23,7 +23,7 @@ Public Class frmDatabaseConnectionLost
     ''' <summary>
     ''' System.Timers.Timer takes milliseconds, so 30000 fires the alert check every 30 seconds.
     ''' </summary>
-    Const timeoutSecs As Double = 30000
+    Const timeoutMilliseconds As Double = 30000
     Private Shared windowDatabaseLostAlertInfo As Infragistics.Win.Misc.UltraDesktopAlertWindowInfo
 
     Public Sub New(ByVal strText As String, ByVal blnFirstTimeRun As Boolean, ByVal blnViewOnly As Boolean)
@@ -50,7 +50,7 @@ Public Class frmDatabaseConnectionLost
         Else
             ' The timer is Shared, so the timer created by the latest load is the one
             ' OnTimedDesktopAlert stops and restarts.
-            timerDatabaseLostAlert = New System.Timers.Timer(timeoutSecs)
+            timerDatabaseLostAlert = New System.Timers.Timer(timeoutMilliseconds)
             AddHandler timerDatabaseLostAlert.Elapsed, AddressOf OnTimedDesktopAlert
             timerDatabaseLostAlert.Start()
             Me.WindowState = FormWindowState.Minimized
