@@ -15,11 +15,11 @@ Module mdlStartUpCheckFirstTimeRun
 
             If g_AppSettings.FirstRun Then
 
-                Dim lblDatabaseName As String = "Server or database not found." & vbNewLine & vbNewLine & "Please select one of the following options: "
+                Dim strMessage As String = "Server or database not found." & vbNewLine & vbNewLine & "Please select one of the following options: "
                 Dim dgrsConnectionLost As DialogResult
 
                 'show option for users to select
-                Using frmConnectionLost = New frmDatabaseConnectionLost(lblDatabaseName, True, blnViewOnly)
+                Using frmConnectionLost = New frmDatabaseConnectionLost(strMessage, True, blnViewOnly)
                     dgrsConnectionLost = frmConnectionLost.ShowDialog()
                 End Using
 
@@ -79,19 +79,19 @@ Module mdlStartUpCheckFirstTimeRun
             Else
 
 
-                Dim lblDatabaseName As String
+                Dim strMessage As String
                 If Not blnViewOnly Then
-                    lblDatabaseName = "System can not connect to Database Server." & vbNewLine & vbNewLine & _
+                    strMessage = "System can not connect to Database Server." & vbNewLine & vbNewLine & _
                         "Please check your network connection. Check your cables, and make sure you are connected to the network." & vbNewLine & vbNewLine & _
                         "Do you want to reconfigure database settings now?"
                 Else
-                    lblDatabaseName = "Do you want to reconfigure database settings now?"
+                    strMessage = "Do you want to reconfigure database settings now?"
                 End If
 
 
                 Dim dgrsConnectionLost As DialogResult
                 'show option for users to select
-                Using frmConnectionLost = New frmDatabaseConnectionLost(lblDatabaseName, False, blnViewOnly)
+                Using frmConnectionLost = New frmDatabaseConnectionLost(strMessage, False, blnViewOnly)
                     dgrsConnectionLost = frmConnectionLost.ShowDialog()
                 End Using
 
