@@ -653,7 +653,7 @@ Partial Public Class TextEditorControl
         Dim intMatchIndex As Integer = 0
         Dim strMatchPart As String
         Dim strMatchFileName As String
-        Dim strMatchData() As Byte
+        Dim abytMatchData() As Byte
         Dim strMatchMimeType As String
 
         For Each macMatch As Match In macImageMatches
@@ -664,11 +664,11 @@ Partial Public Class TextEditorControl
                 strMatchFileName = strMatchPart.Trim(""""c)
 
                 If File.Exists(strMatchFileName) Then
-                    strMatchData = File.ReadAllBytes(strMatchFileName)
+                    abytMatchData = File.ReadAllBytes(strMatchFileName)
                     strMatchMimeType = GetMimeType(strMatchFileName)
 
-                    strMatchData = File.ReadAllBytes(strMatchFileName)
-                    strMatchPart = String.Format("data:{0};base64,{1}", strMatchMimeType, Convert.ToBase64String(strMatchData))
+                    abytMatchData = File.ReadAllBytes(strMatchFileName)
+                    strMatchPart = String.Format("data:{0};base64,{1}", strMatchMimeType, Convert.ToBase64String(abytMatchData))
 
                     ' Copies the text from the end of the last replacement up to the old src, then
                     ' the new value. Group 1 includes the quotes, so the new value is wrapped in
