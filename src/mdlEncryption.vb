@@ -81,12 +81,12 @@ Module mdlEncryption
     Public Function RSAEncrypt(ByVal strData As String) As String
 
         Try
-            Dim mHashAlgo As System.Text.ASCIIEncoding = New System.Text.ASCIIEncoding
-            Dim Data As Byte() = mHashAlgo.GetBytes(strData) ' Create a new instance of the RSACryptoServiceProvider 
+            Dim ByteConverter As System.Text.ASCIIEncoding = New System.Text.ASCIIEncoding
+            Dim Data As Byte() = ByteConverter.GetBytes(strData) ' Create a new instance of the RSACryptoServiceProvider 
             Dim rsa As System.Security.Cryptography.RSACryptoServiceProvider _
                             = New System.Security.Cryptography.RSACryptoServiceProvider 'Encrypt data 
             Dim EncryptedData As Byte() = rsa.Encrypt(Data, False)
-            mHashAlgo.GetString(EncryptedData)
+            ByteConverter.GetString(EncryptedData)
         Catch ex As Exception
             ' Parsing error
         End Try
@@ -101,12 +101,12 @@ Module mdlEncryption
     Public Function RSADecrypt(ByVal strData As String) As String
 
         Try
-            Dim mHashAlgo As System.Text.ASCIIEncoding = New System.Text.ASCIIEncoding
-            Dim Data As Byte() = mHashAlgo.GetBytes(strData) ' Create a new instance of the RSACryptoServiceProvider 
+            Dim ByteConverter As System.Text.ASCIIEncoding = New System.Text.ASCIIEncoding
+            Dim Data As Byte() = ByteConverter.GetBytes(strData) ' Create a new instance of the RSACryptoServiceProvider 
             Dim rsa As System.Security.Cryptography.RSACryptoServiceProvider _
                             = New System.Security.Cryptography.RSACryptoServiceProvider 'Decrypt data 
             Dim DecryptedData As Byte() = rsa.Decrypt(Data, False)
-            mHashAlgo.GetString(DecryptedData)
+            ByteConverter.GetString(DecryptedData)
         Catch ex As Exception
             ' Parsing error
         End Try
