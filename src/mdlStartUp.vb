@@ -108,10 +108,10 @@ Module mdlStartUp
                 Dim strDBConStr As String = clsMethods.BuildConnectionString(g_AppSettings.SQLUseWindowAuth, g_AppSettings.SQLServerName, g_AppSettings.SQLDBName, 3, g_AppSettings.SQLUserName, m_clsSecurity.DESDecryptString(g_AppSettings.SQLUserPass))
 
                 Try
-                    Using g_dbaMainCon As New SqlClient.SqlConnection(strDBConStr)
-                        g_dbaMainCon.Open()
+                    Using scConnection As New SqlClient.SqlConnection(strDBConStr)
+                        scConnection.Open()
                         blnSuccess = True
-                        g_dbaMainCon.Close()
+                        scConnection.Close()
                     End Using
 
                 Catch ex As Exception
