@@ -374,8 +374,8 @@ Partial Public Class frmQuoteAddEdit
         lblSubTotal.Text = dblSubTotal.ToString("N2")
     End Sub
 
-    Private Sub PopulateFollowupGrid(ByVal intQuoteID As String)
-        uspFollowup.Populate(clsDatabaseFunctions.QuoteFollowupGetDatasetByQuoteID(intQuoteID))
+    Private Sub PopulateFollowupGrid(ByVal lngQuoteID As Long)
+        uspFollowup.Populate(clsDatabaseFunctions.QuoteFollowupGetDatasetByQuoteID(lngQuoteID))
 
     End Sub
 

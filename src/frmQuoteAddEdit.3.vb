@@ -217,7 +217,7 @@ Partial Public Class frmQuoteAddEdit
                 Dim quoutAdd As New frmQuoteFollowupEdit
                 quoutAdd.ShowDialog()
                 If m_lngQuoteID <> -1 Then
-                    PopulateFollowupGrid(CStr(m_lngQuoteID))
+                    PopulateFollowupGrid(m_lngQuoteID)
                 End If
             Else
                 sStatus.ShowError("No item selected for updating.")
