@@ -57,10 +57,8 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 					scCommand.CommandTimeout = 30
 					' A description of Nothing leaves the parameter without a value and the
 					' command fails. To store NULL the value must be DBNull.Value.
-					scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = _
-					 CType(strLeadTimeDescription, String)
-					scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = _
-					 CType(blnLeadTimeIsActive, Boolean)
+					scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = strLeadTimeDescription
+					scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = blnLeadTimeIsActive
 					scCommand.ExecuteNonQuery()
 				End Using
 
@@ -106,12 +104,9 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 				Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 					scCommand.CommandTimeout = 30
-					scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = _
-					 CType(lngLeadTimeID, Long)
-					scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = _
-					 CType(strLeadTimeDescription, String)
-					scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = _
-					 CType(blnLeadTimeIsActive, Boolean)
+					scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = lngLeadTimeID
+					scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = strLeadTimeDescription
+					scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = blnLeadTimeIsActive
 					scCommand.ExecuteNonQuery()
 				End Using
 
@@ -231,10 +226,8 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 			' Insert the record.
 			Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 				scCommand.CommandTimeout = 30
-				scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = _
-				 CType(strLeadTimeDescription, String)
-				scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = _
-				 CType(blnLeadTimeIsActive, Boolean)
+				scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = strLeadTimeDescription
+				scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = blnLeadTimeIsActive
 				scCommand.ExecuteNonQuery()
 			End Using
 
@@ -271,12 +264,9 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 			Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 				scCommand.CommandTimeout = 30
-				scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = _
-				 CType(lngLeadTimeID, Long)
-				scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = _
-				 CType(strLeadTimeDescription, String)
-				scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = _
-				 CType(blnLeadTimeIsActive, Boolean)
+				scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = lngLeadTimeID
+				scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = strLeadTimeDescription
+				scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = blnLeadTimeIsActive
 				scCommand.ExecuteNonQuery()
 			End Using
 
@@ -382,10 +372,8 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 				' SqlClient refuses to run a command on a connection with a pending local
 				' transaction unless the command is given that transaction.
 				scCommand.CommandTimeout = 30
-				scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = _
-				 CType(strLeadTimeDescription, String)
-				scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = _
-				 CType(blnLeadTimeIsActive, Boolean)
+				scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = strLeadTimeDescription
+				scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = blnLeadTimeIsActive
 				scCommand.ExecuteNonQuery()
 			End Using
 
@@ -423,12 +411,9 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 			Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 30
-				scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = _
-				 CType(lngLeadTimeID, Long)
-				scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = _
-				 CType(strLeadTimeDescription, String)
-				scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = _
-				 CType(blnLeadTimeIsActive, Boolean)
+				scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = lngLeadTimeID
+				scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = strLeadTimeDescription
+				scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = blnLeadTimeIsActive
 				scCommand.ExecuteNonQuery()
 			End Using
 
@@ -540,12 +525,9 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 				Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 					scCommand.CommandTimeout = 30
-					scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = _
-					 CType(lngLeadTimeID, Long)
-					scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = _
-					 CType(strLeadTimeDescription, String)
-					scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = _
-					 CType(blnLeadTimeIsActive, Boolean)
+					scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = lngLeadTimeID
+					scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = strLeadTimeDescription
+					scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = blnLeadTimeIsActive
 					' If no row has this key, zero rows are affected and no error is raised.
 					scCommand.ExecuteNonQuery()
 				End Using
@@ -628,8 +610,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 				Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 					scCommand.CommandTimeout = 30
-					scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = _
-					 CType(lngLeadTimeID, Long)
+					scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = lngLeadTimeID
 					' The passed SqlParameter objects now belong to this command's collection, so
 					' the same objects cannot be added to another command later.
 					scCommand.Parameters.AddRange(aspParams)
@@ -668,12 +649,9 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 
 			Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 				scCommand.CommandTimeout = 30
-				scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = _
-				 CType(lngLeadTimeID, Long)
-				scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = _
-				 CType(strLeadTimeDescription, String)
-				scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = _
-				 CType(blnLeadTimeIsActive, Boolean)
+				scCommand.Parameters.Add("@LeadTimeID", SqlDbType.BigInt).Value = lngLeadTimeID
+				scCommand.Parameters.Add("@LeadTimeDescription", SqlDbType.VarChar).Value = strLeadTimeDescription
+				scCommand.Parameters.Add("@LeadTimeIsActive", SqlDbType.Bit).Value = blnLeadTimeIsActive
 				scCommand.ExecuteNonQuery()
 			End Using
 
