@@ -41,7 +41,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
         cmdCommand.CommandTimeout = 30
         ' The key is added under the name @AddressTypeID, so aspParams must not also carry a
         ' parameter of that name, or the two would clash.
-        cmdCommand.Parameters.Add("@AddressTypeID", SqlDbType.BigInt).Value = CObj(lngAddressTypeID)
+        cmdCommand.Parameters.Add("@AddressTypeID", SqlDbType.BigInt).Value = lngAddressTypeID
         ' A SqlParameter can belong to only one command's collection at a time, so each call needs
         ' its own parameter instances.
         cmdCommand.Parameters.AddRange(aspParams)
@@ -92,11 +92,11 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
       ' transaction that belongs to another connection.
       Using cmdCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
         cmdCommand.CommandTimeout = 30
-        cmdCommand.Parameters.Add("@AddressTypeID", SqlDbType.BigInt).Value = CObj(lngAddressTypeID)
+        cmdCommand.Parameters.Add("@AddressTypeID", SqlDbType.BigInt).Value = lngAddressTypeID
         ' VarChar is given without a size, so the provider takes the size from the value.
-        cmdCommand.Parameters.Add("@AddressTypeName", SqlDbType.VarChar).Value = CObj(strAddressTypeName)
+        cmdCommand.Parameters.Add("@AddressTypeName", SqlDbType.VarChar).Value = strAddressTypeName
         ' Boolean True and False are sent as bit 1 and 0.
-        cmdCommand.Parameters.Add("@AddressTypeShow", SqlDbType.Bit).Value = CObj(blnAddressTypeShow)
+        cmdCommand.Parameters.Add("@AddressTypeShow", SqlDbType.Bit).Value = blnAddressTypeShow
         cmdCommand.ExecuteNonQuery()
       End Using
 
@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
       Using cmdCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
         cmdCommand.CommandTimeout = 30
         ' As above, aspParams must not repeat @AddressTypeID.
-        cmdCommand.Parameters.Add("@AddressTypeID", SqlDbType.BigInt).Value = CObj(lngAddressTypeID)
+        cmdCommand.Parameters.Add("@AddressTypeID", SqlDbType.BigInt).Value = lngAddressTypeID
         cmdCommand.Parameters.AddRange(aspParams)
         cmdCommand.ExecuteNonQuery()
       End Using
