@@ -3613,7 +3613,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
 
         ' VarChar is set explicitly, because a String value would otherwise be sent as NVarChar.
         Return New System.Data.SqlClient.SqlParameter() _
-        With {.ParameterName = "@ContactFirstName", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = CObj(strContactFirstName)}
+        With {.ParameterName = "@ContactFirstName", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = strContactFirstName}
 
     End Function
 
@@ -3623,7 +3623,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
     Friend Shared Function ParamContactLastName(ByVal strContactLastName As String) As System.Data.SqlClient.SqlParameter
 
         Return New System.Data.SqlClient.SqlParameter() _
-        With {.ParameterName = "@ContactLastName", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = CObj(strContactLastName)}
+        With {.ParameterName = "@ContactLastName", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = strContactLastName}
 
     End Function
 
@@ -3633,7 +3633,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
     Friend Shared Function ParamCompanyName(ByVal strCompanyName As String) As System.Data.SqlClient.SqlParameter
 
         Return New System.Data.SqlClient.SqlParameter() _
-        With {.ParameterName = "@CompanyName", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = CObj(strCompanyName)}
+        With {.ParameterName = "@CompanyName", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = strCompanyName}
 
     End Function
 
@@ -3643,7 +3643,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
     Friend Shared Function ParamContactEmail(ByVal strContactEmail As String) As System.Data.SqlClient.SqlParameter
 
         Return New System.Data.SqlClient.SqlParameter() _
-        With {.ParameterName = "@ContactEmail", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = CObj(strContactEmail)}
+        With {.ParameterName = "@ContactEmail", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = strContactEmail}
 
     End Function
 
@@ -3653,7 +3653,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
     Friend Shared Function ParamContactPhone1(ByVal strContactPhone1 As String) As System.Data.SqlClient.SqlParameter
 
         Return New System.Data.SqlClient.SqlParameter() _
-        With {.ParameterName = "@ContactPhone1", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = CObj(strContactPhone1)}
+        With {.ParameterName = "@ContactPhone1", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = strContactPhone1}
 
     End Function
 
@@ -3663,7 +3663,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
     Friend Shared Function ParamContactPhone2(ByVal strContactPhone2 As String) As System.Data.SqlClient.SqlParameter
 
         Return New System.Data.SqlClient.SqlParameter() _
-        With {.ParameterName = "@ContactPhone2", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = CObj(strContactPhone2)}
+        With {.ParameterName = "@ContactPhone2", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = strContactPhone2}
 
     End Function
 
@@ -3673,7 +3673,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
     Friend Shared Function ParamContactMobile(ByVal strContactMobile As String) As System.Data.SqlClient.SqlParameter
 
         Return New System.Data.SqlClient.SqlParameter() _
-        With {.ParameterName = "@ContactMobile", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = CObj(strContactMobile)}
+        With {.ParameterName = "@ContactMobile", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = strContactMobile}
 
     End Function
 
@@ -3683,7 +3683,7 @@ Friend NotInheritable Class clsDbvwCustomersPOS
     Friend Shared Function ParamContactFax(ByVal strContactFax As String) As System.Data.SqlClient.SqlParameter
 
         Return New System.Data.SqlClient.SqlParameter() _
-        With {.ParameterName = "@ContactFax", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = CObj(strContactFax)}
+        With {.ParameterName = "@ContactFax", .SqlDbType = System.Data.SqlDbType.VarChar, .Value = strContactFax}
 
     End Function
 
