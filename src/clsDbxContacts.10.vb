@@ -479,7 +479,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 			Throw New ApplicationException("clsDbxContacts.LookupDataTableFromTable: Error filtering data in table ""xContacts"": " & Ex.Message, Ex)
 		End Try
 
-		Return CType(dtResult, clsDtxContacts)
+		Return dtResult
 
 	End Function
 
