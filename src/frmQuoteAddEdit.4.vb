@@ -138,7 +138,7 @@ Partial Public Class frmQuoteAddEdit
 
                         If Not m_blnCopyQuoteWithItems Then
                             m_lngQuoteSessionID = clsDbqQuoteSection.Insert(m_lngQuoteID, txtSectionDesc.Text, clsGeneralMethods.ConvertToDecimal(lblSubTotal.Text), txtSectionCode.Text, chkHideQuoteItemPrice.Checked)
-                            m_lstSectionIDList.Add(CType(m_lngQuoteSessionID, Long))
+                            m_lstSectionIDList.Add(m_lngQuoteSessionID)
                             m_intCurrentSectionIndex = 0
                         End If
 
@@ -189,7 +189,7 @@ Partial Public Class frmQuoteAddEdit
                         ' subtotal and price-hiding state are on screen.
                         If m_lstSectionIDList.Count = 0 Then
                             m_lngQuoteSessionID = clsDbqQuoteSection.Insert(m_lngQuoteID, txtSectionDesc.Text, clsGeneralMethods.ConvertToDecimal(lblSubTotal.Text), txtSectionCode.Text, chkHideQuoteItemPrice.Checked)
-                            m_lstSectionIDList.Add(CType(m_lngQuoteSessionID, Long))
+                            m_lstSectionIDList.Add(m_lngQuoteSessionID)
                             m_intCurrentSectionIndex = 0
                             DisplaySectionCount()
                         End If
