@@ -133,9 +133,9 @@ Public Class frmCheckForUpdates
         ' Divides by 1024 until the value is under 1024 or the last unit is reached. For example,
         ' 1,572,864 becomes 1536 and then 1.5, giving "1.50Mb". Values beyond Tb stay in Pb, such
         ' as "2048.00Pb".
-        Do While dblNumBytes >= CType(1024, Double) And iFormat < astrFormat.Length - 1
+        Do While dblNumBytes >= 1024 And iFormat < astrFormat.Length - 1
             iFormat += 1
-            dblNumBytes = dblNumBytes / CType(1024, Double)
+            dblNumBytes = dblNumBytes / 1024
         Loop
         Return String.Format("{0:0.00}{1}", dblNumBytes, astrFormat(iFormat))
     End Function
