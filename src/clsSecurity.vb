@@ -104,7 +104,6 @@ Public Class clsSecurity
 
             ' Encrypt data with RSA.Encrypt.
             Dim encryptedData() As Byte = RSA.Encrypt(dataToEncrypt, False)
-            Dim strCap As String = ByteConverter.GetString(encryptedData)
         Catch ex As Exception
             ExceptionHandler(ex)
         End Try
@@ -123,7 +122,6 @@ Public Class clsSecurity
 
             ' Decrypt data with RSA.Decrypt.
             Dim encryptedData() As Byte = RSA.Decrypt(dataToEncrypt, False)
-            Dim strCap As String = ByteConverter.GetString(encryptedData)
         Catch ex As Exception
             ExceptionHandler(ex)
         End Try
