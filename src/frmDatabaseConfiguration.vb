@@ -113,8 +113,7 @@ Public Class frmDatabaseConfiguration
             Dim strDBName As String = txtDatabase.Text.Trim
             Dim strUsername As String = txtUserName.Text.Trim
             Dim strPassword As String = txtPassword.Text.Trim
-            Dim intConnectionTimeOut As String = strConnTimeOut
-            Dim strConnectionString As Object = clsMethods.BuildConnectionString(rdbUseWindowsAuth.Checked, strServerName, strDBName, intConnectionTimeOut, strUsername, strPassword)
+            Dim strConnectionString As Object = clsMethods.BuildConnectionString(rdbUseWindowsAuth.Checked, strServerName, strDBName, strConnTimeOut, strUsername, strPassword)
             Using sqlconn As New SqlConnection(CStr(strConnectionString))
                 sqlconn.Open()
                 MessageBox.Show("Database Connection Successful!", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
