@@ -657,7 +657,6 @@ Partial Public Class TextEditorControl
         Dim strMatchMimeType As String
 
         For Each macMatch As Match In macImageMatches
-            Dim strMatch As String = macMatch.Value
             strMatchPart = macMatch.Groups(1).Value
 
             If Not strMatchPart.StartsWith("data:") Then
