@@ -401,11 +401,9 @@ Module mdlEmail
         Return strInput.Replace("&edsp;", "&nbsp;")
     End Function
     Private Function ExtractEmbeddedImages(strInput As String, lstImages As List(Of EmbeddedImage)) As String
-        Dim xmlProcessed As New XmlDocument
         Dim eiImage As EmbeddedImage
         Dim intEmbedCount As Integer
         Dim strSrc As String
-        Dim intEmbedStart As Integer
         Dim strReturn As String = ""
         Dim intCurrentIndex As Integer
 
@@ -418,7 +416,6 @@ Module mdlEmail
         intCurrentIndex = 0
 
         For Each match As Match In mcMatches
-            Dim strTag As String = match.Value
             If match.Groups(1).Length > 0 Then
                 strSrc = match.Groups(1).Value
                 intStartIndex = match.Groups(1).Index
