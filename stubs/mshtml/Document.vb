@@ -389,7 +389,6 @@ Namespace mshtml
                 hnInner = If(hnWhole IsNot Nothing AndAlso hnWhole.Name = "font" AndAlso SelectionIsContentOf(hnWhole), hnWhole, Nothing)
             End If
             If hnInner IsNot Nothing Then
-                Dim intLength As Integer = SelectionLength
                 Dim strNewTag As String = HtmlTree.SetAttribute(StartTagText(hnInner), strAttribute, strValue)
                 Splice(hnInner.TagStart, hnInner.TagEnd - hnInner.TagStart, strNewTag)
                 SetSelection(hnInner.TagStart + strNewTag.Length, hnInner.CloseStart - hnInner.TagEnd)
