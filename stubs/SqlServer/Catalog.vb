@@ -201,7 +201,6 @@ Public Class Catalog
         Dim sb As New StringBuilder()
         sb.Append("CREATE TABLE ").Append(Q(sqliteName)).Append(" (")
         Dim identity = t.IdentityColumn
-        Dim pk = t.PrimaryKey
         Dim first = True
         For Each c In t.Columns
             If Not first Then sb.Append(", ")
