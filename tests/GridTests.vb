@@ -117,6 +117,8 @@ Public Class GridTests
 
     <Fact>
     Public Sub LookupEditFormsSavedUntouchedKeepAnInactiveRowInactive()
+        ' The start loads the program's default rows (stage 1 among them) before any list is edited.
+        GetType(frmLogin).Assembly.GetType("mdlStartUp").GetMethod("LoadProgramDefaults", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, Nothing)
         Dim lngPaymentID As Long = clsDbqPayment.Insert(Unique("Payment"), False)
         g_lngPaymentID = lngPaymentID
         Using f As New frmPaymentAddEdit()
