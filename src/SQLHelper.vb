@@ -73,4 +73,14 @@ Public Class SQLHelper
         Return "%" & EscapeLike(strValue) & "%"
     End Function
 
+    ''' <summary>
+    ''' True when a sort text is blank or a comma-separated list of column names, plain or in square
+    ''' brackets and optionally dotted, each optionally followed by ASC or DESC. The data classes check
+    ''' a sort text with it before pasting it after ORDER BY.
+    ''' </summary>
+    Public Shared Function IsColumnList(strOrderBy As String) As Boolean
+        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        Return Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase)
+    End Function
+
 End Class

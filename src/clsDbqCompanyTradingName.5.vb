@@ -835,8 +835,7 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
     Private Shared Function IsSafeOrderBy5(ByVal strOrderBy As String) As Boolean
 
         ' Comma-separated column names, each optionally followed by ASC or DESC
-        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-        Return Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase)
+        Return SQLHelper.IsColumnList(If(strOrderBy, ""))
 
     End Function
 

@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbqItem
 
@@ -510,8 +509,7 @@ Partial Friend NotInheritable Class clsDbqItem
         ' fails. Nothing or a blank text gives "(SELECT NULL)", which keeps the ORDER BY clause
         ' valid without choosing a column.
         If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
-        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-        If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
+        If Not SQLHelper.IsColumnList(strOrderBy) Then
             Throw New ApplicationException("Invalid sort expression.")
         End If
         ' The text is returned unchanged, not cleaned.

@@ -144,8 +144,7 @@ Partial Friend NotInheritable Class clsDbqItem
             ' list of column names, each optionally followed by ASC or DESC. "[ItemCode] DESC,
             ' ItemPrice" passes, while other words, quotes, semicolons, parentheses and hyphens are
             ' rejected. Nothing skips this check.
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' ORDER BY must follow the WHERE clause, so this append has to stay after it. For
             ' Nothing or a blank string it is left out.
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
@@ -295,8 +294,7 @@ Partial Friend NotInheritable Class clsDbqItem
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Same whitelist as GetDataSetSort, applied after the WHERE clause is built.
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create a SqlCommand and SqlDataAdapter to return a filled clsDsqItem
@@ -385,8 +383,7 @@ Partial Friend NotInheritable Class clsDbqItem
             ' The clause is checked before the SQL string exists, so a rejected clause never
             ' reaches a command. Nothing or a blank string passes here, and ORDER BY is then left
             ' out.
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             ' Create the SQL statement using the given parameters
             Dim strSQL As String = "SELECT [ItemID]," & _
@@ -946,8 +943,7 @@ Partial Friend NotInheritable Class clsDbqItem
 
             ' Same whitelist as the other Sort methods. It runs before the SQL is built, and for
             ' Nothing or a blank string ORDER BY is left out.
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
             ' Create the SQL statement using the given parameters
             Dim strSQL As String = "SELECT [ItemID]," & _

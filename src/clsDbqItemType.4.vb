@@ -852,8 +852,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 		' a blank string returns "(SELECT NULL)", which keeps the ORDER BY clause valid without
 		' choosing a column.
 		If String.IsNullOrEmpty(strOrderBy) OrElse strOrderBy.Trim().Length = 0 Then Return "(SELECT NULL)"
-		Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-		If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
+		If Not SQLHelper.IsColumnList(strOrderBy) Then
 			Throw New ApplicationException("Invalid sort condition: " & strOrderBy)
 		End If
 		Return strOrderBy

@@ -4,7 +4,6 @@ Option Infer Off
 
 Imports System.Data.SqlClient
 Imports System.Collections.Generic
-Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbqItemType
 
@@ -105,8 +104,7 @@ Partial Friend NotInheritable Class clsDbqItemType
 		If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
 		' Null, empty or blank input gives "(SELECT NULL)", which keeps the ORDER BY clause valid
 		' without choosing a column. \w also accepts non-Latin letters and digits.
-		Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-		If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
+		If Not SQLHelper.IsColumnList(strOrderBy) Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
 		Return strOrderBy

@@ -505,8 +505,7 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 		' "[LeadTimeDescription] DESC, LeadTimeID" passes, while any other word, quote, semicolon,
 		' dash or parenthesis fails. Nothing, "" and a blank text give "(SELECT NULL)", which keeps
 		' the ORDER BY clause valid without choosing a column.
-		Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
+		If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then _
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
 		If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"

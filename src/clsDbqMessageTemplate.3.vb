@@ -91,8 +91,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         Try
 
             ' validate sort expression
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then
                 ' This is thrown inside the Try, so the general Catch wraps it again. Callers
                 ' receive it as the InnerException of the outer ApplicationException.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
@@ -228,8 +227,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         Try
 
             ' validate sort expression
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then
                 ' The general Catch wraps this a second time.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
@@ -393,8 +391,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         Try
 
             ' validate sort expression
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then
                 ' The general Catch wraps this a second time.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
@@ -589,8 +586,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         Try
 
             ' validate sort expression
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then
                 ' The general Catch wraps this a second time.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
@@ -756,8 +752,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
         Try
 
             ' validate sort expression
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then
                 ' The general Catch wraps this a second time.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If

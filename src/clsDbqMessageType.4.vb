@@ -2,7 +2,6 @@ Option Explicit On
 Option Strict On
 
 Imports System.Data.SqlClient
-Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbqMessageType
 #Region "Retrieve data"
@@ -18,8 +17,7 @@ Partial Friend NotInheritable Class clsDbqMessageType
 		' without choosing a column.
 		If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
 		' \w accepts Unicode letters and digits as well as ASCII ones.
-		Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-		If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
+		If Not SQLHelper.IsColumnList(strOrderBy) Then
 			Throw New ApplicationException("Invalid ORDER BY clause.")
 		End If
 		Return strOrderBy

@@ -903,8 +903,7 @@ Partial Friend NotInheritable Class clsDbqPayment
         ' Only column names, plain or in square brackets and optionally dotted, pass. For example,
         ' "[PaymentDescription] DESC, PaymentID" is accepted, while any other word, semicolon,
         ' quote, dash or parenthesis makes it throw.
-        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-        If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+        If Not SQLHelper.IsColumnList(strOrderBy) Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
         ' The accepted clause goes into the SQL text as given; it is not trimmed, re-cased or

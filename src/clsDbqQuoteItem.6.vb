@@ -574,8 +574,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
     ' "[QuoteSectionID], QuoteItemDescription DESC" is accepted, while other words, quotes,
     ' semicolons, dashes and parentheses are rejected. Nothing and a blank string also pass, and
     ' the callers then leave out ORDER BY.
-    Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
+    If strOrderBy IsNot Nothing AndAlso Not SQLHelper.IsColumnList(strOrderBy) Then
       Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
     End If
   End Sub 'CheckOrderBy

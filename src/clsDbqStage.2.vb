@@ -373,8 +373,7 @@ Partial Friend NotInheritable Class clsDbqStage
       ' "[StageDescription] DESC, StageID" passes, while any other word, quote, semicolon, dash
       ' or parenthesis is rejected. Null is tested as empty and passes, and ORDER BY is then left
       ' out.
-      Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      If Not SQLHelper.IsColumnList(If(strOrderBy, String.Empty)) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
       Dim lstrSQL As String
       lstrSQL = "SELECT [StageID], [StageDescription], [StageIsActive] FROM [qStage]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
@@ -474,8 +473,7 @@ Partial Friend NotInheritable Class clsDbqStage
         lstrSQL = lstrSQL & " WHERE " & Join(lstrWhereClauses.ToArray, " AND ")
       End If
 
-      Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      If Not SQLHelper.IsColumnList(If(strOrderBy, String.Empty)) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' ORDER BY has to follow the WHERE clause, so it is appended only after the filters are
       ' built.
       If Not String.IsNullOrWhiteSpace(strOrderBy) Then lstrSQL = lstrSQL & " ORDER BY " & strOrderBy
@@ -584,8 +582,7 @@ Partial Friend NotInheritable Class clsDbqStage
         lstrSQL = lstrSQL & " WHERE " & Join(lstrWhereClauses.ToArray, " AND ")
       End If
 
-      Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      If Not SQLHelper.IsColumnList(If(strOrderBy, String.Empty)) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       If Not String.IsNullOrWhiteSpace(strOrderBy) Then lstrSQL = lstrSQL & " ORDER BY " & strOrderBy
 
       Using scConnection As New SqlConnection(g_strConnectionString)
@@ -657,8 +654,7 @@ Partial Friend NotInheritable Class clsDbqStage
 
     Try
 
-      Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      If Not SQLHelper.IsColumnList(If(strOrderBy, String.Empty)) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
       Dim lstrSQL As String
       ' The sort still runs even though the filter is on a single StageID value.
@@ -734,8 +730,7 @@ Partial Friend NotInheritable Class clsDbqStage
 
     Try
 
-      Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-      If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      If Not SQLHelper.IsColumnList(If(strOrderBy, String.Empty)) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
       Dim lstrSQL As String
       lstrSQL = "SELECT [StageID], [StageDescription], [StageIsActive] FROM [qStage]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)

@@ -11,8 +11,7 @@ Partial Friend NotInheritable Class clsDbqStage
     ''' </summary>
     Private Shared Function IsValidOrderBy(ByVal strOrderBy As String) As Boolean
         'Only column names, brackets, commas, dots, spaces and sort keywords are allowed
-        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-        Return Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase)
+        Return SQLHelper.IsColumnList(If(strOrderBy, ""))
     End Function
 
 

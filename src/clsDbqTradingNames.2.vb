@@ -564,8 +564,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             ' allowed. "[TradingNameCode] DESC, TradingNameID" passes. Anything with other words,
             ' quotes, semicolons, parentheses or dashes is rejected. An empty or blank string also
             ' passes, and ORDER BY is then left out.
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not SQLHelper.IsColumnList(strOrderBy) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
             Dim strSQL As String = "SELECT [TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode] FROM [qTradingNames]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
@@ -692,8 +691,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 
             ' The sort expression is checked before the connection is opened, so a rejected
             ' expression never reaches the server.
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not SQLHelper.IsColumnList(strOrderBy) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
@@ -826,8 +824,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
                 strSQL = strSQL & " WHERE " & Join(aListWhere.ToArray, " AND ")
             End If
 
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not SQLHelper.IsColumnList(strOrderBy) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 

@@ -152,8 +152,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             ' quotes, semicolons, parentheses, dashes and equals signs are rejected. Appending ""
             ' turns Nothing into an empty string, so a null argument reaches the match instead of
             ' raising NullReferenceException; for it, as for a blank string, ORDER BY is left out.
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
+            If Not SQLHelper.IsColumnList(strOrderBy & "") Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim strSQLSelect As String
@@ -309,8 +308,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             ' bad parameter name is reported before a bad sort order. The check's own
             ' ApplicationException is caught below and wrapped once more, so its text reaches the
             ' caller as the InnerException message.
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
+            If Not SQLHelper.IsColumnList(strOrderBy & "") Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             ' ORDER BY is appended last, after any WHERE clause, because SQL requires that order.
@@ -473,8 +471,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
             If lstWhere.Count > 0 Then _
             strSQLSelect += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
+            If Not SQLHelper.IsColumnList(strOrderBy & "") Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLSelect += " ORDER BY " & strOrderBy
@@ -582,8 +579,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Dim dtqData As clsDbqTradingNames.clsDtqTradingNames
 
         Try
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
+            If Not SQLHelper.IsColumnList(strOrderBy & "") Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim strSQLSelect As String
@@ -695,8 +691,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Dim dsqData As clsDsqTradingNames
 
         Try
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
+            If Not SQLHelper.IsColumnList(strOrderBy & "") Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim strSQLSelect As String
@@ -842,8 +837,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 
             ' Validated here, after the WHERE clause, because ORDER BY is concatenated into the
             ' text and cannot be sent as a parameter.
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
+            If Not SQLHelper.IsColumnList(strOrderBy & "") Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLSelect += " ORDER BY " & strOrderBy
@@ -998,8 +992,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
 
             ' The same sort check as the other sorted variants. Nothing passes as an empty
             ' string.
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
+            If Not SQLHelper.IsColumnList(strOrderBy & "") Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLSelect += " ORDER BY " & strOrderBy
@@ -1104,8 +1097,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Dim dsqData As clsDsqTradingNames
 
         Try
-            Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-            If Not Regex.IsMatch(strOrderBy & "", "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then _
+            If Not SQLHelper.IsColumnList(strOrderBy & "") Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim strSQLSelect As String

@@ -501,8 +501,7 @@ Partial Friend NotInheritable Class clsDbqTradingNames
     ''' empty string, and an empty or blank string passes; the callers then leave out ORDER BY.
     ''' </summary>
     Private Shared Function IsSafeOrderBy(strOrderBy As String) As Boolean
-        Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-        Return Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase)
+        Return SQLHelper.IsColumnList(If(strOrderBy, ""))
     End Function
 
 #End Region

@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbqWarranty
 #Region " Public Methods "
@@ -544,8 +543,7 @@ Partial Friend NotInheritable Class clsDbqWarranty
 		' Only column names, plain or in square brackets and optionally dotted, may appear,
 		' because the sort text is pasted into the SQL rather than sent as a parameter.
 		' "[WarrantyDescription] DESC, WarrantyID" passes; "WarrantyID-1" or any other word throws.
-		Dim strItem As String = "(?:\[[\w\s\.]+\]|\w+)(?:\.(?:\[[\w\s\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
-		If Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
+		If Not SQLHelper.IsColumnList(strOrderBy) Then
 			Throw New ApplicationException("Invalid character in sort order: " & strOrderBy)
 		End If
 		Return strOrderBy
