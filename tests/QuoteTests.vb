@@ -253,6 +253,15 @@ Public Class QuoteTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub InsertUnderAChosenQuoteID_StoresTheQuoteUnderThatID()
+        Dim lngQuoteID As Long = CLng(Scalar("SELECT ISNULL(MAX([QuoteID]), 0) FROM [qQuote]")) + 1000
+        clsDbqQuote.Insert(lngQuoteID, "OWN" & QuotesToday(), "Chosen ID", Date.Today, True, True, False, Nothing, 50D, "", "", "",
+                           s_data.CustomerID, s_data.CustomerContactID, s_data.EmployeeContactID, True, s_data.StageID,
+                           s_data.ReferralID, s_data.PaymentID, s_data.TradingA, Nothing, 50, Nothing, "", 0, 0, True)
+        Assert.Equal("Chosen ID", Scalar("SELECT [QuoteDescription] FROM [qQuote] WHERE [QuoteID] = @p0", lngQuoteID))
+    End Sub
+
     ' ---------------- the rules ----------------
 
     <Fact>
