@@ -491,7 +491,7 @@ Partial Public Class TextEditorControl
                     htRow2.insertCell(intCellIndex + 1)
                     intRowIndex += 1
                 End If
-                hdRowNode = htRow2.nextSibling
+                hdRowNode = hdRowNode.nextSibling
             Loop
         End If
     End Sub

@@ -429,6 +429,14 @@ Public Class ReportEmailEditorTests
             Assert.Equal("<p align=""center"">Hello {Quote.QuoteNo}<b>world</b></p><p>More</p>", tecEditor.Html)
             Assert.Equal("Hello {Quote.QuoteNo}world" & vbCrLf & "More", tecEditor.Text)
 
+            ' Insert Column steps over a node between rows that is not a row (here a <br>) and gives every row
+            ' its cell. The click runs on a task so that a loop that never ends fails the test.
+            tecEditor.Html = "<table><tr><td>One</td></tr><br><tr><td>Two</td></tr></table>"
+            SelectText(ebBox, "One", True)
+            Dim tsiColumn As ToolStripItem = AllControls(tecEditor).OfType(Of ToolStrip).SelectMany(Function(tsStrip) tsStrip.Items.Cast(Of ToolStripItem)).First(Function(tsiItem) tsiItem.Text = "InsertColumn")
+            Assert.True(Threading.Tasks.Task.Run(Sub() tsiColumn.PerformClick()).Wait(TimeSpan.FromSeconds(10)), "Insert Column did not end")
+            Assert.Equal("<table><tr><td>One</td><td></td></tr><br><tr><td>Two</td><td></td></tr></table>", tecEditor.Html)
+
             frmHost.Close()
         End Using
     End Sub
