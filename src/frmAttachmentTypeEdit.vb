@@ -47,23 +47,19 @@ Public Class frmAttachmentTypeEdit
             Else
                 '
                 Call SetClearError(txtAttachmentType)
-                If g_lngAttachmentTypeID = 0 Then
-                    ' The duplicate check runs only when adding a new type (ID 0); renaming an
-                    ' existing type skips it.
-                    Dim objDataset As DataSet = clsDatabaseFunctions.AttachmentTypeGetDataset(txtAttachmentType.Text)
-                    '
-                    For Each objRow As DataRow In objDataset.Tables(0).Rows
-                        'If this is not the selected id and the name is the same = Ruh roh
-                        If objRow("AttachmentTypeID") <> g_lngAttachmentTypeID AndAlso objRow("AttachmentTypeDescription") = txtAttachmentType.Text Then
-                            Call SetClearError(txtAttachmentType, "An entry with this name already exists.")
-                            '
-                            txtAttachmentType.Focus()
-                            txtAttachmentType.SelectAll()
-                            '
-                            blnValid = False
-                        End If
-                    Next
-                End If
+                Dim objDataset As DataSet = clsDatabaseFunctions.AttachmentTypeGetDataset(txtAttachmentType.Text)
+                '
+                For Each objRow As DataRow In objDataset.Tables(0).Rows
+                    'If this is not the selected id and the name is the same = Ruh roh
+                    If objRow("AttachmentTypeID") <> g_lngAttachmentTypeID AndAlso objRow("AttachmentTypeDescription") = txtAttachmentType.Text Then
+                        Call SetClearError(txtAttachmentType, "An entry with this name already exists.")
+                        '
+                        txtAttachmentType.Focus()
+                        txtAttachmentType.SelectAll()
+                        '
+                        blnValid = False
+                    End If
+                Next
                 '
             End If
             '

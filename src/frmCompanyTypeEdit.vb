@@ -22,8 +22,8 @@ Public Class frmCompanyTypeEdit
   End Sub
 
   ''' <summary>
-  ''' Returns False and leaves the error icon on the text box when the name is empty or, for a new
-  ''' record only, already taken.
+  ''' Returns False and leaves the error icon on the text box when the name is empty or already
+  ''' taken by another record.
   ''' </summary>
   Private Function ValidateForm() As Boolean
 
@@ -40,20 +40,16 @@ Public Class frmCompanyTypeEdit
 
       Else
         'Check whether to see if database entry already exists 
-        If g_lngCompanyTypeID = 0 Then
-          ' New record, check that the company type doesn't already exist
-          Dim drCompanyTypes As clsDbxCompanyTypes.clsDrxCompanyTypes
-          drCompanyTypes = clsDbxCompanyTypes.GetDataRow(clsDbxCompanyTypes.ParamCompanyTypeName(txtCompanyType.Text))
+        Dim drCompanyTypes As clsDbxCompanyTypes.clsDrxCompanyTypes
+        drCompanyTypes = clsDbxCompanyTypes.GetDataRow(clsDbxCompanyTypes.ParamCompanyTypeName(txtCompanyType.Text))
 
-          ' Nothing means no row has this name, so the new name is free.
-          If Not drCompanyTypes Is Nothing AndAlso drCompanyTypes.CompanyTypeID <> g_lngCompanyTypeID Then 'If it does
-            SetClearError(txtCompanyType, "An entry with this name already exists.")
-            txtCompanyType.Focus()
-            txtCompanyType.SelectAll()
-            ret = False
-          Else
-            SetClearError(txtCompanyType)
-          End If
+        ' Nothing means no row has this name, so the name is free; a match on the row being
+        ' edited is its own name.
+        If Not drCompanyTypes Is Nothing AndAlso drCompanyTypes.CompanyTypeID <> g_lngCompanyTypeID Then 'If it does
+          SetClearError(txtCompanyType, "An entry with this name already exists.")
+          txtCompanyType.Focus()
+          txtCompanyType.SelectAll()
+          ret = False
         Else
           SetClearError(txtCompanyType)
         End If

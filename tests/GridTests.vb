@@ -2,7 +2,8 @@
 ' UgSelectionPreserve keeps across a reload (the form built but not shown, filled from a DataSet with the
 ' columns of the program's query), and the Defaults view's grid filled by its own Load from the SQL Server
 ' stand-in (SqlServerFixture), with its layout's columns; and the edit forms of the lookup lists, whose
-' "Active" box shows the row's own flag, so an untouched save keeps it.
+' "Active" box shows the row's own flag, so an untouched save keeps it, and which refuse a name
+' another row already has.
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Infragistics.Win.UltraWinGrid
@@ -151,6 +152,35 @@ Public Class GridTests
             SaveUnchanged(f, f.btnSaveExit)
         End Using
         Assert.False(clsDbqWarranty.GetDataRow(lngWarrantyID).WarrantyIsActive)
+    End Sub
+
+    <Fact>
+    Public Sub EditFormsRefuseDuplicates()
+        ' An existing attachment type renamed to another type's name is not saved.
+        Dim strTaken As String = Unique("Brochure ")
+        clsDbxAttachmentType.Insert(strTaken)
+        Dim strOwn As String = Unique("Drawing ")
+        g_lngAttachmentTypeID = clsDbxAttachmentType.Insert(strOwn)
+        Using f As New frmAttachmentTypeEdit()
+            f.Show()
+            Application.DoEvents()
+            f.txtAttachmentType.Text = strTaken
+            ClickButton(f.btnSaveExit)
+            Assert.Equal("An entry with this name already exists.", f.epError.GetError(f.txtAttachmentType))
+        End Using
+        Assert.Equal(strOwn, clsDbxAttachmentType.GetDataRow(g_lngAttachmentTypeID).AttachmentTypeDescription)
+
+        ' So is an existing company type renamed to another type's name.
+        clsDbxCompanyTypes.Insert(strTaken, True)
+        g_lngCompanyTypeID = clsDbxCompanyTypes.Insert(strOwn, True)
+        Using f As New frmCompanyTypeEdit()
+            f.Show()
+            Application.DoEvents()
+            f.txtCompanyType.Text = strTaken
+            ClickButton(f.btnSaveExit)
+            Assert.Equal("An entry with this name already exists.", f.epError.GetError(f.txtCompanyType))
+        End Using
+        Assert.Equal(strOwn, clsDbxCompanyTypes.GetDataRow(g_lngCompanyTypeID).CompanyTypeName)
     End Sub
 
 End Class
