@@ -20,8 +20,11 @@ Public Class frmPrivilegeEdit
         ValidateForm = True
 
         Try
-            If Not String.IsNullOrWhiteSpace(txtPrivilegeLevel.Text) AndAlso Int32.TryParse(txtPrivilegeLevel.Text, m_intLevel) = 0 Then
-                SetClearError(txtPrivilegeLevel, strError:="Privilege level already exists.")
+            ' A level must be a whole number, and like the description below it may match only this record's own.
+            Dim blnNumber As Boolean = Int32.TryParse(txtPrivilegeLevel.Text, m_intLevel)
+            Dim drLevel As clsDbxPrivileges.clsDrxPrivileges = If(blnNumber, clsDbxPrivileges.GetDataRow(clsDbxPrivileges.ParamPrivilegeLevel(m_intLevel)), Nothing)
+            If Not blnNumber OrElse (Not drLevel Is Nothing AndAlso drLevel.PrivilegeID <> g_lngPrivilegeID) Then
+                SetClearError(txtPrivilegeLevel, strError:=If(blnNumber, "Privilege level already exists.", "Privilege level must be a number."))
                 txtPrivilegeLevel.Focus()
                 txtPrivilegeLevel.SelectAll()
                 ValidateForm = False

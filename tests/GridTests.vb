@@ -2,7 +2,7 @@
 ' UgSelectionPreserve keeps across a reload (the form built but not shown, filled from a DataSet with the
 ' columns of the program's query), and the Defaults view's grid filled by its own Load from the SQL Server
 ' stand-in (SqlServerFixture), with its layout's columns; and the edit forms of the lookup lists, whose
-' "Active" box shows the row's own flag, so an untouched save keeps it, and which refuse a name
+' "Active" box shows the row's own flag, so an untouched save keeps it, and which refuse a name or level
 ' another row already has.
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -181,6 +181,22 @@ Public Class GridTests
             Assert.Equal("An entry with this name already exists.", f.epError.GetError(f.txtCompanyType))
         End Using
         Assert.Equal(strOwn, clsDbxCompanyTypes.GetDataRow(g_lngCompanyTypeID).CompanyTypeName)
+
+        ' An existing privilege given another privilege's level, then a level that is no number, gets a field error.
+        Dim intLevel As Integer = New Random().Next(1000, 1000000)
+        clsDbxPrivileges.Insert(intLevel, Unique("Privilege "))
+        g_lngPrivilegeID = clsDbxPrivileges.Insert(intLevel + 1, Unique("Privilege "))
+        Using f As New frmPrivilegeEdit()
+            f.Show()
+            Application.DoEvents()
+            f.txtPrivilegeLevel.Text = CStr(intLevel)
+            ClickButton(f.btnSaveExit)
+            Assert.Equal("Privilege level already exists.", f.epError.GetError(f.txtPrivilegeLevel))
+            f.txtPrivilegeLevel.Text = "two"
+            ClickButton(f.btnSaveExit)
+            Assert.Equal("Privilege level must be a number.", f.epError.GetError(f.txtPrivilegeLevel))
+        End Using
+        Assert.Equal(intLevel + 1, clsDbxPrivileges.GetDataRow(g_lngPrivilegeID).PrivilegeLevel)
     End Sub
 
 End Class
