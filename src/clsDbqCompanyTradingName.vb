@@ -86,9 +86,9 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
         Dim strSQL As String
 
         Try
-            strSQL = "INSERT INTO [qCompanyTradingName] ([CompanyTradingNameID], [CompanyID]," & _
+            strSQL = "SET IDENTITY_INSERT [qCompanyTradingName] ON; INSERT INTO [qCompanyTradingName] ([CompanyTradingNameID], [CompanyID]," & _
              " [TradingNameID])" & _
-             " VALUES (@CompanyTradingNameID, @CompanyID, @TradingNameID)"
+             " VALUES (@CompanyTradingNameID, @CompanyID, @TradingNameID); SET IDENTITY_INSERT [qCompanyTradingName] OFF"
 
             Using cnDB As New SqlConnection(g_strConnectionString)
                 cnDB.Open()
@@ -169,9 +169,9 @@ Partial Friend NotInheritable Class clsDbqCompanyTradingName
         Dim strSQL As String
 
         Try
-            strSQL = "INSERT INTO [qCompanyTradingName] ([CompanyTradingNameID]," & _
+            strSQL = "SET IDENTITY_INSERT [qCompanyTradingName] ON; INSERT INTO [qCompanyTradingName] ([CompanyTradingNameID]," & _
              " [CompanyID], [TradingNameID])" & _
-             " VALUES (@CompanyTradingNameID, @CompanyID, @TradingNameID)"
+             " VALUES (@CompanyTradingNameID, @CompanyID, @TradingNameID); SET IDENTITY_INSERT [qCompanyTradingName] OFF"
 
             Using cnDB As New SqlConnection(g_strConnectionString)
                 cnDB.Open()

@@ -154,10 +154,10 @@ Partial Friend NotInheritable Class clsDbqItem
 		Try
 
 			Const strSQL As String = _
-				"INSERT INTO [qItem] " & _
+				"SET IDENTITY_INSERT [qItem] ON; INSERT INTO [qItem] " & _
 				"([ItemID], [ItemCode], [ItemDescription], [ItemPrice], [ItemNote], [ItemIsActive], [CompanyID], [WarrantyID], [LeadTimeID], [ItemIsTaxable], [ItemTypeID], [ItemImage], [ItemBrochureLink]) " & _
 				"VALUES " & _
-				"(@ItemID, @ItemCode, @ItemDescription, @ItemPrice, @ItemNote, @ItemIsActive, @CompanyID, @WarrantyID, @LeadTimeID, @ItemIsTaxable, @ItemTypeID, @ItemImage, @ItemBrochureLink)"
+				"(@ItemID, @ItemCode, @ItemDescription, @ItemPrice, @ItemNote, @ItemIsActive, @CompanyID, @WarrantyID, @LeadTimeID, @ItemIsTaxable, @ItemTypeID, @ItemImage, @ItemBrochureLink); SET IDENTITY_INSERT [qItem] OFF"
 
 
 			Using scConnection As New SqlConnection(g_strConnectionString)
@@ -289,10 +289,10 @@ Partial Friend NotInheritable Class clsDbqItem
 		Try
 
 			Const strSQL As String = _
-				"INSERT INTO [qItem] " & _
+				"SET IDENTITY_INSERT [qItem] ON; INSERT INTO [qItem] " & _
 				"([ItemID], [ItemCode], [ItemDescription], [ItemPrice], [ItemNote], [ItemIsActive], [CompanyID], [WarrantyID], [LeadTimeID], [ItemIsTaxable], [ItemTypeID], [ItemImage], [ItemBrochureLink]) " & _
 				"VALUES " & _
-				"(@ItemID, @ItemCode, @ItemDescription, @ItemPrice, @ItemNote, @ItemIsActive, @CompanyID, @WarrantyID, @LeadTimeID, @ItemIsTaxable, @ItemTypeID, @ItemImage, @ItemBrochureLink)"
+				"(@ItemID, @ItemCode, @ItemDescription, @ItemPrice, @ItemNote, @ItemIsActive, @CompanyID, @WarrantyID, @LeadTimeID, @ItemIsTaxable, @ItemTypeID, @ItemImage, @ItemBrochureLink); SET IDENTITY_INSERT [qItem] OFF"
 
 
 			Using scConnection As New SqlConnection(g_strConnectionString)

@@ -112,16 +112,15 @@ Partial Friend NotInheritable Class clsDbqItemType
     '               error message to the Exception.Message property.
     '------------------------------------------------
     Friend Shared Sub Insert(lngItemTypeID As Long, strItemTypeName As String)
-        ' The key is sent explicitly instead of being generated. If ItemTypeID is an identity
-        ' column, SQL Server refuses an explicit value unless IDENTITY_INSERT is on for the table
-        ' in this session. Because a new connection is opened here, that setting cannot come from
-        ' the caller's session.
+        ' The key is sent explicitly instead of being generated. ItemTypeID is an identity
+        ' column, so the statement itself switches IDENTITY_INSERT on for the table around the
+        ' insert, on the new connection opened here.
         Try
             ' Build database command.
-            Const strSQL As String = "INSERT INTO [qItemType] " &
+            Const strSQL As String = "SET IDENTITY_INSERT [qItemType] ON; INSERT INTO [qItemType] " &
                                       "([ItemTypeID], [ItemTypeName]) " &
                                       "VALUES " &
-                                      "(@ItemTypeID, @ItemTypeName)"
+                                      "(@ItemTypeID, @ItemTypeName); SET IDENTITY_INSERT [qItemType] OFF"
             ' Open database connection.
             Using scConnection As New SqlConnection(g_strConnectionString)
                 ' Open connection to database, insert, and close connection.
@@ -246,10 +245,10 @@ Partial Friend NotInheritable Class clsDbqItemType
         ' already hold the key before the call.
         Try
             ' Build database command.
-            Const strSQL As String = "INSERT INTO [qItemType] " & _
+            Const strSQL As String = "SET IDENTITY_INSERT [qItemType] ON; INSERT INTO [qItemType] " & _
                                       "([ItemTypeID], [ItemTypeName]) " & _
                                       "VALUES " & _
-                                      "(@ItemTypeID, @ItemTypeName)"
+                                      "(@ItemTypeID, @ItemTypeName); SET IDENTITY_INSERT [qItemType] OFF"
             ' Open database connection.
             Using scConnection As New SqlConnection(g_strConnectionString)
                 ' Open connection to database, insert, and close connection.

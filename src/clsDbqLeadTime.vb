@@ -96,8 +96,8 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 	)
 
 		Try
-			Const strSQL As String = "INSERT INTO [qLeadTime] ([LeadTimeID], [LeadTimeDescription], " & _
-			 "[LeadTimeIsActive]) VALUES (@LeadTimeID, @LeadTimeDescription, @LeadTimeIsActive)"
+			Const strSQL As String = "SET IDENTITY_INSERT [qLeadTime] ON; INSERT INTO [qLeadTime] ([LeadTimeID], [LeadTimeDescription], " & _
+			 "[LeadTimeIsActive]) VALUES (@LeadTimeID, @LeadTimeDescription, @LeadTimeIsActive); SET IDENTITY_INSERT [qLeadTime] OFF"
 
 			Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -175,8 +175,8 @@ Partial Friend NotInheritable Class clsDbqLeadTime
 	)
 
 		Try
-			Const strSQL As String = "INSERT INTO [qLeadTime] ([LeadTimeID], [LeadTimeDescription], " & _
-			 "[LeadTimeIsActive]) VALUES (@LeadTimeID, @LeadTimeDescription, @LeadTimeIsActive)"
+			Const strSQL As String = "SET IDENTITY_INSERT [qLeadTime] ON; INSERT INTO [qLeadTime] ([LeadTimeID], [LeadTimeDescription], " & _
+			 "[LeadTimeIsActive]) VALUES (@LeadTimeID, @LeadTimeDescription, @LeadTimeIsActive); SET IDENTITY_INSERT [qLeadTime] OFF"
 
 			Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()

@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
             Dim strSql As String
 
             strSql = _
-                "INSERT INTO [qMessageTemplate] (" & _
+                "SET IDENTITY_INSERT [qMessageTemplate] ON; INSERT INTO [qMessageTemplate] (" & _
                     "[MessageTemplateID], " & _
                     "[Name], " & _
                     "[Message], " & _
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                     "@Name, " & _
                     "@Message, " & _
                     "@MessageTypeID" & _
-                ")"
+                "); SET IDENTITY_INSERT [qMessageTemplate] OFF"
 
             Using cnDb As New SqlConnection(g_strConnectionString)
                 cnDb.Open()
@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
             Dim strSql As String
 
             strSql = _
-                "INSERT INTO [qMessageTemplate] (" & _
+                "SET IDENTITY_INSERT [qMessageTemplate] ON; INSERT INTO [qMessageTemplate] (" & _
                     "[MessageTemplateID], " & _
                     "[Name], " & _
                     "[Message], " & _
@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class clsDbqMessageTemplate
                     "@Name, " & _
                     "@Message, " & _
                     "@MessageTypeID" & _
-                ")"
+                "); SET IDENTITY_INSERT [qMessageTemplate] OFF"
 
             Using cnDb As New SqlConnection(g_strConnectionString)
                 cnDb.Open()

@@ -118,8 +118,8 @@ Partial Friend NotInheritable Class clsDbqPayment
 		' PaymentID.
 		Try
 			' Define SQL INSERT statement.
-			Const strSql As String = "INSERT INTO [qPayment] ([PaymentID], [PaymentDescription], [PaymentIsActive])" & _
-				" VALUES (@PaymentID, @PaymentDescription, @PaymentIsActive)"
+			Const strSql As String = "SET IDENTITY_INSERT [qPayment] ON; INSERT INTO [qPayment] ([PaymentID], [PaymentDescription], [PaymentIsActive])" & _
+				" VALUES (@PaymentID, @PaymentDescription, @PaymentIsActive); SET IDENTITY_INSERT [qPayment] OFF"
 
 			' Initialize connection.
 			Using scConnection As New SqlConnection(g_strConnectionString)
@@ -228,8 +228,8 @@ Partial Friend NotInheritable Class clsDbqPayment
 
 		Try
 			' Define SQL INSERT statement.
-			Const strSql As String = "INSERT INTO [qPayment] ([PaymentID], [PaymentDescription], [PaymentIsActive])" & _
-				" VALUES (@PaymentID, @PaymentDescription, @PaymentIsActive)"
+			Const strSql As String = "SET IDENTITY_INSERT [qPayment] ON; INSERT INTO [qPayment] ([PaymentID], [PaymentDescription], [PaymentIsActive])" & _
+				" VALUES (@PaymentID, @PaymentDescription, @PaymentIsActive); SET IDENTITY_INSERT [qPayment] OFF"
 
 			' Initialize connection.
 			Using scConnection As New SqlConnection(g_strConnectionString)

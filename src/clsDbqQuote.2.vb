@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 
 		Try
 
-			Const strSQL As String = "INSERT INTO [qQuote] " &
+			Const strSQL As String = "SET IDENTITY_INSERT [qQuote] ON; INSERT INTO [qQuote] " &
 				"([QuoteID], " &
 				"[QuoteNo], " &
 				"[QuoteDescription], " &
@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbqQuote
 				"@QuoteHeader, " &
 				"@ParentID, " &
 				"@RevisionNo, " &
-				"@RevisionIsActive)"
+				"@RevisionIsActive); SET IDENTITY_INSERT [qQuote] OFF"
 
 			' Each call opens its own connection, and disposing it closes that connection even
 			' when the insert throws.

@@ -79,9 +79,9 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 	''' </summary>
 	Friend Shared Sub Insert(ByVal lngQuoteFollowupID As Long, ByVal strQuoteFollowupNote As String, ByVal strQuoteFollowupPerson As String, ByVal lngQuoteID As Long, ByVal strQuoteFollowupDate As String, ByVal strQuoteFollowupTime As String)
 		Try
-			Dim strSql As String = "INSERT INTO [qQuoteFollowup] " & _
+			Dim strSql As String = "SET IDENTITY_INSERT [qQuoteFollowup] ON; INSERT INTO [qQuoteFollowup] " & _
 					"([QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime]) " & _
-					"VALUES (@QuoteFollowupID, @QuoteFollowupNote, @QuoteFollowupPerson, @QuoteID, @QuoteFollowupDate, @QuoteFollowupTime)"
+					"VALUES (@QuoteFollowupID, @QuoteFollowupNote, @QuoteFollowupPerson, @QuoteID, @QuoteFollowupDate, @QuoteFollowupTime); SET IDENTITY_INSERT [qQuoteFollowup] OFF"
 			Using scConnection As New SqlConnection(g_strConnectionString)
 				scConnection.Open()
 				Using scCommand As New SqlCommand(strSql, scConnection)
@@ -144,9 +144,9 @@ Partial Friend NotInheritable Class clsDbqQuoteFollowup
 	''' </summary>
 	Friend Shared Sub InsertManualKeys(ByVal drRow As clsDbqQuoteFollowup.clsDrqQuoteFollowup)
 		Try
-			Dim strSql As String = "INSERT INTO [qQuoteFollowup] " & _
+			Dim strSql As String = "SET IDENTITY_INSERT [qQuoteFollowup] ON; INSERT INTO [qQuoteFollowup] " & _
 					"([QuoteFollowupID], [QuoteFollowupNote], [QuoteFollowupPerson], [QuoteID], [QuoteFollowupDate], [QuoteFollowupTime]) " & _
-					"VALUES (@QuoteFollowupID, @QuoteFollowupNote, @QuoteFollowupPerson, @QuoteID, @QuoteFollowupDate, @QuoteFollowupTime)"
+					"VALUES (@QuoteFollowupID, @QuoteFollowupNote, @QuoteFollowupPerson, @QuoteID, @QuoteFollowupDate, @QuoteFollowupTime); SET IDENTITY_INSERT [qQuoteFollowup] OFF"
 			Using scConnection As New SqlConnection(g_strConnectionString)
 				scConnection.Open()
 				Using scCommand As New SqlCommand(strSql, scConnection)

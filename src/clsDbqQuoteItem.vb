@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         Try
 
-            Const strINSERT As String = "INSERT INTO [qQuoteItem] ([QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes]) VALUES (@QuoteItemID, @QuoteItemDescription, @QuoteItemPrice, @QuoteItemQty, @ItemID, @QuoteID, @QuoteSectionID, @qLeadLeadTimeID, @Notes)"
+            Const strINSERT As String = "SET IDENTITY_INSERT [qQuoteItem] ON; INSERT INTO [qQuoteItem] ([QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes]) VALUES (@QuoteItemID, @QuoteItemDescription, @QuoteItemPrice, @QuoteItemQty, @ItemID, @QuoteID, @QuoteSectionID, @qLeadLeadTimeID, @Notes); SET IDENTITY_INSERT [qQuoteItem] OFF"
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class clsDbqQuoteItem
 
         Try
 
-            Const strINSERT As String = "INSERT INTO [qQuoteItem] ([QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes]) VALUES (@QuoteItemID, @QuoteItemDescription, @QuoteItemPrice, @QuoteItemQty, @ItemID, @QuoteID, @QuoteSectionID, @qLeadLeadTimeID, @Notes)"
+            Const strINSERT As String = "SET IDENTITY_INSERT [qQuoteItem] ON; INSERT INTO [qQuoteItem] ([QuoteItemID], [QuoteItemDescription], [QuoteItemPrice], [QuoteItemQty], [ItemID], [QuoteID], [QuoteSectionID], [qLeadLeadTimeID], [Notes]) VALUES (@QuoteItemID, @QuoteItemDescription, @QuoteItemPrice, @QuoteItemQty, @ItemID, @QuoteID, @QuoteSectionID, @qLeadLeadTimeID, @Notes); SET IDENTITY_INSERT [qQuoteItem] OFF"
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()

@@ -117,8 +117,8 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
 	 ByVal strQuoteSectionCode As String, _
 	 ByVal blnHideQuoteItemPrice As Boolean)
 		Try
-			Const strCmd As String = "INSERT INTO [qQuoteSection] ([QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice]) " _
-			 & "VALUES (@QuoteSectionID, @QuoteID, @QuoteSectionDesc, @QuoteSectionSubTotal, @QuoteSectionCode, @HideQuoteItemPrice)"
+			Const strCmd As String = "SET IDENTITY_INSERT [qQuoteSection] ON; INSERT INTO [qQuoteSection] ([QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice]) " _
+			 & "VALUES (@QuoteSectionID, @QuoteID, @QuoteSectionDesc, @QuoteSectionSubTotal, @QuoteSectionCode, @HideQuoteItemPrice); SET IDENTITY_INSERT [qQuoteSection] OFF"
 			Using cnConnection As SqlClient.SqlConnection = New SqlClient.SqlConnection(g_strConnectionString)
 				cnConnection.Open()
 				Using com As SqlClient.SqlCommand = New SqlClient.SqlCommand(strCmd, cnConnection)
@@ -196,8 +196,8 @@ Partial Friend NotInheritable Class clsDbqQuoteSection
     '--
 	Friend Shared Sub InsertManualKeys(ByVal drRow As clsDrqQuoteSection)
 		Try
-			Const strCmd As String = "INSERT INTO [qQuoteSection] ([QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice]) " _
-			 & "VALUES (@QuoteSectionID, @QuoteID, @QuoteSectionDesc, @QuoteSectionSubTotal, @QuoteSectionCode, @HideQuoteItemPrice)"
+			Const strCmd As String = "SET IDENTITY_INSERT [qQuoteSection] ON; INSERT INTO [qQuoteSection] ([QuoteSectionID], [QuoteID], [QuoteSectionDesc], [QuoteSectionSubTotal], [QuoteSectionCode], [HideQuoteItemPrice]) " _
+			 & "VALUES (@QuoteSectionID, @QuoteID, @QuoteSectionDesc, @QuoteSectionSubTotal, @QuoteSectionCode, @HideQuoteItemPrice); SET IDENTITY_INSERT [qQuoteSection] OFF"
 			Using cnConnection As SqlClient.SqlConnection = New SqlClient.SqlConnection(g_strConnectionString)
 				cnConnection.Open()
 				Using com As SqlClient.SqlCommand = New SqlClient.SqlCommand(strCmd, cnConnection)

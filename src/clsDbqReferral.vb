@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 	''' </summary>
 	Friend Shared Sub Insert(ByVal lngReferralID As Long, ByVal strReferralDescription As String, ByVal blnReferralIsActive As Boolean)
 		Try
-			Dim strSQL As String = "INSERT INTO [qReferral] ([ReferralID], [ReferralDescription], [ReferralIsActive]) VALUES (@ReferralID, @ReferralDescription, @ReferralIsActive)"
+			Dim strSQL As String = "SET IDENTITY_INSERT [qReferral] ON; INSERT INTO [qReferral] ([ReferralID], [ReferralDescription], [ReferralIsActive]) VALUES (@ReferralID, @ReferralDescription, @ReferralIsActive); SET IDENTITY_INSERT [qReferral] OFF"
 
 			Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class clsDbqReferral
 	''' </summary>
 	Friend Shared Sub InsertManualKeys(ByVal drRow As clsDrqReferral)
 		Try
-			Dim strSQL As String = "INSERT INTO [qReferral] ([ReferralID], [ReferralDescription], [ReferralIsActive]) VALUES (@ReferralID, @ReferralDescription, @ReferralIsActive)"
+			Dim strSQL As String = "SET IDENTITY_INSERT [qReferral] ON; INSERT INTO [qReferral] ([ReferralID], [ReferralDescription], [ReferralIsActive]) VALUES (@ReferralID, @ReferralDescription, @ReferralIsActive); SET IDENTITY_INSERT [qReferral] OFF"
 
 			Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()

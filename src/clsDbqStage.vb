@@ -74,8 +74,8 @@ Partial Friend NotInheritable Class clsDbqStage
     Friend Shared Sub Insert(lngStageID As Long, strStageDescription As String, blnStageIsActive As Boolean)
         Try
             ' Define Insert SQL statement.
-            Const strSQL As String = "INSERT INTO [qStage] ([StageID], [StageDescription], [StageIsActive]) " & _
-                                        "VALUES (@StageID, @StageDescription, @StageIsActive)"
+            Const strSQL As String = "SET IDENTITY_INSERT [qStage] ON; INSERT INTO [qStage] ([StageID], [StageDescription], [StageIsActive]) " & _
+                                        "VALUES (@StageID, @StageDescription, @StageIsActive); SET IDENTITY_INSERT [qStage] OFF"
 
             ' Define Insert SQL Connection and Command objects.
             Using scConnection As New SqlConnection(g_strConnectionString)
@@ -152,8 +152,8 @@ Partial Friend NotInheritable Class clsDbqStage
     Friend Shared Sub InsertManualKeys(drRow As clsDrqStage)
         Try
             ' Define Insert SQL statement.
-            Const strSQL As String = "INSERT INTO [qStage] ([StageID], [StageDescription], [StageIsActive]) " & _
-                                        "VALUES (@StageID, @StageDescription, @StageIsActive)"
+            Const strSQL As String = "SET IDENTITY_INSERT [qStage] ON; INSERT INTO [qStage] ([StageID], [StageDescription], [StageIsActive]) " & _
+                                        "VALUES (@StageID, @StageDescription, @StageIsActive); SET IDENTITY_INSERT [qStage] OFF"
 
             ' Define Insert SQL Connection and Command objects.
             Using scConnection As New SqlConnection(g_strConnectionString)

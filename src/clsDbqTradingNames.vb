@@ -84,9 +84,9 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Try
 
             Dim strSQL As String = _
-                "INSERT INTO [qTradingNames] " & _
+                "SET IDENTITY_INSERT [qTradingNames] ON; INSERT INTO [qTradingNames] " & _
                 "([TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode]) " & _
-                "VALUES (@TradingNameID, @TradingNameDescription, @CompanyID, @TradingNameCode)"
+                "VALUES (@TradingNameID, @TradingNameDescription, @CompanyID, @TradingNameCode); SET IDENTITY_INSERT [qTradingNames] OFF"
 
             Using objConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
                 objConnection.Open()
@@ -174,9 +174,9 @@ Partial Friend NotInheritable Class clsDbqTradingNames
         Try
 
             Dim strSQL As String = _
-                "INSERT INTO [qTradingNames] " & _
+                "SET IDENTITY_INSERT [qTradingNames] ON; INSERT INTO [qTradingNames] " & _
                 "([TradingNameID], [TradingNameDescription], [CompanyID], [TradingNameCode]) " & _
-                "VALUES (@TradingNameID, @TradingNameDescription, @CompanyID, @TradingNameCode)"
+                "VALUES (@TradingNameID, @TradingNameDescription, @CompanyID, @TradingNameCode); SET IDENTITY_INSERT [qTradingNames] OFF"
 
             Using objConnection As New SqlConnection(mdlDeclarations.g_strConnectionString)
                 objConnection.Open()

@@ -82,8 +82,8 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     Friend Shared Sub Insert(ByVal lngUserContactID As Long, ByVal lngContactID As Long, lngUserID As Long)
         Try
-            Const sSql As String = "INSERT INTO [qUserContact] " _
-                & "([UserContactID], [ContactID], [UserID]) VALUES (@UserContactID, @ContactID, @UserID)"
+            Const sSql As String = "SET IDENTITY_INSERT [qUserContact] ON; INSERT INTO [qUserContact] " _
+                & "([UserContactID], [ContactID], [UserID]) VALUES (@UserContactID, @ContactID, @UserID); SET IDENTITY_INSERT [qUserContact] OFF"
 
             Using scConn As New SqlConnection(g_strConnectionString)
 
@@ -153,8 +153,8 @@ Partial Friend NotInheritable Class clsDbqUserContact
     ''' </summary>
     Friend Shared Sub InsertManualKeys(ByVal drRow As clsDrqUserContact)
         Try
-            Const sSql As String = "INSERT INTO [qUserContact] " _
-                & "([UserContactID], [ContactID], [UserID]) VALUES (@UserContactID, @ContactID, @UserID)"
+            Const sSql As String = "SET IDENTITY_INSERT [qUserContact] ON; INSERT INTO [qUserContact] " _
+                & "([UserContactID], [ContactID], [UserID]) VALUES (@UserContactID, @ContactID, @UserID); SET IDENTITY_INSERT [qUserContact] OFF"
 
             Using scConn As New SqlConnection(g_strConnectionString)
 

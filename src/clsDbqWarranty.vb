@@ -100,14 +100,14 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
 
-            ' The key is supplied by the caller. If WarrantyID is an identity column, the server
-            ' accepts an explicit value only while IDENTITY_INSERT is on for this table in the
-            ' same session. A fresh connection like this one starts with it off.
-            Dim strSQL As String = "INSERT INTO [qWarranty] (" _
+            ' The key is supplied by the caller. WarrantyID is an identity column, and a fresh
+            ' connection like this one starts with IDENTITY_INSERT off, so the statement itself
+            ' switches it on for the insert and off again.
+            Dim strSQL As String = "SET IDENTITY_INSERT [qWarranty] ON; INSERT INTO [qWarranty] (" _
                     & "[WarrantyID], [WarrantyDescription], [WarrantyIsActive]" _
                     & ") VALUES (" _
                     & "@WarrantyID, @WarrantyDescription, @WarrantyIsActive" _
-                    & ")"
+                    & "); SET IDENTITY_INSERT [qWarranty] OFF"
 
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 
@@ -205,11 +205,11 @@ Partial Friend NotInheritable Class clsDbqWarranty
 
         Try
 
-            Dim strSQL As String = "INSERT INTO [qWarranty] (" _
+            Dim strSQL As String = "SET IDENTITY_INSERT [qWarranty] ON; INSERT INTO [qWarranty] (" _
                     & "[WarrantyID], [WarrantyDescription], [WarrantyIsActive]" _
                     & ") VALUES (" _
                     & "@WarrantyID, @WarrantyDescription, @WarrantyIsActive" _
-                    & ")"
+                    & "); SET IDENTITY_INSERT [qWarranty] OFF"
 
             Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 
