@@ -253,8 +253,9 @@ Partial Public Class TextEditorControl
                 utmToolbar.EventManager.SetEnabled(ToolbarEventIds.ToolClick, False)
                 CType(utmToolbar.Tools("FontFamily"), FontListTool).Text = CType(m_hdDocument.queryCommandValue("FontName"), String)
                 ' queryCommandValue gives the HTML size 1 to 7, the same scale as the FontSize
-                ' list's data values; size 3 shows as "12".
-                CType(utmToolbar.Tools("FontSize"), ComboBoxTool).Value = m_hdDocument.queryCommandValue("FontSize").ToString
+                ' list's data values; size 3 shows as "12". A selection of mixed sizes gives no value,
+                ' which shows as no size.
+                CType(utmToolbar.Tools("FontSize"), ComboBoxTool).Value = Convert.ToString(m_hdDocument.queryCommandValue("FontSize"))
                 CType(utmToolbar.Tools("FontBold"), StateButtonTool).Checked = m_hdDocument.queryCommandState("Bold")
                 CType(utmToolbar.Tools("FontItalic"), StateButtonTool).Checked = m_hdDocument.queryCommandState("Italic")
                 CType(utmToolbar.Tools("FontUnderline"), StateButtonTool).Checked = m_hdDocument.queryCommandState("Underline")
@@ -289,12 +290,12 @@ Partial Public Class TextEditorControl
                     CType(utmToolbar.Tools("DeleteRow"), ButtonTool).SharedProps.Enabled = False
                     CType(utmToolbar.Tools("DeleteColumn"), ButtonTool).SharedProps.Enabled = False
                 End If
-
-                ' Re-enabled in reverse order of disabling.
-                utmToolbar.EventManager.SetEnabled(ToolbarEventIds.ToolClick, True)
-                utmToolbar.EventManager.SetEnabled(ToolbarEventIds.ToolValueChanged, True)
             End If
         Catch
+        Finally
+            ' Re-enabled in reverse order of disabling, also when the tick failed part way.
+            utmToolbar.EventManager.SetEnabled(ToolbarEventIds.ToolClick, True)
+            utmToolbar.EventManager.SetEnabled(ToolbarEventIds.ToolValueChanged, True)
         End Try
     End Sub
 
