@@ -71,8 +71,8 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
     ''' </summary>
     Friend Shared Sub Insert(ByVal lngAddressTypeID As Long, ByVal strAddressTypeName As String, ByVal blnAddressTypeShow As Boolean)
         Try
-            Dim strSQL As String = "INSERT INTO [xAddressTypes] ([AddressTypeID], [AddressTypeName], [AddressTypeShow]) " & _
-                "VALUES (@AddressTypeID, @AddressTypeName, @AddressTypeShow)"
+            Dim strSQL As String = "SET IDENTITY_INSERT [xAddressTypes] ON; INSERT INTO [xAddressTypes] ([AddressTypeID], [AddressTypeName], [AddressTypeShow]) " & _
+                "VALUES (@AddressTypeID, @AddressTypeName, @AddressTypeShow); SET IDENTITY_INSERT [xAddressTypes] OFF"
             Using Connection As New SqlConnection(g_strConnectionString)
                 Connection.Open()
                 Using Command As New SqlCommand(strSQL, Connection)
@@ -135,8 +135,8 @@ Partial Friend NotInheritable Class clsDbxAddressTypes
     ''' </summary>
     Friend Shared Sub InsertManualKeys(ByVal drRow As clsDbxAddressTypes.clsDrxAddressTypes)
         Try
-            Dim strSQL As String = "INSERT INTO [xAddressTypes] ([AddressTypeID], [AddressTypeName], [AddressTypeShow]) " &
-               "VALUES (@AddressTypeID, @AddressTypeName, @AddressTypeShow)"
+            Dim strSQL As String = "SET IDENTITY_INSERT [xAddressTypes] ON; INSERT INTO [xAddressTypes] ([AddressTypeID], [AddressTypeName], [AddressTypeShow]) " &
+               "VALUES (@AddressTypeID, @AddressTypeName, @AddressTypeShow); SET IDENTITY_INSERT [xAddressTypes] OFF"
             Using Connection As New SqlConnection(g_strConnectionString)
                 Connection.Open()
                 Using Command As New SqlCommand(strSQL, Connection)

@@ -146,10 +146,10 @@ Partial Friend NotInheritable Class clsDbxAddresses
 		Try
 			' AddressID is in the column list here, so the caller supplies the key. A key already
 			' in the table makes the insert fail, and that error is wrapped below.
-			Dim strSQL As String = "INSERT INTO [xAddresses] ([AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID]" _
+			Dim strSQL As String = "SET IDENTITY_INSERT [xAddresses] ON; INSERT INTO [xAddresses] ([AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID]" _
 			 & ", [AddressTypeID], [PostcodeID], [CountryID], [CompanyID])" _
 			 & " VALUES (@AddressID, @AddressLine1, @AddressLine2, @SuburbID, @StateID" _
-			 & ", @AddressTypeID, @PostcodeID, @CountryID, @CompanyID)"
+			 & ", @AddressTypeID, @PostcodeID, @CountryID, @CompanyID); SET IDENTITY_INSERT [xAddresses] OFF"
 
 			Using scConnection As New SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -256,10 +256,10 @@ Partial Friend NotInheritable Class clsDbxAddresses
 	Friend Shared Sub InsertManualKeys(ByVal drRow As clsDbxAddresses.clsDrxAddresses)
 
 		Try
-			Dim strSQL As String = "INSERT INTO [xAddresses] ([AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID]" _
+			Dim strSQL As String = "SET IDENTITY_INSERT [xAddresses] ON; INSERT INTO [xAddresses] ([AddressID], [AddressLine1], [AddressLine2], [SuburbID], [StateID]" _
 			 & ", [AddressTypeID], [PostcodeID], [CountryID], [CompanyID])" _
 			 & " VALUES (@AddressID, @AddressLine1, @AddressLine2, @SuburbID, @StateID" _
-			 & ", @AddressTypeID, @PostcodeID, @CountryID, @CompanyID)"
+			 & ", @AddressTypeID, @PostcodeID, @CountryID, @CompanyID); SET IDENTITY_INSERT [xAddresses] OFF"
 
 			Using scConnection As New SqlConnection(g_strConnectionString)
 				scConnection.Open()

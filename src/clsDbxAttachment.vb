@@ -74,8 +74,8 @@ Partial Friend NotInheritable Class clsDbxAttachment
     Friend Shared Sub Insert(lngAttachmentID As Long, shtForeignID As Short, strAttachmentFileName As String, lngAttachmentTypeID As Long)
         Try
             ' create and execute insert command
-            Const strSQL As String = "INSERT INTO [xAttachment] ([AttachmentID], [ForeignID], [AttachmentFileName], " & _
-                 "[AttachmentTypeID]) VALUES (@AttachmentID, @ForeignID, @AttachmentFileName, @AttachmentTypeID)"
+            Const strSQL As String = "SET IDENTITY_INSERT [xAttachment] ON; INSERT INTO [xAttachment] ([AttachmentID], [ForeignID], [AttachmentFileName], " & _
+                 "[AttachmentTypeID]) VALUES (@AttachmentID, @ForeignID, @AttachmentFileName, @AttachmentTypeID); SET IDENTITY_INSERT [xAttachment] OFF"
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
                 Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -138,8 +138,8 @@ Partial Friend NotInheritable Class clsDbxAttachment
     Friend Shared Sub InsertManualKeys(drRow As clsDrxAttachment)
         Try
             ' build command
-            Const strSQL As String = "INSERT INTO [xAttachment] ([AttachmentID], [ForeignID], [AttachmentFileName], " & _
-                 "[AttachmentTypeID]) VALUES (@AttachmentID, @ForeignID, @AttachmentFileName, @AttachmentTypeID)"
+            Const strSQL As String = "SET IDENTITY_INSERT [xAttachment] ON; INSERT INTO [xAttachment] ([AttachmentID], [ForeignID], [AttachmentFileName], " & _
+                 "[AttachmentTypeID]) VALUES (@AttachmentID, @ForeignID, @AttachmentFileName, @AttachmentTypeID); SET IDENTITY_INSERT [xAttachment] OFF"
 
             ' create and execute insert command
             Using scConnection As New SqlConnection(g_strConnectionString)

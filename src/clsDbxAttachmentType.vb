@@ -48,8 +48,8 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
   ''' </summary>
   Friend Shared Sub Insert(lngAttachmentTypeID As Long, strAttachmentTypeDescription As String)
     Try
-      Dim strCmd As String = "INSERT INTO [xAttachmentType] ([AttachmentTypeID], [AttachmentTypeDescription]) " & _
-                              "VALUES (@AttachmentTypeID, @AttachmentTypeDescription)"
+      Dim strCmd As String = "SET IDENTITY_INSERT [xAttachmentType] ON; INSERT INTO [xAttachmentType] ([AttachmentTypeID], [AttachmentTypeDescription]) " & _
+                              "VALUES (@AttachmentTypeID, @AttachmentTypeDescription); SET IDENTITY_INSERT [xAttachmentType] OFF"
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
         Using sqCmd As New SqlCommand(strCmd, scConnection)
@@ -102,8 +102,8 @@ Partial Friend NotInheritable Class clsDbxAttachmentType
   ''' </summary>
   Friend Shared Sub InsertManualKeys(drRow As clsDbxAttachmentType.clsDrxAttachmentType)
     Try
-      Dim strCmd As String = "INSERT INTO [xAttachmentType] ([AttachmentTypeID], [AttachmentTypeDescription]) " & _
-                              "VALUES (@AttachmentTypeID, @AttachmentTypeDescription)"
+      Dim strCmd As String = "SET IDENTITY_INSERT [xAttachmentType] ON; INSERT INTO [xAttachmentType] ([AttachmentTypeID], [AttachmentTypeDescription]) " & _
+                              "VALUES (@AttachmentTypeID, @AttachmentTypeDescription); SET IDENTITY_INSERT [xAttachmentType] OFF"
       Using scConnection As New SqlConnection(g_strConnectionString)
         scConnection.Open()
         Using sqCmd As New SqlCommand(strCmd, scConnection)

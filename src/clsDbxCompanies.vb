@@ -155,9 +155,9 @@ Partial Friend NotInheritable Class clsDbxCompanies
     End Function
 
     ''' <summary>
-    ''' Inserts with a CompanyID chosen by the caller and returns nothing. If CompanyID is an
-    ''' identity column, SQL Server rejects an explicit value unless IDENTITY_INSERT is ON for
-    ''' xCompanies in this session. This overload opens a fresh connection and does not set it.
+    ''' Inserts with a CompanyID chosen by the caller and returns nothing. CompanyID is an
+    ''' identity column, so the statement itself switches IDENTITY_INSERT ON for xCompanies
+    ''' around the insert on the fresh connection this overload opens.
     ''' </summary>
     Friend Overloads Shared Sub Insert( _
                 ByVal lngCompanyID As Long, _
@@ -187,9 +187,9 @@ Partial Friend NotInheritable Class clsDbxCompanies
         Try
             ' CompanyID is in the column list here, unlike the overloads that return a generated
             ' ID.
-            Dim strSql As String = "INSERT INTO [xCompanies] " & _
+            Dim strSql As String = "SET IDENTITY_INSERT [xCompanies] ON; INSERT INTO [xCompanies] " & _
                     "([CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite]) VALUES " & _
-                    "(@CompanyID, @CompanyCode, @CompanyName, @CompanyABN, @CompanyDate, @CompanyIsActive, @CompanyNote, @CompanyTypeID, @CompanyWebsite)"
+                    "(@CompanyID, @CompanyCode, @CompanyName, @CompanyABN, @CompanyDate, @CompanyIsActive, @CompanyNote, @CompanyTypeID, @CompanyWebsite); SET IDENTITY_INSERT [xCompanies] OFF"
 
             Using cnConnection As New SqlConnection(g_strConnectionString)
                 cnConnection.Open()
@@ -289,8 +289,8 @@ Partial Friend NotInheritable Class clsDbxCompanies
     End Sub
 
     ''' <summary>
-    ''' Inserts every value in drRow, including its CompanyID, and writes nothing back. The same
-    ''' IDENTITY_INSERT rule as the explicit-ID Insert applies when CompanyID is an identity column.
+    ''' Inserts every value in drRow, including its CompanyID, and writes nothing back. As in the
+    ''' explicit-ID Insert, the statement switches IDENTITY_INSERT on and off around the insert.
     ''' </summary>
     Friend Shared Sub InsertManualKeys(ByVal drRow As clsDrxCompanies)
 
@@ -305,9 +305,9 @@ Partial Friend NotInheritable Class clsDbxCompanies
         '               one is an Identity and one is not. 
         ' ----------------------------------------------------------------
         Try
-            Dim strSql As String = "INSERT INTO [xCompanies] " & _
+            Dim strSql As String = "SET IDENTITY_INSERT [xCompanies] ON; INSERT INTO [xCompanies] " & _
                 "([CompanyID], [CompanyCode], [CompanyName], [CompanyABN], [CompanyDate], [CompanyIsActive], [CompanyNote], [CompanyTypeID], [CompanyWebsite]) VALUES " & _
-                "(@CompanyID, @CompanyCode, @CompanyName, @CompanyABN, @CompanyDate, @CompanyIsActive, @CompanyNote, @CompanyTypeID, @CompanyWebsite)"
+                "(@CompanyID, @CompanyCode, @CompanyName, @CompanyABN, @CompanyDate, @CompanyIsActive, @CompanyNote, @CompanyTypeID, @CompanyWebsite); SET IDENTITY_INSERT [xCompanies] OFF"
 
             Using cnConnection As New SqlConnection(g_strConnectionString)
                 cnConnection.Open()

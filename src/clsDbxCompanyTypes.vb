@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 		' The caller supplies the key, and nothing is read back.
 		Try
 
-			Const strSQL As String = "INSERT INTO [xCompanyTypes] ([CompanyTypeID], [CompanyTypeName], [CompanyTypeShow]) VALUES (@CompanyTypeID, @CompanyTypeName, @CompanyTypeShow)"
+			Const strSQL As String = "SET IDENTITY_INSERT [xCompanyTypes] ON; INSERT INTO [xCompanyTypes] ([CompanyTypeID], [CompanyTypeName], [CompanyTypeShow]) VALUES (@CompanyTypeID, @CompanyTypeName, @CompanyTypeShow); SET IDENTITY_INSERT [xCompanyTypes] OFF"
 
 			Using scConnection As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbxCompanyTypes
 		' CompanyTypeID is also taken from the row, so the row must already carry its key.
 		Try
 
-			Const strSQL As String = "INSERT INTO [xCompanyTypes] ([CompanyTypeID], [CompanyTypeName], [CompanyTypeShow]) VALUES (@CompanyTypeID, @CompanyTypeName, @CompanyTypeShow)"
+			Const strSQL As String = "SET IDENTITY_INSERT [xCompanyTypes] ON; INSERT INTO [xCompanyTypes] ([CompanyTypeID], [CompanyTypeName], [CompanyTypeShow]) VALUES (@CompanyTypeID, @CompanyTypeName, @CompanyTypeShow); SET IDENTITY_INSERT [xCompanyTypes] OFF"
 
 			Using scConnection As New System.Data.SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()

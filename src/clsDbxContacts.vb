@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 
             ' This is the same statement as the generated-key form, with ContactID added as the
             ' first column and the first placeholder.
-            strSQL = "INSERT INTO [xContacts] " & _
+            strSQL = "SET IDENTITY_INSERT [xContacts] ON; INSERT INTO [xContacts] " & _
                                 "(" & _
                                    "[ContactID]" & _
                                 ", [ContactCode]" & _
@@ -270,7 +270,7 @@ Partial Friend NotInheritable Class clsDbxContacts
                                 ", @CompanyID" & _
                                 ", @DepartmentID" & _
                                 ", @ContactPicture" & _
-                                ")"
+                                "); SET IDENTITY_INSERT [xContacts] OFF"
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -441,7 +441,7 @@ Partial Friend NotInheritable Class clsDbxContacts
 
             ' This is the same statement as the supplied-key Insert sub, with ContactID first in
             ' both lists.
-            strSQL = "INSERT INTO [xContacts] " & _
+            strSQL = "SET IDENTITY_INSERT [xContacts] ON; INSERT INTO [xContacts] " & _
                                 "(" & _
                                    "[ContactID]" & _
                                 ", [ContactCode]" & _
@@ -480,7 +480,7 @@ Partial Friend NotInheritable Class clsDbxContacts
                                 ", @CompanyID" & _
                                 ", @DepartmentID" & _
                                 ", @ContactPicture" & _
-                                ")"
+                                "); SET IDENTITY_INSERT [xContacts] OFF"
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()

@@ -144,8 +144,8 @@ Partial Friend NotInheritable Class clsDbxCountries
 
       ' Create query.
       Const strQuery As String = _
-          "INSERT INTO [xCountries] ([CountryID], [CountryName], [CountryCode]) " & _
-          "VALUES (@CountryID, @CountryName, @CountryCode)"
+          "SET IDENTITY_INSERT [xCountries] ON; INSERT INTO [xCountries] ([CountryID], [CountryName], [CountryCode]) " & _
+          "VALUES (@CountryID, @CountryName, @CountryCode); SET IDENTITY_INSERT [xCountries] OFF"
 
       ' Connect to database.
       Using scConnection As New SqlConnection(g_strConnectionString)
@@ -289,8 +289,8 @@ Partial Friend NotInheritable Class clsDbxCountries
 
       ' Create query.
       Const strQuery As String = _
-          "INSERT INTO [xCountries] ([CountryID], [CountryName], [CountryCode]) " & _
-          "VALUES (@CountryID, @CountryName, @CountryCode)"
+          "SET IDENTITY_INSERT [xCountries] ON; INSERT INTO [xCountries] ([CountryID], [CountryName], [CountryCode]) " & _
+          "VALUES (@CountryID, @CountryName, @CountryCode); SET IDENTITY_INSERT [xCountries] OFF"
 
       ' Connect to database.
       Using scConnection As New SqlConnection(g_strConnectionString)

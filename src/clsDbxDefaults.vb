@@ -108,13 +108,12 @@ Partial Friend NotInheritable Class clsDbxDefaults
 
 		Try
 
-			' This overload writes DefaultID explicitly and returns nothing. If DefaultID is an
-			' identity column, the server rejects an explicit value unless IDENTITY_INSERT is ON
-			' for xDefaults in the same session. Because this method opens its own connection, a
-			' caller can't set that for it.
+			' This overload writes DefaultID explicitly and returns nothing. DefaultID is an
+			' identity column and this method opens its own connection, so the statement itself
+			' switches IDENTITY_INSERT ON for xDefaults around the insert.
 			Const ksSql As String _
-			 = "INSERT INTO [xDefaults] ([DefaultID], [DefaultKey], [DefaultValue]) " _
-			 & "VALUES (@DefaultID, @DefaultKey, @DefaultValue)"
+			 = "SET IDENTITY_INSERT [xDefaults] ON; INSERT INTO [xDefaults] ([DefaultID], [DefaultKey], [DefaultValue]) " _
+			 & "VALUES (@DefaultID, @DefaultKey, @DefaultValue); SET IDENTITY_INSERT [xDefaults] OFF"
 
 			Using _
 			 scConnection As New SqlConnection(g_strConnectionString)
@@ -226,8 +225,8 @@ Partial Friend NotInheritable Class clsDbxDefaults
 			' Same explicit-ID rules as the Insert that takes lngDefaultID, with the ID read from
 			' the row.
 			Const ksSql As String _
-			 = "INSERT INTO [xDefaults] ([DefaultID], [DefaultKey], [DefaultValue]) " _
-			 & "VALUES (@DefaultID, @DefaultKey, @DefaultValue)"
+			 = "SET IDENTITY_INSERT [xDefaults] ON; INSERT INTO [xDefaults] ([DefaultID], [DefaultKey], [DefaultValue]) " _
+			 & "VALUES (@DefaultID, @DefaultKey, @DefaultValue); SET IDENTITY_INSERT [xDefaults] OFF"
 
 			Using _
 			 scConnection As New SqlConnection(g_strConnectionString)

@@ -68,8 +68,8 @@ Partial Friend NotInheritable Class clsDbxDepartment
 				ByVal strDepartmentName As String _
 			)
 		Try
-			Dim strSql As String = "INSERT INTO [xDepartment] ([DepartmentID], [DepartmentCode], [DepartmentName]) " & _
-				"VALUES (@DepartmentID, @DepartmentCode, @DepartmentName)"
+			Dim strSql As String = "SET IDENTITY_INSERT [xDepartment] ON; INSERT INTO [xDepartment] ([DepartmentID], [DepartmentCode], [DepartmentName]) " & _
+				"VALUES (@DepartmentID, @DepartmentCode, @DepartmentName); SET IDENTITY_INSERT [xDepartment] OFF"
 			Using scConn As New SqlConnection(g_strConnectionString)
 				scConn.Open()
 				Using scComm As New SqlCommand(strSql, scConn)
@@ -127,8 +127,8 @@ Partial Friend NotInheritable Class clsDbxDepartment
 	''' </summary>
 	Friend Shared Sub InsertManualKeys(ByVal drRow As clsDrxDepartment)
 		Try
-			Dim strSql As String = "INSERT INTO [xDepartment] ([DepartmentID], [DepartmentCode], [DepartmentName]) " & _
-				"VALUES (@DepartmentID, @DepartmentCode, @DepartmentName)"
+			Dim strSql As String = "SET IDENTITY_INSERT [xDepartment] ON; INSERT INTO [xDepartment] ([DepartmentID], [DepartmentCode], [DepartmentName]) " & _
+				"VALUES (@DepartmentID, @DepartmentCode, @DepartmentName); SET IDENTITY_INSERT [xDepartment] OFF"
 			Using scConn As New SqlConnection(g_strConnectionString)
 				scConn.Open()
 				Using scComm As New SqlCommand(strSql, scConn)

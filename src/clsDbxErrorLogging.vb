@@ -103,8 +103,8 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
 
         Try
 
-            Const strSql As String = "INSERT INTO [xErrorLogging] ([LogId], [LogDescription], [LogDate], [LogUser]) " &
-                                     "VALUES (@LogId, @LogDescription, @LogDate, @LogUser)"
+            Const strSql As String = "SET IDENTITY_INSERT [xErrorLogging] ON; INSERT INTO [xErrorLogging] ([LogId], [LogDescription], [LogDate], [LogUser]) " &
+                                     "VALUES (@LogId, @LogDescription, @LogDate, @LogUser); SET IDENTITY_INSERT [xErrorLogging] OFF"
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -186,8 +186,8 @@ Partial Friend NotInheritable Class clsDbxErrorLogging
 
         Try
 
-            Const strSql As String = "INSERT INTO [xErrorLogging] ([LogId], [LogDescription], [LogDate], [LogUser]) " &
-                                     "VALUES (@LogId, @LogDescription, @LogDate, @LogUser)"
+            Const strSql As String = "SET IDENTITY_INSERT [xErrorLogging] ON; INSERT INTO [xErrorLogging] ([LogId], [LogDescription], [LogDate], [LogUser]) " &
+                                     "VALUES (@LogId, @LogDescription, @LogDate, @LogUser); SET IDENTITY_INSERT [xErrorLogging] OFF"
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()

@@ -92,9 +92,9 @@ Partial Friend NotInheritable Class clsDbxPostcodes
     Friend Shared Sub Insert(ByVal lngPostcodeID As Long, _
             ByVal strPostcodeNumber As String)
         '   Create the insert statement.
-        Const strSqlCommand As String = "INSERT INTO [xPostcodes] " & _
+        Const strSqlCommand As String = "SET IDENTITY_INSERT [xPostcodes] ON; INSERT INTO [xPostcodes] " & _
                 "([PostcodeID], [PostcodeNumber]) " & _
-                "VALUES (@PostcodeID, @PostcodeNumber)"
+                "VALUES (@PostcodeID, @PostcodeNumber); SET IDENTITY_INSERT [xPostcodes] OFF"
 
         Try
             '   Create and open the Sql connection.
@@ -186,9 +186,9 @@ Partial Friend NotInheritable Class clsDbxPostcodes
     ''' </summary>
     Friend Shared Sub InsertManualKeys(ByVal drRow As clsDrxPostcodes)
         '   Create the insert statement.
-        Const strSqlCommand As String = "INSERT INTO [xPostcodes] " & _
+        Const strSqlCommand As String = "SET IDENTITY_INSERT [xPostcodes] ON; INSERT INTO [xPostcodes] " & _
                 "([PostcodeID], [PostcodeNumber]) " & _
-                "VALUES (@PostcodeID, @PostcodeNumber)"
+                "VALUES (@PostcodeID, @PostcodeNumber); SET IDENTITY_INSERT [xPostcodes] OFF"
 
         Try
             '   Create and open the Sql connection.

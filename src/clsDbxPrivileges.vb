@@ -78,9 +78,9 @@ Partial Friend NotInheritable Class clsDbxPrivileges
 		Dim strInsert As String
 
 		Try
-			strInsert = "INSERT INTO [xPrivileges] ([PrivilegeID], " & _
+			strInsert = "SET IDENTITY_INSERT [xPrivileges] ON; INSERT INTO [xPrivileges] ([PrivilegeID], " & _
 			 "[PrivilegeLevel], [PrivilegeDescription]) VALUES (@PrivilegeID, " & _
-			 "@PrivilegeLevel, @PrivilegeDescription)"
+			 "@PrivilegeLevel, @PrivilegeDescription); SET IDENTITY_INSERT [xPrivileges] OFF"
 			Using conxMain As New SqlConnection(g_strConnectionString)
 				conxMain.Open()
 				Using cmdInsert As New SqlCommand(strInsert, conxMain)
@@ -152,9 +152,9 @@ Partial Friend NotInheritable Class clsDbxPrivileges
 		Dim strInsert As String
 
 		Try
-			strInsert = "INSERT INTO [xPrivileges] ([PrivilegeID], " & _
+			strInsert = "SET IDENTITY_INSERT [xPrivileges] ON; INSERT INTO [xPrivileges] ([PrivilegeID], " & _
 			 "[PrivilegeLevel], [PrivilegeDescription]) VALUES (@PrivilegeID, " & _
-			 "@PrivilegeLevel, @PrivilegeDescription)"
+			 "@PrivilegeLevel, @PrivilegeDescription); SET IDENTITY_INSERT [xPrivileges] OFF"
 			Using conxMain As New SqlConnection(g_strConnectionString)
 				conxMain.Open()
 				Using cmdInsert As New SqlCommand(strInsert, conxMain)

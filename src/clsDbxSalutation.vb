@@ -94,7 +94,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
             Dim strSQLcommand As String
 
             'Insert the new record
-            strSQLcommand = "INSERT INTO [xSalutation] ([SalutationID], [SalutationName]) VALUES (@SalutationID, @SalutationName)"
+            strSQLcommand = "SET IDENTITY_INSERT [xSalutation] ON; INSERT INTO [xSalutation] ([SalutationID], [SalutationName]) VALUES (@SalutationID, @SalutationName); SET IDENTITY_INSERT [xSalutation] OFF"
 
             'Create connection and command
             'These objects will be cleaned up when the using block completes
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class clsDbxSalutation
             Dim strSQLcommand As String
 
             'Insert the new record
-            strSQLcommand = "INSERT INTO [xSalutation] ([SalutationID], [SalutationName]) VALUES (@SalutationID, @SalutationName)"
+            strSQLcommand = "SET IDENTITY_INSERT [xSalutation] ON; INSERT INTO [xSalutation] ([SalutationID], [SalutationName]) VALUES (@SalutationID, @SalutationName); SET IDENTITY_INSERT [xSalutation] OFF"
 
             'Create connection and command
             'These objects will be cleaned up when the using block completes

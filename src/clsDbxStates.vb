@@ -74,8 +74,8 @@ Partial Friend NotInheritable Class clsDbxStates
         Try
 
             Const strSQL As String = _
-                "INSERT INTO [xStates] ([StateID], [StateName]) " & _
-                "VALUES (@StateID, @StateName)"
+                "SET IDENTITY_INSERT [xStates] ON; INSERT INTO [xStates] ([StateID], [StateName]) " & _
+                "VALUES (@StateID, @StateName); SET IDENTITY_INSERT [xStates] OFF"
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()
@@ -148,8 +148,8 @@ Partial Friend NotInheritable Class clsDbxStates
         Try
 
             Const strSQL As String = _
-                "INSERT INTO [xStates] ([StateID], [StateName]) " & _
-                "VALUES (@StateID, @StateName)"
+                "SET IDENTITY_INSERT [xStates] ON; INSERT INTO [xStates] ([StateID], [StateName]) " & _
+                "VALUES (@StateID, @StateName); SET IDENTITY_INSERT [xStates] OFF"
 
             Using scConnection As New SqlConnection(g_strConnectionString)
                 scConnection.Open()

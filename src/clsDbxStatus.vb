@@ -88,10 +88,9 @@ Partial Friend NotInheritable Class clsDbxStatus
 
 		Try
 
-			' An explicit StatusID is accepted only if the column takes explicit values. If
-			' StatusID is an identity column, SQL Server rejects it unless IDENTITY_INSERT is ON
-			' for xStatus in this session, and this method does not set it.
-			Const strSql As String = "INSERT INTO [xStatus] ([StatusID], [StatusName]) VALUES (@StatusID, @StatusName)"
+			' StatusID is an identity column, so the statement itself switches IDENTITY_INSERT
+			' ON for xStatus around the insert of the explicit value.
+			Const strSql As String = "SET IDENTITY_INSERT [xStatus] ON; INSERT INTO [xStatus] ([StatusID], [StatusName]) VALUES (@StatusID, @StatusName); SET IDENTITY_INSERT [xStatus] OFF"
 
 			Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()
@@ -175,10 +174,9 @@ Partial Friend NotInheritable Class clsDbxStatus
 
 		Try
 
-			' The same rule for an explicit StatusID applies here. If StatusID is an identity
-			' column, IDENTITY_INSERT must be ON for xStatus in this session, and this method does
-			' not set it.
-			Const strSql As String = "INSERT INTO [xStatus] ([StatusID], [StatusName]) VALUES (@StatusID, @StatusName)"
+			' As above, the statement switches IDENTITY_INSERT on for xStatus around the insert
+			' of the row's explicit StatusID.
+			Const strSql As String = "SET IDENTITY_INSERT [xStatus] ON; INSERT INTO [xStatus] ([StatusID], [StatusName]) VALUES (@StatusID, @StatusName); SET IDENTITY_INSERT [xStatus] OFF"
 
 			Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
 				scConnection.Open()

@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 
         Try
 
-            Dim strSQL As String = "INSERT INTO [xSuburbs] ([SuburbID], [SuburbName]) VALUES (@SuburbID, @SuburbName)"
+            Dim strSQL As String = "SET IDENTITY_INSERT [xSuburbs] ON; INSERT INTO [xSuburbs] ([SuburbID], [SuburbName]) VALUES (@SuburbID, @SuburbName); SET IDENTITY_INSERT [xSuburbs] OFF"
 
             Using cn As New SqlClient.SqlConnection(g_strConnectionString)
 
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbxSuburbs
 
         Try
 
-            Dim strSQL As String = "INSERT INTO [xSuburbs] ([SuburbID], [SuburbName]) VALUES (@SuburbID, @SuburbName)"
+            Dim strSQL As String = "SET IDENTITY_INSERT [xSuburbs] ON; INSERT INTO [xSuburbs] ([SuburbID], [SuburbName]) VALUES (@SuburbID, @SuburbName); SET IDENTITY_INSERT [xSuburbs] OFF"
 
             Using cn As New SqlClient.SqlConnection(g_strConnectionString)
 

@@ -121,7 +121,7 @@ Partial Friend NotInheritable Class clsDbxUsers
             ' UserID is taken from the caller here instead of being generated, so there is no
             ' identity value to read back and nothing is returned.
             Dim strInsert As String = _
-                   "INSERT" & _
+                   "SET IDENTITY_INSERT [xUsers] ON; INSERT" & _
                    " INTO [xUsers] (" & _
                        "[UserID], " & _
                        "[UserName], " & _
@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class clsDbxUsers
                        "@UserPassword, " & _
                        "@UserIsActive, " & _
                        "@PrivilegeID" & _
-                   ")"
+                   "); SET IDENTITY_INSERT [xUsers] OFF"
             Using cnConnection As New SqlConnection(g_strConnectionString)
 
                 cnConnection.Open()
@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class clsDbxUsers
         Try
 
             Dim strInsert As String = _
-                   "INSERT" & _
+                   "SET IDENTITY_INSERT [xUsers] ON; INSERT" & _
                    " INTO [xUsers] (" & _
                        "[UserID], " & _
                        "[UserName], " & _
@@ -255,7 +255,7 @@ Partial Friend NotInheritable Class clsDbxUsers
                        "@UserPassword, " & _
                        "@UserIsActive, " & _
                        "@PrivilegeID" & _
-                   ")"
+                   "); SET IDENTITY_INSERT [xUsers] OFF"
             Using cnConnection As New SqlConnection(g_strConnectionString)
 
                 cnConnection.Open()
