@@ -11,6 +11,7 @@ Public Class SQLHelper
             connection.Open()
             Using cmd As New SqlClient.SqlCommand(strSql, connection)
 
+                cmd.CommandType = cmdType
                 cmd.Parameters.AddRange(cmdParms)
 
                 Return cmd.ExecuteNonQuery()
