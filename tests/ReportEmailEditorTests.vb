@@ -228,6 +228,41 @@ Public Class ReportEmailEditorTests
         Assert.Single(dsFound.Tables(0).Rows.Cast(Of DataRow)().Where(Function(r) CStr(r("QuoteNo")) = qiIDs.QuoteNo))
     End Sub
 
+    <Fact>
+    Public Sub ReportPageOpenShowsItsReport()
+        ' The date-range report pages (conversion timeframe, quote by employee, referral, forecast) share this path:
+        ' Open sets the report and period, then shows the viewer.
+        BesideApp("rptTimeframeReport.rpt")
+        BesideApp("Company Logo.png")
+        SetConfiguration("GST", "10")
+        Dim strShown As String = Nothing
+        Dim swWait As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
+        Using tmrWatch As New Timer With {.Interval = 50}
+            ' Records the viewer's text and closes whatever modal form is up (the viewer, or a message box after
+            ' 10 s), so the click's ShowDialog returns.
+            AddHandler tmrWatch.Tick,
+                Sub()
+                    For Each frmOpen As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                        If TypeOf frmOpen Is frmReportViewer AndAlso frmOpen.Visible Then
+                            strShown = DirectCast(frmOpen, frmReportViewer).crvReport.ReportText
+                            frmOpen.Close()
+                        ElseIf frmOpen.Modal AndAlso swWait.Elapsed.TotalSeconds > 10 Then
+                            frmOpen.Close()
+                        End If
+                    Next
+                End Sub
+            tmrWatch.Start()
+            Using frmReport As New frmReportConversionTimeframe()
+                frmReport.Show()
+                Application.DoEvents()
+                AllControls(frmReport.UltraExplorerBar1).OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                frmReport.Close()
+            End Using
+        End Using
+        Assert.NotNull(strShown)
+        Assert.StartsWith("rptTimeframeReport", strShown)
+    End Sub
+
 #End Region
 
 #Region " E-mail "
