@@ -113,6 +113,12 @@ Public Class frmReportForecast
                     g_dStartDate = Format(dtPkStartDate.Value, "yyyy-MM-dd 00:00:00")
                     g_dEndDate = Format(dtPkEndDate.Value, "yyyy-MM-dd 23:59:59")
 
+                    ' The viewer loads the report named by g_strReportFileName and fills it for the
+                    ' period (clsGeneralMethods.LoadReportDocument).
+                    Using frmViewer As New frmReportViewer(-1, g_strReportFileName)
+                        frmViewer.ShowDialog()
+                    End Using
+
             End Select
 
         Catch ex As Exception

@@ -65,6 +65,12 @@ Public Class frmReportQuoteByEmployee
                         g_strEmployeeFirstName = cboEmployee.Text
                     End If
 
+                    ' The viewer loads the report named by g_strReportFileName and fills it for the
+                    ' period (clsGeneralMethods.LoadReportDocument).
+                    Using frmViewer As New frmReportViewer(-1, g_strReportFileName)
+                        frmViewer.ShowDialog()
+                    End Using
+
             End Select
         Catch ex As Exception
             ExceptionHandler(ex)

@@ -13,6 +13,12 @@ Public Class frmReportReferral
                     ' 23:59:59 keeps the whole last day inside the range.
                     g_dEndDate = CDate(Format(dtPkEndDate.Value, "yyyy-MM-dd 23:59:59"))
 
+                    ' The viewer loads the report named by g_strReportFileName and fills it for the
+                    ' period (clsGeneralMethods.LoadReportDocument).
+                    Using frmViewer As New frmReportViewer(-1, g_strReportFileName)
+                        frmViewer.ShowDialog()
+                    End Using
+
             End Select
         Catch ex As Exception
             ExceptionHandler(ex)
