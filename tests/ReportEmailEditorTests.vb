@@ -236,18 +236,17 @@ Public Class ReportEmailEditorTests
         BesideApp("Company Logo.png")
         SetConfiguration("GST", "10")
         Dim strShown As String = Nothing
-        Dim swWait As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
         Using tmrWatch As New Timer With {.Interval = 50}
-            ' Records the viewer's text and closes whatever modal form is up (the viewer, or a message box after
-            ' 10 s), so the click's ShowDialog returns.
+            ' Records the viewer's text and closes it, so the click's ShowDialog returns; an error's message box is
+            ' answered OK (Cancel would end the run).
             AddHandler tmrWatch.Tick,
                 Sub()
                     For Each frmOpen As Form In Application.OpenForms.Cast(Of Form)().ToList()
                         If TypeOf frmOpen Is frmReportViewer AndAlso frmOpen.Visible Then
                             strShown = DirectCast(frmOpen, frmReportViewer).crvReport.ReportText
                             frmOpen.Close()
-                        ElseIf frmOpen.Modal AndAlso swWait.Elapsed.TotalSeconds > 10 Then
-                            frmOpen.Close()
+                        ElseIf frmOpen.Text = "Application Error!" Then
+                            AllControls(frmOpen).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
                         End If
                     Next
                 End Sub
