@@ -231,9 +231,12 @@ Public Class ReportEmailEditorTests
     <Fact>
     Public Sub ReportPageOpenShowsItsReport()
         ' The date-range report pages (conversion timeframe, quote by employee, referral, forecast) share this path:
-        ' Open sets the report and period, then shows the viewer.
-        BesideApp("rptTimeframeReport.rpt")
+        ' Open sets the report and period, then shows the viewer. Here the employee list keeps its first choice, all
+        ' employees.
+        BesideApp("rptQuoteByEmployee.rpt")
         BesideApp("Company Logo.png")
+        Dim qiIDs As QuoteIDs = AddQuote()
+        Insert("qUserContact", "UserID", Insert("xUsers", "UserName", Unique("u"), "UserPassword", "x", "UserIsActive", True, "PrivilegeID", 1L), "ContactID", qiIDs.EmployeeContactID)
         SetConfiguration("GST", "10")
         Dim strShown As String = Nothing
         Using tmrWatch As New Timer With {.Interval = 50}
@@ -251,7 +254,7 @@ Public Class ReportEmailEditorTests
                     Next
                 End Sub
             tmrWatch.Start()
-            Using frmReport As New frmReportConversionTimeframe()
+            Using frmReport As New frmReportQuoteByEmployee()
                 frmReport.Show()
                 Application.DoEvents()
                 AllControls(frmReport.UltraExplorerBar1).OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
@@ -259,7 +262,7 @@ Public Class ReportEmailEditorTests
             End Using
         End Using
         Assert.NotNull(strShown)
-        Assert.StartsWith("rptTimeframeReport", strShown)
+        Assert.StartsWith("rptQuoteByEmployee", strShown)
     End Sub
 
 #End Region

@@ -92,6 +92,11 @@ Namespace Infragistics.Win.UltraWinGrid
                     ShowSelection()
                     RaiseEvent RowSelected(Me, New RowSelectedEventArgs())
                 End If
+            ElseIf Text.Length > 0 Then
+                ' Text set before the data came picks the row that shows it, as typed text does.
+                For Each r As UltraGridRow In m_core.Rows
+                    If String.Equals(DisplayText(r), Text, StringComparison.OrdinalIgnoreCase) Then SelectRow(r, Nothing) : Exit For
+                Next
             End If
         End Sub
 
