@@ -386,7 +386,8 @@ Public Class CatalogueTests
                 Sub(d)
                     OnDialog(Of frmPrivilegeEdit)(
                         Sub(q)
-                            q.txtPrivilegeLevel.Text = "7"
+                            ' A level no other privilege has, as two privileges can't share one.
+                            q.txtPrivilegeLevel.Text = CStr(Scalar("SELECT MAX([PrivilegeLevel]) + 1 FROM [xPrivileges]"))
                             q.txtPrivilegeDescription.Text = strPrivilege
                             q.btnSaveExit.PerformClick()
                         End Sub)
