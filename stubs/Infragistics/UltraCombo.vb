@@ -94,9 +94,8 @@ Namespace Infragistics.Win.UltraWinGrid
                 End If
             ElseIf Text.Length > 0 Then
                 ' Text set before the data came picks the row that shows it, as typed text does.
-                For Each r As UltraGridRow In m_core.Rows
-                    If String.Equals(DisplayText(r), Text, StringComparison.OrdinalIgnoreCase) Then SelectRow(r, Nothing) : Exit For
-                Next
+                Dim match As UltraGridRow = FindRowByText(Text)
+                If match IsNot Nothing Then SelectRow(match, Nothing)
             End If
         End Sub
 
@@ -240,6 +239,14 @@ Namespace Infragistics.Win.UltraWinGrid
             Return Nothing
         End Function
 
+        ''' <summary>The first row whose shown text is this text (case ignored); Nothing when none is.</summary>
+        Private Function FindRowByText(ByVal strText As String) As UltraGridRow
+            For Each r As UltraGridRow In m_core.Rows
+                If String.Equals(DisplayText(r), strText, StringComparison.OrdinalIgnoreCase) Then Return r
+            Next
+            Return Nothing
+        End Function
+
         Private ReadOnly Property ActiveRowInternal As UltraGridRow Implements IGridOwner.ActiveRowInternal
             Get
                 Return SelectedRow
@@ -346,9 +353,7 @@ Namespace Infragistics.Win.UltraWinGrid
             If SelectedIndex >= 0 AndAlso String.Equals(Items(SelectedIndex).ToString(), Text, StringComparison.OrdinalIgnoreCase) Then
                 match = DirectCast(Items(SelectedIndex), Entry).Row
             ElseIf Text.Length > 0 Then
-                For Each r As UltraGridRow In m_core.Rows
-                    If String.Equals(DisplayText(r), Text, StringComparison.OrdinalIgnoreCase) Then match = r : Exit For
-                Next
+                match = FindRowByText(Text)
             End If
             If match IsNot m_selectedRow Then
                 m_selectedRow = match
