@@ -239,17 +239,15 @@ Public Class ReportEmailEditorTests
         Insert("qUserContact", "UserID", Insert("xUsers", "UserName", Unique("u"), "UserPassword", "x", "UserIsActive", True, "PrivilegeID", 1L), "ContactID", qiIDs.EmployeeContactID)
         SetConfiguration("GST", "10")
         Dim strShown As String = Nothing
-        Using tmrWatch As New Timer With {.Interval = 50}
-            ' Records the viewer's text and closes it, so the click's ShowDialog returns; an error's message box is
-            ' answered OK (Cancel would end the run).
+        ' An error's message box is answered OK (Cancel would end the run).
+        Using tmrWatch As New Timer With {.Interval = 50}, tmrAnswer As Timer = AnswerMessageBox("Application Error!", "OK")
+            ' Records the viewer's text and closes it, so the click's ShowDialog returns.
             AddHandler tmrWatch.Tick,
                 Sub()
                     For Each frmOpen As Form In Application.OpenForms.Cast(Of Form)().ToList()
                         If TypeOf frmOpen Is frmReportViewer AndAlso frmOpen.Visible Then
                             strShown = DirectCast(frmOpen, frmReportViewer).crvReport.ReportText
                             frmOpen.Close()
-                        ElseIf frmOpen.Text = "Application Error!" Then
-                            AllControls(frmOpen).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
                         End If
                     Next
                 End Sub

@@ -59,25 +59,6 @@ Public Class SettingsTests
         Throw New InvalidOperationException("No tool """ & strCaption & """ on " & frm.Name)
     End Sub
 
-    ''' <summary>Answers the next message box with this caption by clicking its button, as the user does.</summary>
-    Private Shared Function AnswerMessageBox(ByVal strCaption As String, ByVal strButton As String) As Timer
-        Dim tmrAnswer As New Timer With {.Interval = 200}
-        AddHandler tmrAnswer.Tick,
-            Sub()
-                For Each frmOpen As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If frmOpen.Text <> strCaption Then Continue For
-                    Dim btnAnswer = AllControls(frmOpen).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = strButton)
-                    If btnAnswer IsNot Nothing Then
-                        tmrAnswer.Stop()
-                        btnAnswer.PerformClick()
-                        Return
-                    End If
-                Next
-            End Sub
-        tmrAnswer.Start()
-        Return tmrAnswer
-    End Function
-
     ''' <summary>The start's LoadConfigurations (mdlStartUp), which reads g_AppSettings into the globals.</summary>
     Private Shared Sub StartLoadConfigurations()
         GetType(clsSettings).Assembly.GetType("mdlStartUp").GetMethod("LoadConfigurations", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)

@@ -1,5 +1,5 @@
 ' Helpers the test classes share: a scalar query on a database of the SQL Server stand-in, a unique name for
-' rows a test adds, every control of a form, and the settings file the program uses.
+' rows a test adds, every control of a form, the settings file the program uses, and the answer to a message box.
 Imports System.Data.SqlClient
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -32,6 +32,25 @@ Friend Module TestHelpers
     ''' <summary>The settings file the program uses, asked of clsSettings itself.</summary>
     Friend Function SettingsFilePath() As String
         Return CStr(GetType(clsSettings).GetProperty("SettingsFile", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing, Nothing))
+    End Function
+
+    ''' <summary>Answers the next message box with this caption by clicking its button, as the user does.</summary>
+    Friend Function AnswerMessageBox(ByVal strCaption As String, ByVal strButton As String) As Timer
+        Dim tmrAnswer As New Timer With {.Interval = 200}
+        AddHandler tmrAnswer.Tick,
+            Sub()
+                For Each frmOpen As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If frmOpen.Text <> strCaption Then Continue For
+                    Dim btnAnswer = AllControls(frmOpen).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = strButton)
+                    If btnAnswer IsNot Nothing Then
+                        tmrAnswer.Stop()
+                        btnAnswer.PerformClick()
+                        Return
+                    End If
+                Next
+            End Sub
+        tmrAnswer.Start()
+        Return tmrAnswer
     End Function
 
 End Module
