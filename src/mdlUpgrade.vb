@@ -418,9 +418,10 @@ Public Class UpgradeField
                     ' default.
                     If CDbl(Precision) <> CInt(drColDef("precision")) Or Scale <> CInt(drColDef("scale")) Then Return False
                 Case SqlDbType.Char, SqlDbType.VarChar, SqlDbType.Binary, SqlDbType.VarBinary, SqlDbType.NChar, SqlDbType.NVarChar
-                    ' size is CHARACTER_MAXIMUM_LENGTH, so NVARCHAR(50) compares as 50. These
-                    ' types need a numeric Precision, because CDbl throws on an empty string.
-                    If CDbl(Precision) <> CInt(drColDef("size")) Then Return False
+                    ' size is CHARACTER_MAXIMUM_LENGTH, so NVARCHAR(50) compares as 50 and a MAX
+                    ' Precision as -1. Otherwise these types need a numeric Precision, because CDbl
+                    ' throws on an empty string.
+                    If If(UCase(Precision) = "MAX", -1, CDbl(Precision)) <> CInt(drColDef("size")) Then Return False
             End Select
         End If
         'If it's not nullable, don't check is it is or not => End of test.

@@ -173,6 +173,25 @@ Public Class DatabaseTests
         Assert.Equal(1, CInt(Scalar(strConnection, "SELECT COUNT(*) FROM [xDBVersion]")))
     End Sub
 
+    <Fact>
+    Public Sub UpgradeKeepsAnExistingMaxLengthField()
+        Dim strDatabase As String = Unique("UpgradeMax_")
+        m_fixture.CreateDatabase(strDatabase, True)
+        Dim strConnection As String = m_fixture.ConnectionStringFor(strDatabase)
+        Execute(strConnection, "CREATE TABLE [tNote] ([Note] NVARCHAR(MAX) NULL)")
+        Execute(strConnection, "INSERT INTO [tNote] ([Note]) VALUES ('kept')")
+        Dim udProgram As UpgradeDatabase = GetUpgradeDatabase()
+        ' A later step that declares the same field with MAX length, as the column already is.
+        Dim udDatabase As New UpgradeDatabase(udProgram.SelectVersionSql, udProgram.UpdateVersionSql, udProgram.InsertVersionSql,
+            New UpgradeVersion("2099.1.1.0", New UpgradeTable("tNote", New UpgradeField("Note", SqlDbType.NVarChar, "MAX", -1, False, True))))
+
+        DoUpgradeDatabase(strConnection, udDatabase)
+
+        Assert.Equal("2099.1.1.0", StoredVersion(strConnection))
+        Assert.Equal(-1, CInt(Columns(strConnection, "tNote")("Note")("CHARACTER_MAXIMUM_LENGTH")))
+        Assert.Equal("kept", CStr(Scalar(strConnection, "SELECT [Note] FROM [tNote]")))
+    End Sub
+
     ' ---------------- LIKE ----------------
     <Fact>
     Public Sub LikeSearchFindsPercentInTheValue()
