@@ -279,9 +279,8 @@ Public Class frmQuoteContactEdit
         PopulateAttachmentGrid(m_lngContactID)
     End Sub
     Private Sub btnDelete_Click(sender As Object, e As EventArgs) Handles btnDelete.Click
-        Dim lngAttachmentID As Long = CLng(dgAttachments.ActiveRow.Cells(0).Value)
-
         Try
+            Dim lngAttachmentID As Long = CLng(dgAttachments.ActiveRow.Cells(0).Value)
             clsDbxAttachment.Delete(lngAttachmentID)
             sStatus.ShowSuccess("Attachment deleted.")
         Catch ex As Exception
@@ -292,10 +291,9 @@ Public Class frmQuoteContactEdit
         PopulateAttachmentGrid(m_lngContactID)
     End Sub
     Private Sub btnToFile_Click(sender As Object, e As EventArgs) Handles btnToFile.Click
-        Dim strFileName As String = CStr(dgAttachments.ActiveRow.Cells(1).Value)
-        Dim strNewFileName As String = g_strSavePath & Path.GetFileName(strFileName)
-
         Try
+            Dim strFileName As String = CStr(dgAttachments.ActiveRow.Cells(1).Value)
+            Dim strNewFileName As String = g_strSavePath & Path.GetFileName(strFileName)
             File.Copy(strFileName, strNewFileName)
 
             clsDatabaseFunctions.AttachmentUpdateFileName(CLng(dgAttachments.ActiveRow.Cells(0).Value), strNewFileName)

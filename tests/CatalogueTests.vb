@@ -646,6 +646,16 @@ Public Class CatalogueTests
                 frm.dgAttachments.ActiveRow = frm.dgAttachments.Rows(0)
                 frm.btnDelete.PerformClick()
                 Assert.Equal(0, frm.dgAttachments.Rows.Count)
+
+                ' with no row left, Delete and Save to File report the error and leave the form open
+                frm.dgAttachments.ActiveRow = Nothing
+                For Each btnClicked As Button In {frm.btnDelete, frm.btnToFile}
+                    Using tmrAnswer As Timer = AnswerMessageBox("Application Error!", "OK")
+                        btnClicked.PerformClick()
+                        Assert.False(tmrAnswer.Enabled)
+                    End Using
+                Next
+                Assert.True(frm.Visible)
             End Using
             Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM [xAttachment] WHERE [ForeignID] = @p0", lngContactID)))
         Finally
